@@ -269,7 +269,7 @@ Public Class FormEnviarMail
             ' The inner connection string is wrapped in quotes so its own semicolons stay inside
             ' the provider connection string. Multiple active result sets are turned on for it.
             Dim rsConStr As String = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;provider=System.Data.SqlClient;provider connection string=" & """" & Me.cadenacon & ";multipleactiveresultsets=True;App=EntityFramework" & """"
-            Dim ec As New System.Data.EntityClient.EntityConnection(rsConStr)
+            Dim ec As New System.Data.Entity.Core.EntityClient.EntityConnection(rsConStr)
             APTO = New v10ZalmetecModel.v10ZalmetecEntities(ec)
         End If
 

@@ -2,7 +2,7 @@ Imports WeltaRex.v10ZalmetecModel
 Imports ChilkatDotNet2
 Imports DevExpress.XtraRichEdit
 Imports DevExpress.XtraEditors
-Imports System.Data.Objects
+Imports System.Data.Entity.Core.Objects
 Imports System.Data.SqlClient
 Imports WeltaRex.Tools.ZalmetecTools
 Public Class FormPasteImages

@@ -148,7 +148,7 @@ Public Class FormZalmetecGestionVinculosV1DEV
             ' Wraps the plain SQL connection string with the model metadata. Multiple active
             ' result sets are enabled on this connection.
             Dim ps As String = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;provider=System.Data.SqlClient;provider connection string=""" & conect & ";multipleactiveresultsets=True;App=EntityFramework"""
-            Dim econect As New System.Data.EntityClient.EntityConnection(ps)
+            Dim econect As New System.Data.Entity.Core.EntityClient.EntityConnection(ps)
             APTO = New v10ZalmetecEntities(econect)
         End If
         getDC = APTO
@@ -158,8 +158,8 @@ Public Class FormZalmetecGestionVinculosV1DEV
     ''' Runs raw SQL on the context's own store connection. Any error is swallowed and Nothing is
     ''' returned.
     ''' </summary>
-    Public Function ExecuteSql(ByVal c As System.Data.Objects.ObjectContext, ByVal sql As String) As Data.DataSet
-        Dim ec As System.Data.EntityClient.EntityConnection
+    Public Function ExecuteSql(ByVal c As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As Data.DataSet
+        Dim ec As System.Data.Entity.Core.EntityClient.EntityConnection
         Dim sc As System.Data.SqlClient.SqlConnection
         Dim state As ConnectionState
 

@@ -21,7 +21,7 @@ Public Class FormZalmetecGestionVinculosV3DEV
     Public Function getDC() As v10ZalmetecEntities
         If APTO Is Nothing Then
             Dim str As String = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;provider=System.Data.SqlClient;provider connection string=" & Chr(34) & conect & ";multipleactiveresultsets=True;App=EntityFramework" & Chr(34)
-            Dim stc As New System.Data.EntityClient.EntityConnection(str)
+            Dim stc As New System.Data.Entity.Core.EntityClient.EntityConnection(str)
             APTO = New v10ZalmetecEntities(stc)
         End If
         Return APTO
@@ -31,8 +31,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
     ''' Finally. It returns Nothing if the connection was already open or on any error. Callers then
     ''' fail on Tables(0), and that error reaches their own message box.
     ''' </summary>
-    Public Function ExecuteSql(ByVal dc As System.Data.Objects.ObjectContext, ByVal sql As String) As DataSet
-        Dim con = CType(dc.Connection, System.Data.EntityClient.EntityConnection)
+    Public Function ExecuteSql(ByVal dc As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As DataSet
+        Dim con = CType(dc.Connection, System.Data.Entity.Core.EntityClient.EntityConnection)
         Dim sqlcon = CType(con.StoreConnection, SqlConnection)
         Dim initialState As ConnectionState = sqlcon.State
         Try
@@ -58,8 +58,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
     ''' Same open and close rule as ExecuteSql. Errors are swallowed and the result is always
     ''' Nothing, so callers cannot tell whether the statement ran.
     ''' </summary>
-    Public Function executeQuery(ByVal dc As System.Data.Objects.ObjectContext, ByVal sql As String)
-        Dim con = CType(dc.Connection, System.Data.EntityClient.EntityConnection)
+    Public Function executeQuery(ByVal dc As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String)
+        Dim con = CType(dc.Connection, System.Data.Entity.Core.EntityClient.EntityConnection)
         Dim sqlcon = CType(con.StoreConnection, SqlConnection)
         Dim initialState As ConnectionState = sqlcon.State
         Try

@@ -1,4 +1,4 @@
-Imports System.Data.EntityClient
+Imports System.Data.Entity.Core.EntityClient
 Imports DevExpress.XtraEditors
 Imports WeltaRex.v10ZalmetecModel
 
@@ -122,7 +122,7 @@ Public Class frmAddEditVinculosV1DEV
     ''' Runs raw SQL on the SqlConnection under the EF connection; the query runs only when that
     ''' connection was not already open, and that connection is closed again afterwards.
     ''' </summary>
-    Public Function ExecuteSql(ByVal c As System.Data.Objects.ObjectContext, ByVal sql As String) As DataSet
+    Public Function ExecuteSql(ByVal c As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As DataSet
         Dim x As EntityConnection = c.Connection
         Dim y As SqlClient.SqlConnection = x.StoreConnection
 

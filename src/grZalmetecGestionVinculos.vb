@@ -22,7 +22,7 @@ Public Class grZalmetecGestionVinculos
     ''' </summary>
     Public Function getDC() As WeltaRex.v10ZalmetecModel.v10ZalmetecEntities
         If APTO Is Nothing Then
-            Dim conne As New System.Data.EntityClient.EntityConnection(conect)
+            Dim conne As New System.Data.Entity.Core.EntityClient.EntityConnection(conect)
             APTO = New WeltaRex.v10ZalmetecModel.v10ZalmetecEntities(conne)
         End If
         Return APTO
@@ -172,9 +172,9 @@ Public Class grZalmetecGestionVinculos
         End Try
     End Sub
 
-    Public Function ExecuteSql(ByVal c As System.Data.Objects.ObjectContext, ByVal sql As String) As DataSet
+    Public Function ExecuteSql(ByVal c As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As DataSet
 
-        Dim entityConnection As System.Data.EntityClient.EntityConnection = DirectCast(c.Connection, System.Data.EntityClient.EntityConnection)
+        Dim entityConnection As System.Data.Entity.Core.EntityClient.EntityConnection = DirectCast(c.Connection, System.Data.Entity.Core.EntityClient.EntityConnection)
         Dim sqlConnection As System.Data.SqlClient.SqlConnection = DirectCast(entityConnection.StoreConnection, System.Data.SqlClient.SqlConnection)
         ' The connection is closed afterwards only if this method opened it. A connection that
         ' Entity Framework already holds open is left open.

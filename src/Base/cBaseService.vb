@@ -1,6 +1,6 @@
 Imports WeltaRex.DataLib
 Imports WeltaRex.v10ZalmetecModel
-Imports System.Data.Objects
+Imports System.Data.Entity.Core.Objects
 Namespace Base
     ''' <summary>
     ''' Generic CRUD over one entity set. Every call goes through the context of uofw, so services
@@ -28,7 +28,7 @@ Namespace Base
             Dim objset As ObjectSet(Of T) = uofw.Context.CreateObjectSet(Of T)()
             objset.Detach(Entity)
         End Sub
-        Public Sub Attach(Entity As T, Optional state As EntityState? = Nothing)
+        Public Sub Attach(Entity As T, Optional state As System.Data.Entity.EntityState? = Nothing)
             If uofw.IsTracked(Entity) Then
                 Throw New Exception("Already tracked")
             End If

@@ -1,6 +1,6 @@
 Option Explicit On
-Imports System.Data.Objects
-Imports System.Data.Objects.DataClasses
+Imports System.Data.Entity.Core.Objects
+Imports System.Data.Entity.Core.Objects.DataClasses
 Namespace DataLib
 
     Public Class cUnitOfWork

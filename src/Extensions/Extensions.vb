@@ -1,4 +1,4 @@
-Imports System.Data.Objects
+Imports System.Data.Entity.Core.Objects
 Namespace Extensions
     ''' <summary> Extensiones para los elementos de la librería. </summary>
     Public NotInheritable Class Extensions

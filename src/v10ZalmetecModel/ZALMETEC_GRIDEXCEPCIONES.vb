@@ -4,9 +4,9 @@ Namespace v10ZalmetecModel
 ''' ZALMETEC_IDGRIDEXCEPCIONES. IsReference:=True keeps object identity when an option and its
 ''' exceptions are serialized together.
 ''' </summary>
-<Global.System.Serializable(), Global.System.Data.Objects.DataClasses.EdmEntityTypeAttribute(NamespaceName:="WeltaRex.v10ZalmetecModel", Name:="ZALMETEC_GRIDEXCEPCIONES"), Global.System.Runtime.Serialization.DataContractAttribute(IsReference:=True)> _
+<Global.System.Serializable(), Global.System.Data.Entity.Core.Objects.DataClasses.EdmEntityTypeAttribute(NamespaceName:="WeltaRex.v10ZalmetecModel", Name:="ZALMETEC_GRIDEXCEPCIONES"), Global.System.Runtime.Serialization.DataContractAttribute(IsReference:=True)> _
 Public Class ZALMETEC_GRIDEXCEPCIONES
-    Inherits Global.System.Data.Objects.DataClasses.EntityObject
+    Inherits Global.System.Data.Entity.Core.Objects.DataClasses.EntityObject
     Implements WeltaRex.Base.IModelBase
 
     #Region "Factory Method"
@@ -36,7 +36,7 @@ Public Class ZALMETEC_GRIDEXCEPCIONES
     #End Region
     #Region "Primitive Properties"
 
-    <Global.System.Data.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
+    <Global.System.Data.Entity.Core.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
     Public Property ZALMETEC_CAMPOEXCEPCION() As String
         Get
             Return _ZALMETEC_CAMPOEXCEPCION
@@ -45,20 +45,20 @@ Public Class ZALMETEC_GRIDEXCEPCIONES
             Me.ReportPropertyChanging("ZALMETEC_CAMPOEXCEPCION")
             ' The false here must agree with IsNullable:=false. Nothing throws
             ' ConstraintException; an empty string is accepted.
-            Me._ZALMETEC_CAMPOEXCEPCION = Global.System.Data.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_CAMPOEXCEPCION")
+            Me._ZALMETEC_CAMPOEXCEPCION = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_CAMPOEXCEPCION")
             Me.ReportPropertyChanged("ZALMETEC_CAMPOEXCEPCION")
         End Set
     End Property
     Private _ZALMETEC_CAMPOEXCEPCION As String
     
-    <Global.System.Data.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
+    <Global.System.Data.Entity.Core.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
     Public Property ZALMETEC_CODOPCION() As String
         Get
             Return _ZALMETEC_CODOPCION
         End Get
         Set(ByVal value As String)
             Me.ReportPropertyChanging("ZALMETEC_CODOPCION")
-            Me._ZALMETEC_CODOPCION = Global.System.Data.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_CODOPCION")
+            Me._ZALMETEC_CODOPCION = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_CODOPCION")
             Me.ReportPropertyChanged("ZALMETEC_CODOPCION")
         End Set
     End Property
@@ -67,7 +67,7 @@ Public Class ZALMETEC_GRIDEXCEPCIONES
     ''' <summary>
     ''' Integer key: it can never be Nothing, and a new instance holds 0 until assigned.
     ''' </summary>
-    <Global.System.Data.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
+    <Global.System.Data.Entity.Core.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=true, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
     Public Property ZALMETEC_IDGRIDEXCEPCIONES() As Integer
         Get
             Return _ZALMETEC_IDGRIDEXCEPCIONES
@@ -77,34 +77,34 @@ Public Class ZALMETEC_GRIDEXCEPCIONES
             ' on an entity attached to a context is rejected by the change tracker.
             If (Me._ZALMETEC_IDGRIDEXCEPCIONES <> value) Then
                 Me.ReportPropertyChanging("ZALMETEC_IDGRIDEXCEPCIONES")
-                Me._ZALMETEC_IDGRIDEXCEPCIONES = Global.System.Data.Objects.DataClasses.StructuralObject.SetValidValue(value, "ZALMETEC_IDGRIDEXCEPCIONES")
+                Me._ZALMETEC_IDGRIDEXCEPCIONES = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, "ZALMETEC_IDGRIDEXCEPCIONES")
                 Me.ReportPropertyChanged("ZALMETEC_IDGRIDEXCEPCIONES")
             End If
         End Set
     End Property
     Private _ZALMETEC_IDGRIDEXCEPCIONES As Integer
     
-    <Global.System.Data.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
+    <Global.System.Data.Entity.Core.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
     Public Property ZALMETEC_MENSAJEEXCEPCION() As String
         Get
             Return _ZALMETEC_MENSAJEEXCEPCION
         End Get
         Set(ByVal value As String)
             Me.ReportPropertyChanging("ZALMETEC_MENSAJEEXCEPCION")
-            Me._ZALMETEC_MENSAJEEXCEPCION = Global.System.Data.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_MENSAJEEXCEPCION")
+            Me._ZALMETEC_MENSAJEEXCEPCION = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_MENSAJEEXCEPCION")
             Me.ReportPropertyChanged("ZALMETEC_MENSAJEEXCEPCION")
         End Set
     End Property
     Private _ZALMETEC_MENSAJEEXCEPCION As String
     
-    <Global.System.Data.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
+    <Global.System.Data.Entity.Core.Objects.DataClasses.EdmScalarPropertyAttribute(EntityKeyProperty:=false, IsNullable:=false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
     Public Property ZALMETEC_VALORESEXCEPCION() As String
         Get
             Return _ZALMETEC_VALORESEXCEPCION
         End Get
         Set(ByVal value As String)
             Me.ReportPropertyChanging("ZALMETEC_VALORESEXCEPCION")
-            Me._ZALMETEC_VALORESEXCEPCION = Global.System.Data.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_VALORESEXCEPCION")
+            Me._ZALMETEC_VALORESEXCEPCION = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_VALORESEXCEPCION")
             Me.ReportPropertyChanged("ZALMETEC_VALORESEXCEPCION")
         End Set
     End Property
@@ -116,27 +116,27 @@ Public Class ZALMETEC_GRIDEXCEPCIONES
     ''' <summary>
     ''' XML and SOAP serializers skip the option, while DataContract serialization includes it.
     ''' </summary>
-    <Global.System.Xml.Serialization.XmlIgnoreAttribute(),Global.System.Xml.Serialization.SoapIgnoreAttribute(),Global.System.Runtime.Serialization.DataMemberAttribute(),Global.System.Data.Objects.DataClasses.EdmRelationshipNavigationPropertyAttribute("WeltaRex.v10ZalmetecModel", "FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES")>  _
+    <Global.System.Xml.Serialization.XmlIgnoreAttribute(),Global.System.Xml.Serialization.SoapIgnoreAttribute(),Global.System.Runtime.Serialization.DataMemberAttribute(),Global.System.Data.Entity.Core.Objects.DataClasses.EdmRelationshipNavigationPropertyAttribute("WeltaRex.v10ZalmetecModel", "FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES")>  _
     Public Property ZALMETEC_GRIDOPCIONES() As ZALMETEC_GRIDOPCIONES
         Get
             ' Read through the relationship manager, so the result can be Nothing when the option
             ' has not been loaded.
-            Return CType(Me, Global.System.Data.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES").Value
+            Return CType(Me, Global.System.Data.Entity.Core.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES").Value
         End Get
         Set(ByVal value As ZALMETEC_GRIDOPCIONES)
-            CType(Me, Global.System.Data.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES").Value = value
+            CType(Me, Global.System.Data.Entity.Core.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES").Value = value
         End Set
     End Property
     
     <Global.System.ComponentModel.BrowsableAttribute(false),Global.System.Runtime.Serialization.DataMemberAttribute()>  _
-    Public Property ZALMETEC_GRIDOPCIONESReference() As Global.System.Data.Objects.DataClasses.EntityReference(Of ZALMETEC_GRIDOPCIONES)
+    Public Property ZALMETEC_GRIDOPCIONESReference() As Global.System.Data.Entity.Core.Objects.DataClasses.EntityReference(Of ZALMETEC_GRIDOPCIONES)
         Get
-            Return CType(Me, Global.System.Data.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES")
+            Return CType(Me, Global.System.Data.Entity.Core.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.GetRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES")
         End Get
-        Set(ByVal value As Global.System.Data.Objects.DataClasses.EntityReference(Of ZALMETEC_GRIDOPCIONES))
+        Set(ByVal value As Global.System.Data.Entity.Core.Objects.DataClasses.EntityReference(Of ZALMETEC_GRIDOPCIONES))
             ' Nothing is ignored, so the existing reference stays in place.
             If (Not (value) Is Nothing) Then
-                CType(Me, Global.System.Data.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.InitializeRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES", value)
+                CType(Me, Global.System.Data.Entity.Core.Objects.DataClasses.IEntityWithRelationships).RelationshipManager.InitializeRelatedReference(Of ZALMETEC_GRIDOPCIONES)("WeltaRex.v10ZalmetecModel.FK_ZALMETEC_GRIDEXCEPCIONES_ZALMETEC_GRIDOPCIONES_ZALMETEC_CODOPCION", "ZALMETEC_GRIDOPCIONES", value)
             End If
         End Set
     End Property
