@@ -1,0 +1,52 @@
+' Test helper: connection strings and fresh databases on the SQL Server stand-in (stubs/SqlServer),
+' which listens on 127.0.0.1 at the port in WELTAREX_SQL_PORT (14330 when unset).
+Imports System.Threading
+Imports Zalmetec
+
+Public Module TestDb
+
+    Private counter As Integer
+
+    ''' <summary>The stand-in's port: WELTAREX_SQL_PORT, or 14330.</summary>
+    Public ReadOnly Property Port As Integer
+        Get
+            Dim s = Environment.GetEnvironmentVariable("WELTAREX_SQL_PORT")
+            Dim p As Integer
+            If Integer.TryParse(s, p) Then Return p
+            Return 14330
+        End Get
+    End Property
+
+    ''' <summary>A plain SqlClient connection string for database <paramref name="db"/>.</summary>
+    Public Function ConnectionString(ByVal db As String) As String
+        Return "Data Source=127.0.0.1," & Port & ";Initial Catalog=" & db & ";User ID=sa;Password=x;"
+    End Function
+
+    ''' <summary>The Entity Framework connection string the code builds around a plain one.</summary>
+    Public Function EntityConnectionString(ByVal db As String) As String
+        Return "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;" &
+               "provider=System.Data.SqlClient;provider connection string=""" & ConnectionString(db) &
+               "MultipleActiveResultSets=True;App=EntityFramework"""
+    End Function
+
+    ''' <summary>Creates a new, empty database with a unique name (CREATE DATABASE through master) and returns its name.</summary>
+    Public Function CreateDatabase(Optional ByVal prefix As String = "T") As String
+        Dim name = prefix & "_" & DateTime.Now.ToString("HHmmss") & "_" & Diagnostics.Process.GetCurrentProcess().Id & "_" & Interlocked.Increment(counter)
+        Dim master As New clsDataManager(ConnectionString("master"), clsDataManager.providerType.SqlClient)
+        master.OpenConnection()
+        Try
+            master.ExecuteQuery("CREATE DATABASE " & name)
+        Finally
+            master.CloseConnection()
+        End Try
+        Return name
+    End Function
+
+    ''' <summary>A clsDataManager (SqlClient, connection open) on a fresh database.</summary>
+    Public Function NewDataManager(Optional ByVal prefix As String = "T") As clsDataManager
+        Dim dm As New clsDataManager(ConnectionString(CreateDatabase(prefix)), clsDataManager.providerType.SqlClient)
+        dm.OpenConnection()
+        Return dm
+    End Function
+
+End Module
