@@ -49,4 +49,23 @@ Public Module TestDb
         Return dm
     End Function
 
+    ''' <summary>Runs src/Schema/WeltaRex.sql (copied next to the tests) in database <paramref name="db"/>.</summary>
+    Public Sub LoadSchema(ByVal db As String)
+        Dim sql = File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WeltaRex.sql"))
+        Dim dm As New clsDataManager(ConnectionString(db), clsDataManager.providerType.SqlClient)
+        dm.OpenConnection()
+        Try
+            dm.ExecuteQuery(sql)
+        Finally
+            dm.CloseConnection()
+        End Try
+    End Sub
+
+    ''' <summary>A fresh database with the project's tables; returns its name.</summary>
+    Public Function CreateSchemaDatabase(Optional ByVal prefix As String = "S") As String
+        Dim db = CreateDatabase(prefix)
+        LoadSchema(db)
+        Return db
+    End Function
+
 End Module

@@ -18,7 +18,8 @@ Public Class cGridCamposService
     End Sub
 #Region "overrides"
     Public Overrides Function getByCode(pcode As String) As ZALMETEC_GRIDCAMPOS
-        getByCode = uofw.Context.ZALMETEC_GRIDCAMPOS.Where(Function(item) item.ZALMETEC_CODGRIDCAMPOS.Equals(getCodetoLength(pcode))).Select(Function(item) item).FirstOrDefault()
+        Dim lCode = getCodetoLength(pcode)
+        getByCode = uofw.Context.ZALMETEC_GRIDCAMPOS.Where(Function(item) item.ZALMETEC_CODGRIDCAMPOS.Equals(lCode)).Select(Function(item) item).FirstOrDefault()
     End Function
 
     Public Overrides ReadOnly Property getCodeLength() As Integer

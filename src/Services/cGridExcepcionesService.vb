@@ -19,7 +19,8 @@ Public Class cGridExcepcionesService
     End Sub
 
     Public Overrides Function getByCode(ByVal pcode As String) As ZALMETEC_GRIDEXCEPCIONES
-        Return uofw.Context.ZALMETEC_GRIDEXCEPCIONES.FirstOrDefault(Function(item) item.ZALMETEC_IDGRIDEXCEPCIONES.Equals(pcode))
+        Dim lId As Integer = CInt(pcode)
+        Return uofw.Context.ZALMETEC_GRIDEXCEPCIONES.FirstOrDefault(Function(item) item.ZALMETEC_IDGRIDEXCEPCIONES.Equals(lId))
     End Function
 
     Public Overrides ReadOnly Property getCodeLength As Integer

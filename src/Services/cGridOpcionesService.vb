@@ -19,7 +19,8 @@ Public Class cGridOpcionesService
 
 
     Public Overrides Function getByCode(ByVal pcode As String) As ZALMETEC_GRIDOPCIONES
-        Return uofw.Context.ZALMETEC_GRIDOPCIONES.FirstOrDefault(Function(item) item.ZALMETEC_CODOPCION.Equals(getCodetoLength(pcode)))
+        Dim lCode = getCodetoLength(pcode)
+        Return uofw.Context.ZALMETEC_GRIDOPCIONES.FirstOrDefault(Function(item) item.ZALMETEC_CODOPCION.Equals(lCode))
     End Function
 
 
