@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports Zalmetec
+Imports WeltaRex.v10ZalmetecModel
 
 ''' <summary>Issue 3: the project's data access (clsDataManager over SqlClient, LINQ to SQL) on the SQL Server stand-in.</summary>
 Public Class SqlServerTests
@@ -135,20 +136,74 @@ Public Class SqlServerTests
 
     <Fact>
     Public Sub LinqToSql_ReadsReportAndItsParameters()
-        Dim dm = NewDataManager()
-        dm.ExecuteQuery("CREATE TABLE dbo.ZALMETEC_REPORTS(ZALMETEC_IDREPORT int NOT NULL PRIMARY KEY, ZALMETEC_AMBITO varchar(50), ZALMETEC_CATEGORIA varchar(50), " &
-                        "ZALMETEC_DESCREPORT varchar(50), ZALMETEC_NUMPARAMETROS int NOT NULL, ZALMETEC_REPORTSERVER varchar(500), ZALMETEC_REPORTURL varchar(500), ZALMETEC_MOSTRARPARAMETROS varchar(2) NOT NULL)")
-        dm.ExecuteQuery("CREATE TABLE dbo.ZALMETEC_REPORTSPARAMETROS(ZALMETEC_IDREPORTPARAMETROS int NOT NULL PRIMARY KEY, ZALMETEC_IDREPORT int NOT NULL, " &
-                        "ZALMETEC_NOMPARAMETRO varchar(50), ZALMETEC_NUMPARAMETRO int NOT NULL, ZALMETEC_VALORPARAMETRO varchar(50))")
-        dm.ExecuteQuery("insert into ZALMETEC_REPORTS values(7,null,null,'Albaran',1,'http://srv/ReportServer','/Ventas/Albaran','NO')")
+        Dim db = CreateSchemaDatabase()
+        Dim dm = NewManager(db)
+        dm.ExecuteQuery("insert into ZALMETEC_REPORTS(ZALMETEC_IDREPORT,ZALMETEC_DESCREPORT,ZALMETEC_NUMPARAMETROS,ZALMETEC_REPORTSERVER,ZALMETEC_REPORTURL,ZALMETEC_MOSTRARPARAMETROS) " &
+                        "values(7,'Albaran',1,'http://srv/ReportServer','/Ventas/Albaran','NO')")
         dm.ExecuteQuery("insert into ZALMETEC_REPORTSPARAMETROS values(1,7,'IdAlbaran',1,'ID')")
         Dim dc As New WeltaRex.ReportClassesDataContext(dm.pConnectionString)
         Dim rep = (From item In dc.ZALMETEC_REPORTs Where item.ZALMETEC_IDREPORT.Equals(7) Select item).FirstOrDefault()
         Assert.Equal("Albaran", rep.ZALMETEC_DESCREPORT)
         Assert.Equal(1, rep.ZALMETEC_NUMPARAMETROS)
-        Dim p = rep.ZALMETEC_REPORTSPARAMETROs.Single()
-        Assert.Equal("IdAlbaran", p.ZALMETEC_NOMPARAMETRO)
+        Assert.Equal("IdAlbaran", rep.ZALMETEC_REPORTSPARAMETROs.Single().ZALMETEC_NOMPARAMETRO)
         Assert.Null((From item In dc.ZALMETEC_REPORTs Where item.ZALMETEC_IDREPORT.Equals(8) Select item).FirstOrDefault())
     End Sub
+
+    ' ---- Entity Framework 6 (the document-link forms' queries and changes, MARS on) ----
+
+    <Fact>
+    Public Sub EntityFramework_CountMaxInsertUpdateDelete()
+        Dim db = CreateSchemaDatabase()
+        Dim ctx = New WeltaRex.DataLib.cUnitOfWork(True, EntityConnectionString(db)).Context
+        ctx.AddToZALMETEC_VINCULTIP(ZALMETEC_VINCULTIP.CreateZALMETEC_VINCULTIP("CLIENTES", "docs", "Factura"))
+        Assert.Equal(0, ctx.ZALMETEC_VINCULDET.Count())
+        For id = 1 To 2
+            Dim d = ZALMETEC_VINCULDET.CreateZALMETEC_VINCULDET("C1", id, "CLIENTES", "Factura")
+            d.ZALMETEC_FECHAALTA = Date.Today : d.ZALMETEC_NOMBREARCHIVO = "/f" & id
+            ctx.AddToZALMETEC_VINCULDET(d)
+        Next
+        Assert.Equal(3, ctx.SaveChanges())
+
+        Dim ctx2 = New WeltaRex.DataLib.cUnitOfWork(True, EntityConnectionString(db)).Context
+        Assert.Equal(2, ctx2.ZALMETEC_VINCULDET.Count())
+        Assert.Equal(2, ctx2.ZALMETEC_VINCULDET.Select(Function(cc) cc.ZALMETEC_ID).Max())
+        Dim tipos = (From p In ctx2.ZALMETEC_VINCULTIP Where p.ZALMETEC_MANTENIMIENTO = "CLIENTES" Select New With {.CODIGO = p.ZALMETEC_TIPOARCHIVO, .DESC = p.ZALMETEC_TIPOARCHIVO}).ToList()
+        Assert.Equal("Factura", tipos.Single().DESC)
+        Assert.Null((From p In ctx2.ZALMETEC_VINCULTIP Where p.ZALMETEC_TIPOARCHIVO = "Factura" Select p.ZALMETEC_CODTIPO).FirstOrDefault())
+        Dim det = ctx2.ZALMETEC_VINCULDET.Where(Function(x) x.ZALMETEC_ID = 2).First()
+        Assert.Equal(Date.Today, det.ZALMETEC_FECHAALTA.Value)
+        det.ZALMETEC_ONLINE = "T"
+        Assert.Equal(1, ctx2.SaveChanges())
+        ctx2.DeleteObject(ctx2.ZALMETEC_VINCULDET.First(Function(x) x.ZALMETEC_ID = 1))
+        Assert.Equal(1, ctx2.SaveChanges())
+
+        ' A row deleted behind EF's back: the UPDATE counts 0 rows and EF says so.
+        NewManager(db).ExecuteQuery("delete from ZALMETEC_VINCULDET")
+        det.ZALMETEC_ONLINE = "F"
+        Assert.Throws(Of System.Data.Entity.Core.OptimisticConcurrencyException)(Function() ctx2.SaveChanges())
+    End Sub
+
+    <Fact>
+    Public Sub EntityFramework_StoreConnection_RunsTheFormsRawSql()
+        Dim db = CreateSchemaDatabase()
+        Dim dm = NewManager(db)
+        dm.ExecuteQuery("insert into ZALMETEC_VINCULCAB(ZALMETEC_MANTENIMIENTO) values('CLIENTES')")
+        dm.ExecuteQuery("insert into ZALMETEC_VINCULDET(ZALMETEC_ID,ZALMETEC_CLAVE,ZALMETEC_MANTENIMIENTO,ZALMETEC_NOMBREARCHIVO,ZALMETEC_TIPOARCHIVO) values(1,'C1','CLIENTES','/a','Factura')")
+        Dim ec As New System.Data.Entity.Core.EntityClient.EntityConnection(EntityConnectionString(db))
+        Dim ctx As New WeltaRex.v10ZalmetecModel.v10ZalmetecEntities(ec)
+        Dim con = DirectCast(ec.StoreConnection, SqlConnection)
+        Dim ds As New DataSet()
+        Call New SqlDataAdapter("select ZALMETEC_ID,ZALMETEC_NOMBREARCHIVO ,ZALMETEC_TIPOARCHIVO,ZALMETEC_DESCRIPCION,ZALMETEC_USER,ZALMETEC_FECHAALTA  from zalmetec_vinculdet a " &
+                                "left outer join zalmetec_vinculcab b on a.zalmetec_mantenimiento=b.zalmetec_mantenimiento where a.ZALMETEC_MANTENIMIENTO='CLIENTES' and a.ZALMETEC_CLAVE='C1' " &
+                                "order by ZALMETEC_TIPOARCHIVO,ZALMETEC_NOMBREARCHIVO", con).Fill(ds)
+        Assert.Equal(1, ds.Tables(0).Rows(0)(0))
+        Assert.Equal("CLIENTES", ctx.ZALMETEC_VINCULCAB.First().ZALMETEC_MANTENIMIENTO)
+    End Sub
+
+    Private Shared Function NewManager(ByVal db As String) As clsDataManager
+        Dim dm As New clsDataManager(ConnectionString(db), clsDataManager.providerType.SqlClient)
+        dm.OpenConnection()
+        Return dm
+    End Function
 
 End Class
