@@ -293,12 +293,12 @@ Public Class Engine
                 Dim r = Query(cond, t, params)
                 If k < t.Count AndAlso Convert.ToInt64(r.Item2(0)(0)) = 1 Then Return Execute(t.Skip(k).ToList(), params, w)
                 Return none
-            Case "SELECT"
+            Case "SELECT", "WITH"
                 Dim r = Query(rw.Rewrite(t), t, params)
                 w.ColMetadata(r.Item1)
                 For Each row In r.Item2 : w.Row(r.Item1, row) : Next
                 Return {&HC1, r.Item2.Count, 1}
-            Case "INSERT", "UPDATE", "DELETE", "WITH"
+            Case "INSERT", "UPDATE", "DELETE"
                 Dim cmd = If(t(0).IsWord("INSERT"), &HC3, If(t(0).IsWord("UPDATE"), &HC5, &HC4))
                 Return {cmd, RunSql(rw.Rewrite(t), t, params, w), If(NoCount, 0, 1)}
         End Select
@@ -358,7 +358,8 @@ Public Class Engine
                     Dim decl = r.GetDataTypeName(i)
                     If decl.StartsWith("t_", StringComparison.OrdinalIgnoreCase) OrElse decl = "INTEGER" Then c.Type = Declared(decl)
                     If c.Type Is Nothing AndAlso h IsNot Nothing Then c.Type = h.Type
-                    If c.Type Is Nothing Then c.Type = If(Declared(decl), SqlType.Infer(rows.Select(Function(x) x(i))))
+                    Dim k = i
+                    If c.Type Is Nothing Then c.Type = If(Declared(decl), SqlType.Infer(rows.Select(Function(x) x(k))))
                     For Each row In rows : c.Type = c.Type.Fit(row(i)) : Next
                     If h IsNot Nothing AndAlso h.Name IsNot Nothing Then c.Name = h.Name
                     cols.Add(c)
@@ -369,10 +370,6 @@ Public Class Engine
     End Function
 
     ' ---- DDL ----
-
-    Private Shared Function IsKeyword(ByVal x As Tok, ByVal ParamArray w As String()) As Boolean
-        Return x.IsWord(w)
-    End Function
 
     ' A column definition: name, type (kept as t_<type>), NULL/NOT NULL, DEFAULT, IDENTITY, PRIMARY KEY, UNIQUE.
     Private Function ColumnDef(ByVal t As List(Of Tok), ByVal a As Integer, ByVal b As Integer, ByVal rw As Rewriter, ByRef ident As Boolean, ByRef pk As Boolean) As String

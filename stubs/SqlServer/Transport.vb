@@ -73,8 +73,6 @@ Public Class Transport
             Return ready.Dequeue()
         Catch ex As IOException
             Return Nothing
-        Catch ex As EndOfStreamException
-            Return Nothing
         Catch ex As SocketException
             Return Nothing
         End Try
