@@ -1,0 +1,1 @@
+' Stand-in for DevExpress: placeholder so the project builds.
