@@ -1,1 +1,0 @@
-' Stand-in for DevExpress: placeholder so the project builds.
