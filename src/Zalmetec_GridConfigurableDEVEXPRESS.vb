@@ -309,6 +309,48 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
         End If
     End Sub
 
+    Private Sub gc_MouseMove(sender As Object, e As MouseEventArgs)
+        Try
+            Dim ppoint As Point = New Point(e.X, e.Y)
+            If dragBox <> System.Drawing.Rectangle.Empty AndAlso Not dragBox.Contains(ppoint) Then
+                If Not m_lifieldret Is Nothing AndAlso m_lifieldret.Count > 0 Then
+                    Me.DoDragDrop(New System.Windows.Forms.DataObject("Dictionary(Of String, String)", m_lifieldret), DragDropEffects.Move)
+                    dragBox = System.Drawing.Rectangle.Empty
+                End If
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    ' A column header being dragged inside the grid is not a row drag.
+    Private Sub gc_DragEnter(sender As Object, e As DevExpress.XtraGrid.Views.Base.DragObjectStartEventArgs)
+        dragBox = System.Drawing.Rectangle.Empty
+    End Sub
+
+    Private Sub gc_MouseUp(sender As Object, e As MouseEventArgs)
+        dragBox = System.Drawing.Rectangle.Empty
+    End Sub
+
+    Private Sub gc_MouseDown(sender As Object, e As MouseEventArgs)
+        Dim dragSize As Size = System.Windows.Forms.SystemInformation.DragSize
+        dragBox = New Rectangle(e.X - (dragSize.Width \ 2), _
+                                e.Y - (dragSize.Height \ 2), _
+                                 dragSize.Width, dragSize.Height)
+        m_lifieldret = New Dictionary(Of String, String)
+        Dim hit = GW.CalcHitInfo(New Point(e.X, e.Y))
+
+        If hit.InRow Then
+            For Each s In Me.m_listfield
+                Dim v As Object = GW.GetRowCellValue(hit.RowHandle, s)
+                If Not v Is Nothing AndAlso Not IsDBNull(v) Then
+                    m_lifieldret.Add(s, v)
+                End If
+            Next
+        End If
+
+    End Sub
+
     Public Function getHeaderFieldsSTR() As String
         Dim unitofwork As cUnitOfWork = New cUnitOfWork(True, Me.m_conentities)
         Dim gridserv As cGridService = New cGridService(unitofwork)

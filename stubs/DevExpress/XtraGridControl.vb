@@ -75,8 +75,14 @@ Namespace DevExpress.XtraGrid
             AddHandler clearButton.Click, Sub() findBox.Text = ""
             AddHandler findBox.TextChanged, Sub()
                                                 findTimer.Stop()
+                                                Dim v = TryCast(m_view, GridView)
+                                                If v Is Nothing OrElse v.OptionsFind.FindMode = DevExpress.XtraEditors.FindMode.FindClick Then Return
+                                                findTimer.Interval = Math.Max(v.OptionsFind.FindDelay, 1)
                                                 findTimer.Start()
                                             End Sub
+            AddHandler findBox.KeyDown, Sub(s, e)
+                                            If e.KeyCode = Keys.Enter Then ApplyFind()
+                                        End Sub
             AddHandler findTimer.Tick, Sub() ApplyFind()
             Size = New Size(400, 200)
         End Sub
@@ -169,7 +175,7 @@ Namespace DevExpress.XtraGrid
         ''' <summary>Raises Paint after the rows are drawn, in this control's coordinates.</summary>
         Friend Sub PaintFromInner(e As PaintEventArgs)
             Dim state = e.Graphics.Save()
-            e.Graphics.TranslateTransform(Inner.Left, Inner.Top)
+            e.Graphics.TranslateTransform(-Inner.Left, -Inner.Top)
             Dim clip = e.ClipRectangle
             clip.Offset(Inner.Location)
             OnPaint(New PaintEventArgs(e.Graphics, clip))
@@ -208,7 +214,7 @@ Namespace DevExpress.XtraGrid
         Inherits DataGridView
 
         Private ReadOnly owner As GridControl
-        Private checkCol As DataGridViewCheckBoxColumn
+        Private checkCol As DataGridViewTextBoxColumn
         Private headerDown As Boolean
         Private headerDownAt As Point
 
@@ -238,9 +244,10 @@ Namespace DevExpress.XtraGrid
         End Sub
 
         ''' <summary>The check-box selector column, made when wanted, else Nothing.</summary>
-        Friend Function CheckColumn(wanted As Boolean) As DataGridViewCheckBoxColumn
+        Friend Function CheckColumn(wanted As Boolean) As DataGridViewColumn
             If wanted AndAlso checkCol Is Nothing Then
-                checkCol = New DataGridViewCheckBoxColumn With {.Width = 28, .Resizable = DataGridViewTriState.False, .HeaderText = "", .SortMode = DataGridViewColumnSortMode.NotSortable, .Frozen = False}
+                checkCol = New DataGridViewTextBoxColumn With {.Width = 28, .Resizable = DataGridViewTriState.False, .HeaderText = "", .ReadOnly = True,
+                    .SortMode = DataGridViewColumnSortMode.NotSortable, .AutoSizeMode = DataGridViewAutoSizeColumnMode.None}
             End If
             Return If(wanted, checkCol, Nothing)
         End Function
@@ -256,10 +263,7 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
             Dim v = View
             If v IsNot Nothing AndAlso e.RowIndex >= 0 Then
-                If IsCheckColumn(e.ColumnIndex) Then
-                    e.Value = Rows(e.RowIndex).Selected
-                    e.FormattingApplied = True
-                Else
+                If Not IsCheckColumn(e.ColumnIndex) Then
                     Dim col = v.ColumnOf(Columns(e.ColumnIndex))
                     If col IsNot Nothing AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewTextBoxColumn Then
                         e.Value = v.GetRowCellDisplayText(e.RowIndex, col)
@@ -275,10 +279,10 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnCellPainting(e As DataGridViewCellPaintingEventArgs)
             MyBase.OnCellPainting(e)
             Dim v = View
-            If e.RowIndex = -1 AndAlso IsCheckColumn(e.ColumnIndex) AndAlso v IsNot Nothing AndAlso
-                v.OptionsSelection.ShowCheckBoxSelectorInColumnHeader <> DevExpress.Utils.DefaultBoolean.False Then
+            If IsCheckColumn(e.ColumnIndex) AndAlso v IsNot Nothing AndAlso (e.RowIndex >= 0 OrElse
+                v.OptionsSelection.ShowCheckBoxSelectorInColumnHeader <> DevExpress.Utils.DefaultBoolean.False) Then
                 e.PaintBackground(e.ClipBounds, False)
-                Dim all = RowCount > 0 AndAlso SelectedRows.Count = RowCount
+                Dim all = If(e.RowIndex >= 0, Rows(e.RowIndex).Selected, RowCount > 0 AndAlso SelectedRows.Count = RowCount)
                 Dim box As New Rectangle(e.CellBounds.X + (e.CellBounds.Width - 13) \ 2, e.CellBounds.Y + (e.CellBounds.Height - 13) \ 2, 13, 13)
                 ControlPaint.DrawCheckBox(e.Graphics, box, If(all, ButtonState.Checked, ButtonState.Normal))
                 e.Handled = True

@@ -162,6 +162,7 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
                 r.X += g.RowHeadersWidth
                 r.Width -= g.RowHeadersWidth
             End If
+            r.Width = Math.Min(r.Width, g.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - g.HorizontalScrollingOffset)
             r.Offset(g.Location)
             Return New GridRowInfo(rowHandle, r)
         End Function
@@ -260,6 +261,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Property FindDelay As Integer = 1000
         Public Property ShowClearButton As Boolean = True
         Public Property ShowCloseButton As Boolean = True
+        ''' <summary>FindClick: the find panel searches on its button or Enter, not while typing.</summary>
+        Public Property FindMode As DevExpress.XtraEditors.FindMode
         ''' <summary>Shows the find panel above the rows.</summary>
         Public Property AlwaysVisible As Boolean
             Get
@@ -740,17 +743,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     dc.Visible = VisibleColumnOrder.Contains(c)
                     wanted.Add(dc)
                 Next
-                For i = g.Columns.Count - 1 To 0 Step -1
-                    If Not wanted.Contains(g.Columns(i)) Then g.Columns.RemoveAt(i)
-                Next
-                For Each dc In wanted
-                    If dc.DataGridView Is Nothing Then g.Columns.Add(dc)
-                Next
+                ' The columns are added in display order (Mono's DataGridView does not reorder reliably by DisplayIndex).
                 Dim order = wanted.Where(Function(dc) dc Is check).Concat(VisibleColumnOrder.Select(Function(c) c.DgvColumn)).
                     Concat(wanted.Where(Function(dc) dc IsNot check AndAlso Not dc.Visible)).ToList()
-                For i = 0 To order.Count - 1
-                    order(i).DisplayIndex = i
-                Next
+                If Not g.Columns.Cast(Of DataGridViewColumn)().OrderBy(Function(dc) dc.DisplayIndex).SequenceEqual(order) Then
+                    g.Columns.Clear()
+                    g.Columns.AddRange(order.ToArray())
+                End If
                 For Each c In Columns
                     c.DgvColumn.HeaderCell.SortGlyphDirection = If(c.SortOrder = 1, SortOrder.Ascending, If(c.SortOrder = 2, SortOrder.Descending, SortOrder.None))
                 Next
