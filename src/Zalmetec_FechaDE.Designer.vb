@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Zalmetec_FechaDE
   Inherits DevExpress.XtraEditors.XtraUserControl
 

@@ -413,7 +413,7 @@ Namespace DevExpress.XtraBars.Ribbon
         End Sub
 
         Private Shared Function MakeStrip(page As RibbonPage) As ToolStrip
-            Dim ts As New ToolStrip() With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden, .AutoSize = False}
+            Dim ts As New ToolStrip() With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden, .AutoSize = False, .LayoutStyle = ToolStripLayoutStyle.Flow}
             For Each g In page.Groups.Where(Function(x) x.Visible)
                 Dim items = g.ItemLinks.CreateStripItems(False).ToArray()
                 If items.Length = 0 Then Continue For

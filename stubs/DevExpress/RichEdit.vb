@@ -206,8 +206,8 @@ Namespace DevExpress.XtraRichEdit
         ''' <summary>The document as HTML, images embedded as data URIs.</summary>
         Public ReadOnly Property HtmlText As String
             Get
-                Dim sb As New StringBuilder("<html><head><meta charset=""utf-8""></head><body><div style=""font-family:" &
-                                            WebUtility.HtmlEncode(Font.Name) & ",sans-serif;white-space:pre-wrap"">")
+                Dim sb As New StringBuilder("<html><head><meta charset=""utf-8""></head><body><div style=""font-family:'" &
+                                            WebUtility.HtmlEncode(Font.Name) & "',sans-serif;white-space:pre-wrap"">")
                 For Each p In Parts()
                     Dim img = TryCast(p, DocumentImageSource)
                     If img IsNot Nothing Then
