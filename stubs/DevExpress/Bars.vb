@@ -54,7 +54,6 @@ Namespace DevExpress.XtraBars
 
         Private _caption As String = ""
         Private _visibility As BarItemVisibility
-        Private _enabled As Boolean = True
         Private ReadOnly _shown As New List(Of ToolStripItem)
         Public Property Id As Integer
         Public Property Name As String
@@ -87,18 +86,6 @@ Namespace DevExpress.XtraBars
             End Set
         End Property
 
-        Public Property Enabled As Boolean
-            Get
-                Return _enabled
-            End Get
-            Set(value As Boolean)
-                _enabled = value
-                For Each t In _shown
-                    t.Enabled = value
-                Next
-            End Set
-        End Property
-
         Private ReadOnly Property IsShown As Boolean
             Get
                 Return _visibility = BarItemVisibility.Always OrElse _visibility = BarItemVisibility.OnlyInRuntime
@@ -117,7 +104,6 @@ Namespace DevExpress.XtraBars
         ''' <summary>Registers a strip item that shows this bar item.</summary>
         Protected Function Track(t As ToolStripItem) As ToolStripItem
             t.Visible = IsShown
-            t.Enabled = _enabled
             If SuperTip IsNot Nothing Then t.ToolTipText = SuperTip.ToString()
             _shown.Add(t)
             Return t
@@ -303,14 +289,12 @@ Namespace DevExpress.XtraBars.Ribbon
     End Class
 
     Public Class GalleryItemGroup
-        Public Property Caption As String = ""
     End Class
 
     Public Class RibbonPageGroup
         Inherits Component
         Public Property Name As String
         Public Property Text As String = ""
-        Public Property Visible As Boolean = True
         Public Property CaptionButtonVisible As DefaultBoolean = DefaultBoolean.Default
         Public ReadOnly Property ItemLinks As New BarItemLinkCollection()
     End Class
@@ -323,7 +307,6 @@ Namespace DevExpress.XtraBars.Ribbon
         Inherits Component
         Public Property Name As String
         Public Property Text As String = ""
-        Public Property Visible As Boolean = True
         Public ReadOnly Property Groups As New RibbonPageGroupCollection()
         Public ReadOnly Property ReduceOperations As New ItemCollection(Of ReduceOperation)()
     End Class
@@ -397,7 +380,7 @@ Namespace DevExpress.XtraBars.Ribbon
             For Each c As Control In Controls.Cast(Of Control)().ToList()
                 c.Dispose()
             Next
-            Dim shown = Pages.Where(Function(p) p.Visible).ToList()
+            Dim shown = Pages.ToList()
             If shown.Count = 0 Then Return
             If shown.Count = 1 OrElse ShowPageHeadersMode = ShowPageHeadersMode.Hide Then
                 Controls.Add(MakeStrip(shown(0)))
@@ -414,7 +397,7 @@ Namespace DevExpress.XtraBars.Ribbon
 
         Private Shared Function MakeStrip(page As RibbonPage) As ToolStrip
             Dim ts As New ToolStrip() With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden, .AutoSize = False, .LayoutStyle = ToolStripLayoutStyle.Flow}
-            For Each g In page.Groups.Where(Function(x) x.Visible)
+            For Each g In page.Groups
                 Dim items = g.ItemLinks.CreateStripItems(False).ToArray()
                 If items.Length = 0 Then Continue For
                 If ts.Items.Count > 0 Then ts.Items.Add(New ToolStripSeparator())

@@ -86,7 +86,6 @@ Namespace DevExpress.XtraEditors.Mask
 
     Public Class MaskProperties
         Public Property MaskType As MaskType
-        Public Property EditMask As String = ""
     End Class
 
 End Namespace
@@ -224,7 +223,6 @@ Namespace DevExpress.XtraEditors.Repository
         Public ReadOnly Property Columns As New Controls.LookUpColumnInfoCollection()
         Public Property ShowFooter As Boolean = True
         Public Property ShowHeader As Boolean = True
-        Public Property NullText As String = ""
 
         Public Sub ForceInitialize()
             Changed?.Invoke()

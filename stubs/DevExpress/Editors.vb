@@ -157,7 +157,6 @@ Namespace DevExpress.XtraEditors
         Inherits CheckBox
 
         Public Property GroupIndex As Integer = -1
-        Public Property AllowAllUnchecked As Boolean
 
         Public Sub New()
             MyBase.Appearance = System.Windows.Forms.Appearance.Button
@@ -175,8 +174,6 @@ Namespace DevExpress.XtraEditors
                 Checked = Not Checked
             ElseIf Not Checked Then
                 Checked = True
-            ElseIf AllowAllUnchecked Then
-                Checked = False
             End If
             MyBase.OnClick(e)
         End Sub
@@ -227,15 +224,6 @@ Namespace DevExpress.XtraEditors
             End Get
         End Property
 
-        Public Property EditValue As Object
-            Get
-                Return Text
-            End Get
-            Set(value As Object)
-                Text = If(value Is Nothing OrElse TypeOf value Is DBNull, "", value.ToString())
-            End Set
-        End Property
-
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)
             RaiseEvent EditValueChanged(Me, e)
@@ -277,9 +265,6 @@ Namespace DevExpress.XtraEditors
         Inherits ComboBox
 
         Public ReadOnly Property Properties As New RepositoryItemComboBox()
-        Public Property MenuManager As Object
-        Public Property StyleController As Object
-        Public Event EditValueChanged As EventHandler
 
         Public Sub New()
             DropDownStyle = ComboBoxStyle.DropDownList
@@ -294,19 +279,6 @@ Namespace DevExpress.XtraEditors
             MaxDropDownItems = Math.Max(1, Math.Min(100, Properties.DropDownRows))
         End Sub
 
-        Public Property EditValue As Object
-            Get
-                Return SelectedItem
-            End Get
-            Set(value As Object)
-                SelectedIndex = If(value Is Nothing, -1, MyBase.Items.IndexOf(value))
-            End Set
-        End Property
-
-        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
-            MyBase.OnSelectedIndexChanged(e)
-            RaiseEvent EditValueChanged(Me, e)
-        End Sub
     End Class
 
     ''' <summary>
@@ -319,8 +291,6 @@ Namespace DevExpress.XtraEditors
         Private _value As Object
         Private _setting As Boolean
         Public ReadOnly Property Properties As New RepositoryItemDateEdit()
-        Public Property MenuManager As Object
-        Public Property StyleController As Object
         Public Event EditValueChanged As EventHandler
         Public Event DateTimeChanged As EventHandler
 
@@ -381,9 +351,6 @@ Namespace DevExpress.XtraEditors
         Inherits NumericUpDown
 
         Public ReadOnly Property Properties As New RepositoryItemSpinEdit()
-        Public Property MenuManager As Object
-        Public Property StyleController As Object
-        Public Event EditValueChanged As EventHandler
 
         Public Sub New()
             Properties.Changed = AddressOf ApplyRange
@@ -421,10 +388,6 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
-        Protected Overrides Sub OnValueChanged(e As EventArgs)
-            MyBase.OnValueChanged(e)
-            RaiseEvent EditValueChanged(Me, e)
-        End Sub
     End Class
 
     ''' <summary>
@@ -439,8 +402,6 @@ Namespace DevExpress.XtraEditors
         Private _value As Object
         Private _setting As Boolean
         Public ReadOnly Property Properties As New RepositoryItemLookUpEditProperties()
-        Public Property MenuManager As Object
-        Public Property StyleController As Object
         Public Event EditValueChanged As EventHandler
 
         Public Sub New()

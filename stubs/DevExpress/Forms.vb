@@ -91,13 +91,6 @@ Namespace DevExpress.XtraEditors
 
     Public Class XtraUserControl
         Inherits UserControl
-
-        Public ReadOnly Property LookAndFeel As New UserLookAndFeel()
-        Public ReadOnly Property Appearance As New AppearanceObject()
-
-        Public Sub New()
-            AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)
-        End Sub
     End Class
 
 End Namespace

@@ -58,7 +58,6 @@ Namespace DevExpress.XtraLayout
         Private _visibility As LayoutVisibility
         Friend Group As LayoutControlGroup
         Public Property Name As String
-        Public Property Text As String = ""
         Public Property CustomizationFormText As String = ""
         Public Property TextSize As Size
         Public Property TextVisible As Boolean = True

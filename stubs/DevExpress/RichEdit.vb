@@ -21,29 +21,17 @@ Namespace DevExpress.XtraRichEdit.API.Native
             Me.Offset = offset
         End Sub
 
-        Public Function ToInt() As Integer
-            Return Offset
-        End Function
-
         Public Overrides Function ToString() As String
             Return Offset.ToString()
         End Function
     End Class
 
     Public Class DocumentRange
-        Public ReadOnly Property Start As DocumentPosition
         Public ReadOnly Property [End] As DocumentPosition
 
-        Friend Sub New(start As Integer, [end] As Integer)
-            Me.Start = New DocumentPosition(start)
+        Friend Sub New([end] As Integer)
             Me.End = New DocumentPosition([end])
         End Sub
-
-        Public ReadOnly Property Length As Integer
-            Get
-                Return [End].Offset - Start.Offset
-            End Get
-        End Property
     End Class
 
     ''' <summary>Encoded image data (JPEG or PNG as given; anything else becomes PNG).</summary>
@@ -109,7 +97,7 @@ Namespace DevExpress.XtraRichEdit.API.Native
 
         Public ReadOnly Property Range As DocumentRange
             Get
-                Return New DocumentRange(0, _owner.TextLength)
+                Return New DocumentRange(_owner.TextLength)
             End Get
         End Property
     End Class

@@ -39,13 +39,6 @@ Namespace DevExpress.Utils
         Bottom
     End Enum
 
-    Public Enum HorzAlignment
-        [Default]
-        Near
-        Center
-        Far
-    End Enum
-
     Public Class AppearanceOptions
         Public Property UseBackColor As Boolean
         Public Property UseForeColor As Boolean
@@ -55,7 +48,6 @@ Namespace DevExpress.Utils
 
     Public Class TextOptions
         Public Property VAlignment As VertAlignment
-        Public Property HAlignment As HorzAlignment
     End Class
 
     ''' <summary>Colours and font of a visual element. Setting a value also turns on its Use flag.</summary>
@@ -65,7 +57,7 @@ Namespace DevExpress.Utils
         Public ReadOnly Property Options As New AppearanceOptions()
         Public ReadOnly Property TextOptions As New TextOptions()
         ''' <summary>Raised when a value changes, so the owning control can repaint.</summary>
-        Public Event Changed As EventHandler
+        Friend Event Changed As EventHandler
 
         Public Property BackColor As Color
             Get
@@ -101,7 +93,7 @@ Namespace DevExpress.Utils
         End Property
 
         ''' <summary>Copies the values in use onto a WinForms control.</summary>
-        Public Sub ApplyTo(c As Control)
+        Friend Sub ApplyTo(c As Control)
             If Options.UseBackColor AndAlso Not _back.IsEmpty Then
                 Try
                     c.BackColor = _back
