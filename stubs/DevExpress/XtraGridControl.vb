@@ -252,6 +252,25 @@ Namespace DevExpress.XtraGrid
             Return If(wanted, checkCol, Nothing)
         End Function
 
+        ''' <summary>With ColumnAutoWidth, shares the width out among the visible columns by their Width.</summary>
+        Friend Sub FillColumns()
+            Dim v = View
+            If v Is Nothing OrElse Not v.OptionsView.ColumnAutoWidth Then Return
+            Dim cols = v.VisibleColumnOrder.Where(Function(c) c.DgvColumn IsNot Nothing).ToList()
+            Dim room = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - 2
+            If checkCol IsNot Nothing AndAlso checkCol.DataGridView Is Me Then room -= checkCol.Width
+            Dim total = cols.Sum(Function(c) c.Width)
+            If cols.Count = 0 OrElse total <= 0 OrElse room < cols.Count * 20 Then Return
+            For Each c In cols
+                c.DgvColumn.Width = Math.Max(20, CInt(room * c.Width / total))
+            Next
+        End Sub
+
+        Protected Overrides Sub OnClientSizeChanged(e As EventArgs)
+            MyBase.OnClientSizeChanged(e)
+            FillColumns()
+        End Sub
+
         Private Function IsCheckColumn(index As Integer) As Boolean
             Return checkCol IsNot Nothing AndAlso checkCol.DataGridView Is Me AndAlso index = checkCol.Index
         End Function

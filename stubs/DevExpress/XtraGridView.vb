@@ -162,7 +162,7 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
                 r.X += g.RowHeadersWidth
                 r.Width -= g.RowHeadersWidth
             End If
-            r.Width = Math.Min(r.Width, g.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) - g.HorizontalScrollingOffset)
+            r.Width = Math.Min(r.Width, g.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Sum(Function(c) c.Width) - g.HorizontalScrollingOffset)
             r.Offset(g.Location)
             Return New GridRowInfo(rowHandle, r)
         End Function
@@ -716,7 +716,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Try
                 g.ReadOnly = Not OptionsBehavior.Editable
                 g.MultiSelect = OptionsSelection.MultiSelect
-                g.AutoSizeColumnsMode = If(OptionsView.ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
                 Dim wanted As New List(Of DataGridViewColumn)
                 Dim check = g.CheckColumn(OptionsSelection.MultiSelect AndAlso OptionsSelection.MultiSelectMode = GridMultiSelectMode.CheckBoxRowSelect)
                 If check IsNot Nothing Then wanted.Add(check)
@@ -738,8 +737,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     dc.Name = c.Name
                     dc.ReadOnly = Not c.OptionsColumn.AllowEdit OrElse c.OptionsColumn.ReadOnly
                     dc.SortMode = If(c.OptionsColumn.AllowSort = DefaultBoolean.False, DataGridViewColumnSortMode.NotSortable, DataGridViewColumnSortMode.Programmatic)
-                    dc.FillWeight = Math.Max(c.Width, 1)
-                    If Not OptionsView.ColumnAutoWidth Then dc.Width = c.Width
+                    dc.Width = c.Width
                     dc.Visible = VisibleColumnOrder.Contains(c)
                     wanted.Add(dc)
                 Next
@@ -750,6 +748,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     g.Columns.Clear()
                     g.Columns.AddRange(order.ToArray())
                 End If
+                g.FillColumns()
                 For Each c In Columns
                     c.DgvColumn.HeaderCell.SortGlyphDirection = If(c.SortOrder = 1, SortOrder.Ascending, If(c.SortOrder = 2, SortOrder.Descending, SortOrder.None))
                 Next
@@ -771,11 +770,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             For Each c In Columns.Where(Function(x) x.DgvColumn IsNot Nothing AndAlso x.DgvColumn.Visible).ToList()
                 If c.Width <> c.DgvColumn.Width Then
-                    Dim resized = Not OptionsView.ColumnAutoWidth
-                    If resized Then c.SetWidthQuiet(c.DgvColumn.Width) Else c.SetWidthQuiet(CInt(c.DgvColumn.FillWeight))
-                    If resized Then RaiseEvent ColumnWidthChanged(Me, New ColumnEventArgs(c))
+                    c.SetWidthQuiet(c.DgvColumn.Width)
+                    RaiseEvent ColumnWidthChanged(Me, New ColumnEventArgs(c))
                 End If
             Next
+            g.FillColumns()
         End Sub
 
         ''' <summary>Header click: sorts by the column (ascending, then descending), replacing other sorts.</summary>
