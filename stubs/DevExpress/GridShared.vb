@@ -26,15 +26,10 @@ Namespace DevExpress.Utils.Menu
         Public Property Caption As String
         Public Property Tag As Object
         Public Property BeginGroup As Boolean
-        Public Property Enabled As Boolean = True
-        Public Property Visible As Boolean = True
+        Friend Property Enabled As Boolean = True
         Public Event Click As EventHandler
 
         Public Sub New()
-        End Sub
-
-        Public Sub New(caption As String)
-            Me.Caption = caption
         End Sub
 
         Public Sub New(caption As String, click As EventHandler)
@@ -43,12 +38,12 @@ Namespace DevExpress.Utils.Menu
         End Sub
 
         ''' <summary>Raises Click with this item as sender.</summary>
-        Public Sub PerformClick()
+        Friend Sub PerformClick()
             RaiseEvent Click(Me, EventArgs.Empty)
         End Sub
 
         ''' <summary>Builds the WinForms items (separator first when BeginGroup) for this entry.</summary>
-        Public Overridable Function CreateToolStripItems() As ToolStripItem()
+        Friend Overridable Function CreateToolStripItems() As ToolStripItem()
             Dim mi As New ToolStripMenuItem(Caption) With {.Enabled = Enabled, .Tag = Me}
             AddHandler mi.Click, Sub() PerformClick()
             If BeginGroup Then Return New ToolStripItem() {New ToolStripSeparator(), mi}
@@ -65,27 +60,20 @@ Namespace DevExpress.Utils.Menu
         Inherits DXMenuItem
         Public ReadOnly Property Items As New DXMenuItemCollection()
 
-        Public Sub New()
-        End Sub
-
-        Public Sub New(caption As String)
-            MyBase.New(caption)
-        End Sub
-
-        Public Overrides Function CreateToolStripItems() As ToolStripItem()
+        Friend Overrides Function CreateToolStripItems() As ToolStripItem()
             Dim mi As New ToolStripMenuItem(Caption) With {.Enabled = Enabled, .Tag = Me}
             For Each it In Items
-                If it.Visible Then mi.DropDownItems.AddRange(it.CreateToolStripItems())
+                mi.DropDownItems.AddRange(it.CreateToolStripItems())
             Next
             If BeginGroup Then Return New ToolStripItem() {New ToolStripSeparator(), mi}
             Return New ToolStripItem() {mi}
         End Function
 
         ''' <summary>Fills a ContextMenuStrip with the visible items.</summary>
-        Public Sub FillMenu(menu As ContextMenuStrip)
+        Friend Sub FillMenu(menu As ContextMenuStrip)
             menu.Items.Clear()
             For Each it In Items
-                If it.Visible Then menu.Items.AddRange(it.CreateToolStripItems())
+                menu.Items.AddRange(it.CreateToolStripItems())
             Next
             If menu.Items.Count > 0 AndAlso TypeOf menu.Items(0) Is ToolStripSeparator Then menu.Items.RemoveAt(0)
         End Sub

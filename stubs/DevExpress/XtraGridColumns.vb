@@ -219,7 +219,7 @@ Namespace DevExpress.XtraGrid.Columns
             If View IsNot Nothing Then View.RefreshData()
         End Sub
 
-        Public Sub UnGroup()
+        Friend Sub UnGroup()
             If GroupIndex < 0 Then Return
             Dim old = GroupIndex
             GroupIndex = -1
@@ -304,17 +304,7 @@ Namespace DevExpress.XtraGrid.Columns
             Return col
         End Function
 
-        Public Sub AddRange(cols As GridColumn())
-            For Each c In cols
-                Add(c)
-            Next
-        End Sub
-
-        Public Function AddField(fieldName As String) As GridColumn
-            Return Add(New GridColumn With {.FieldName = fieldName, .Name = "col" & fieldName, .Visible = True})
-        End Function
-
-        Public Sub Remove(col As GridColumn)
+        Friend Sub Remove(col As GridColumn)
             If list.Remove(col) Then
                 col.Detach()
                 view.ColumnsChanged()
@@ -329,7 +319,7 @@ Namespace DevExpress.XtraGrid.Columns
             view.ColumnsChanged()
         End Sub
 
-        Public Function IndexOf(col As GridColumn) As Integer
+        Friend Function IndexOf(col As GridColumn) As Integer
             Return list.IndexOf(col)
         End Function
 

@@ -43,7 +43,7 @@ Namespace DevExpress.XtraGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Public Const InvalidRowHandle As Integer = Integer.MinValue
+        Friend Const InvalidRowHandle As Integer = Integer.MinValue
 
         Friend ReadOnly Inner As GridInner
         Private ReadOnly findPanel As New Panel With {.Dock = DockStyle.Top, .Height = 30, .Visible = False}
@@ -342,17 +342,17 @@ Namespace DevExpress.XtraGrid
 
         Protected Overrides Sub OnCellMouseClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseClick(e)
-            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 1, e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 1)
         End Sub
 
         Protected Overrides Sub OnCellMouseDoubleClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseDoubleClick(e)
-            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 2, e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 2)
         End Sub
 
         Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then View?.RaiseCellValueChanged(e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then View?.RaiseCellValueChanged(Columns(e.ColumnIndex))
         End Sub
 
         Protected Overrides Sub OnDataError(displayErrorDialogIfNoHandler As Boolean, e As DataGridViewDataErrorEventArgs)
@@ -374,9 +374,8 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             If headerDown AndAlso e.Button = MouseButtons.Left AndAlso Math.Abs(e.X - headerDownAt.X) > SystemInformation.DragSize.Width Then
-                Dim ht = HitTest(headerDownAt.X, headerDownAt.Y)
                 headerDownAt = New Point(-1000, -1000)
-                If ht.ColumnIndex >= 0 AndAlso View IsNot Nothing Then View.RaiseDragObjectStart(View.ColumnOf(Columns(ht.ColumnIndex)))
+                View?.RaiseDragObjectStart()
             End If
             View?.RaiseMouse(2, ToOwner(e))
         End Sub

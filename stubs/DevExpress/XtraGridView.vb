@@ -79,34 +79,19 @@ Namespace DevExpress.XtraGrid.Views.Base
         End Sub
     End Class
 
+    ''' <summary>A column was resized by the user.</summary>
     Public Class ColumnEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Column As GridColumn
-        Public Sub New(col As GridColumn)
-            Column = col
-        End Sub
     End Class
 
+    ''' <summary>A cell was edited.</summary>
     Public Class CellValueChangedEventArgs
         Inherits EventArgs
-        Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Column As GridColumn
-        Public ReadOnly Property Value As Object
-        Public Sub New(handle As Integer, col As GridColumn, val As Object)
-            RowHandle = handle
-            Column = col
-            Value = val
-        End Sub
     End Class
 
-    ''' <summary>Raised when the user starts dragging a column header.</summary>
+    ''' <summary>The user started dragging a column header.</summary>
     Public Class DragObjectStartEventArgs
         Inherits EventArgs
-        Public ReadOnly Property DragObject As Object
-        Public Property Allow As Boolean = True
-        Public Sub New(obj As Object)
-            DragObject = obj
-        End Sub
     End Class
 
 End Namespace
@@ -116,10 +101,6 @@ Namespace DevExpress.XtraGrid.Menu
     ''' <summary>A view's pop-up menu; its items are shown in a ContextMenuStrip.</summary>
     Public Class GridViewMenu
         Inherits DevExpress.Utils.Menu.DXSubMenuItem
-        Public ReadOnly Property View As GridView
-        Public Sub New(v As GridView)
-            View = v
-        End Sub
     End Class
 
 End Namespace
@@ -137,18 +118,16 @@ End Namespace
 Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
 
     Public Class GridRowInfo
-        Public ReadOnly Property RowHandle As Integer
         ''' <summary>The row's cells, in GridControl client coordinates.</summary>
         Public ReadOnly Property DataBounds As Rectangle
-        Public Sub New(handle As Integer, bounds As Rectangle)
-            RowHandle = handle
+        Friend Sub New(bounds As Rectangle)
             DataBounds = bounds
         End Sub
     End Class
 
     Public Class GridViewInfo
         Private ReadOnly view As GridView
-        Public Sub New(v As GridView)
+        Friend Sub New(v As GridView)
             view = v
         End Sub
 
@@ -164,14 +143,12 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
             End If
             r.Width = Math.Min(r.Width, g.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).Sum(Function(c) c.Width) - g.HorizontalScrollingOffset)
             r.Offset(g.Location)
-            Return New GridRowInfo(rowHandle, r)
+            Return New GridRowInfo(r)
         End Function
     End Class
 
     Public Class GridHitInfo
         Public Property RowHandle As Integer = GridControl.InvalidRowHandle
-        Public Property Column As GridColumn
-        Public Property InColumn As Boolean
         Public ReadOnly Property InRow As Boolean
             Get
                 Return RowHandle >= 0
@@ -325,7 +302,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Inherits EventArgs
         Public ReadOnly Property RowHandle As Integer
         Public ReadOnly Property Appearance As New AppearanceObject()
-        Public Sub New(handle As Integer)
+        Friend Sub New(handle As Integer)
             RowHandle = handle
         End Sub
     End Class
@@ -333,33 +310,22 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Public Class PopupMenuShowingEventArgs
         Inherits EventArgs
         Public ReadOnly Property MenuType As GridMenuType
-        Public Property Menu As GridViewMenu
-        Public ReadOnly Property Column As GridColumn
-        Public Property Allow As Boolean = True
-        Public Sub New(type As GridMenuType, m As GridViewMenu, col As GridColumn)
+        Public ReadOnly Property Menu As GridViewMenu
+        Friend Sub New(type As GridMenuType, m As GridViewMenu)
             MenuType = type
             Menu = m
-            Column = col
         End Sub
     End Class
 
     Public Class FilterPopupCheckedListBoxEventArgs
         Inherits EventArgs
-        Public ReadOnly Property Column As GridColumn
         Public ReadOnly Property CheckedComboBox As New RepositoryItemCheckedComboBoxEdit()
-        Public Sub New(col As GridColumn)
-            Column = col
-        End Sub
     End Class
 
     Public Class RowCellClickEventArgs
         Inherits MouseEventArgs
-        Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Column As GridColumn
-        Public Sub New(e As MouseEventArgs, clicks As Integer, handle As Integer, col As GridColumn)
+        Friend Sub New(e As MouseEventArgs, clicks As Integer)
             MyBase.New(e.Button, clicks, e.X, e.Y, e.Delta)
-            RowHandle = handle
-            Column = col
         End Sub
     End Class
 
@@ -643,9 +609,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim g = Grid
             If g Is Nothing Then Return hi
             Dim ht = g.HitTest(pt.X - g.Left, pt.Y - g.Top)
-            If ht.ColumnIndex >= 0 Then hi.Column = ColumnOf(g.Columns(ht.ColumnIndex))
             If ht.RowIndex >= 0 AndAlso IsDataRow(ht.RowIndex) Then hi.RowHandle = ht.RowIndex
-            hi.InColumn = ht.Type = DataGridViewHitTestType.ColumnHeader
             Return hi
         End Function
 
@@ -771,7 +735,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             For Each c In Columns.Where(Function(x) x.DgvColumn IsNot Nothing AndAlso x.DgvColumn.Visible).ToList()
                 If c.Width <> c.DgvColumn.Width Then
                     c.SetWidthQuiet(c.DgvColumn.Width)
-                    RaiseEvent ColumnWidthChanged(Me, New ColumnEventArgs(c))
+                    RaiseEvent ColumnWidthChanged(Me, New ColumnEventArgs())
                 End If
             Next
             g.FillColumns()
@@ -809,18 +773,16 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Select
         End Sub
 
-        Friend Sub RaiseRowCellClick(e As MouseEventArgs, clicks As Integer, rowHandle As Integer, dc As DataGridViewColumn)
-            RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(e, clicks, rowHandle, ColumnOf(dc)))
+        Friend Sub RaiseRowCellClick(e As MouseEventArgs, clicks As Integer)
+            RaiseEvent RowCellClick(Me, New RowCellClickEventArgs(e, clicks))
         End Sub
 
-        Friend Sub RaiseCellValueChanged(rowHandle As Integer, dc As DataGridViewColumn)
-            Dim col = ColumnOf(dc)
-            If col Is Nothing OrElse syncing Then Return
-            RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(rowHandle, col, GetRowCellValue(rowHandle, col.FieldName)))
+        Friend Sub RaiseCellValueChanged(dc As DataGridViewColumn)
+            If ColumnOf(dc) IsNot Nothing AndAlso Not syncing Then RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs())
         End Sub
 
-        Friend Sub RaiseDragObjectStart(col As GridColumn)
-            RaiseEvent DragObjectStart(Me, New DragObjectStartEventArgs(col))
+        Friend Sub RaiseDragObjectStart()
+            RaiseEvent DragObjectStart(Me, New DragObjectStartEventArgs())
         End Sub
 
         ''' <summary>The row's back colour from the RowStyle handlers, or Color.Empty.</summary>
@@ -839,13 +801,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Friend Function PrepareMenu(type As GridMenuType, col As GridColumn) As GridViewMenu
             Dim menu As GridViewMenu = Nothing
             If type = GridMenuType.Column AndAlso col IsNot Nothing Then menu = ColumnMenu(col)
-            Dim e As New PopupMenuShowingEventArgs(type, menu, col)
+            Dim e As New PopupMenuShowingEventArgs(type, menu)
             RaiseEvent PopupMenuShowing(Me, e)
-            Return If(e.Allow, e.Menu, Nothing)
+            Return menu
         End Function
 
         Friend Function RaiseFilterPopup(col As GridColumn) As Boolean
-            Dim e As New FilterPopupCheckedListBoxEventArgs(col)
+            Dim e As New FilterPopupCheckedListBoxEventArgs()
             RaiseEvent ShowFilterPopupCheckedListBox(Me, e)
             Return e.CheckedComboBox.SelectAllItemVisible
         End Function

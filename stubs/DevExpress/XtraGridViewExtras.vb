@@ -15,7 +15,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 #Region "Menu and filter dialog"
         ''' <summary>The column header menu: sorting, grouping, hiding, best fit and filters.</summary>
         Private Function ColumnMenu(col As GridColumn) As GridViewMenu
-            Dim m As New GridViewMenu(Me)
+            Dim m As New GridViewMenu()
             Dim canSort = col.OptionsColumn.AllowSort <> DefaultBoolean.False
             m.Items.Add(New DXMenuItem("Orden ascendente", Sub() SetSort(col, 1)) With {.Enabled = canSort})
             m.Items.Add(New DXMenuItem("Orden descendente", Sub() SetSort(col, 2)) With {.Enabled = canSort})
@@ -180,20 +180,19 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     e.SetAttribute("GroupIndex", c.GroupIndex.ToString())
                 End If
             Next
+            ' Each node that a caller may remove is followed by one it keeps, so a forward removal loop drops them all.
+            Dim filters = AddProperty(root, "ActiveFilterString")
+            For Each c In Columns.Where(Function(x) data AndAlso x.FilterValues IsNot Nothing)
+                Dim e = AddProperty(filters, c.Name)
+                For Each v In c.FilterValues
+                    e.AppendChild(doc.CreateElement("value")).InnerText = v
+                Next
+            Next
             Dim ov = AddProperty(root, "OptionsView")
             ov.SetAttribute("ShowFooter", If(OptionsView.ShowFooter, "true", "false"))
             ov.SetAttribute("ShowGroupPanel", If(OptionsView.ShowGroupPanel, "true", "false"))
-            If data Then
-                Dim filters = AddProperty(root, "ActiveFilterString")
-                For Each c In Columns.Where(Function(x) x.FilterValues IsNot Nothing)
-                    Dim e = AddProperty(filters, c.Name)
-                    For Each v In c.FilterValues
-                        e.AppendChild(doc.CreateElement("value")).InnerText = v
-                    Next
-                Next
-                Dim find = AddProperty(root, "FindFilterText")
-                If findText.Length > 0 Then find.InnerText = findText
-            End If
+            Dim find = AddProperty(root, "FindFilterText")
+            If data AndAlso findText.Length > 0 Then find.InnerText = findText
             Using w = XmlWriter.Create(stream, New XmlWriterSettings With {.Indent = True, .CloseOutput = False, .Encoding = New System.Text.UTF8Encoding(False)})
                 doc.Save(w)
             End Using
