@@ -74,8 +74,8 @@ Namespace DevExpress.XtraGrid.Views.Base
         Public MustOverride Sub RestoreLayoutFromStream(stream As IO.Stream)
 
         Protected Overrides Sub Dispose(disposing As Boolean)
-            m_grid = Nothing
             MyBase.Dispose(disposing)
+            m_grid = Nothing
         End Sub
     End Class
 
