@@ -121,15 +121,17 @@ Public Class SqlServerTests
     <Fact>
     Public Sub LeftOuterJoin_AndSpColumns()
         Dim dm = NewTable()
-        dm.ExecuteQuery("create table TYPES(NAME varchar(20) not null, KIND nvarchar(10) null)")
-        dm.ExecuteQuery("insert into TYPES values('UNO','A')")
+        dm.ExecuteQuery("create table TYPES(ID int identity(1,1) not null primary key, NAME varchar(20) not null, KIND nvarchar(10) null)")
+        dm.ExecuteQuery("insert into TYPES(NAME,KIND) values('UNO','A') insert into TYPES(NAME,KIND) values('X','B')")
+        Assert.Equal(2, dm.DMax("ID", "TYPES"))
         Dim t = dm.ExecuteQueryDS("select a.ID, b.KIND from ITEMS a left outer join TYPES b on a.NAME=b.NAME order by a.ID").Tables(0)
         Assert.Equal("A", t.Rows(0)("KIND"))
         Assert.Equal(DBNull.Value, t.Rows(1)("KIND"))
-        Dim cols = dm.ExecuteQueryDS("exec sp_columns 'ITEMS'").Tables(0).AsEnumerable()
-        Assert.Equal({"ID", "NAME", "SINCE", "PRICE", "ACTIVE"}, cols.Select(Function(r) r.Field(Of String)("COLUMN_NAME")).ToArray())
-        Assert.Equal({"int", "varchar", "datetime", "decimal", "bit"}, cols.Select(Function(r) r.Field(Of String)("TYPE_NAME")).ToArray())
-        Assert.Equal(CShort(4), cols.First().Field(Of Short)("DATA_TYPE"))
+        Dim cols = New WeltaRex.Services.cDBCamposService(dm.pConnectionString).getInfoFromTable("ITEMS")
+        Assert.Equal({"ID", "NAME", "SINCE", "PRICE", "ACTIVE"}, cols.Select(Function(c) c.ColName).ToArray())
+        Assert.Equal({"int", "varchar", "datetime", "decimal", "bit"}, cols.Select(Function(c) c.TypeName).ToArray())
+        Assert.Equal({4, 12, 11, 3, -7}, cols.Select(Function(c) CInt(c.DataType)).ToArray())
+        Assert.Equal("int identity", New WeltaRex.Services.cDBCamposService(dm.pConnectionString).getInfoFromTable("TYPES")(0).TypeName)
     End Sub
 
     ' ---- LINQ to SQL (FormZalmetecViewReport's queries) ----
