@@ -1,0 +1,83 @@
+' The host's part, as an ERP add-on does it: reads its connection settings, builds the data manager
+' and the connection strings the library's constructors take, sets the current user, and opens the
+' form or control named by the first argument. What a form returns is printed when it closes.
+Imports System.Configuration
+Imports System.IO
+Imports WeltaRex
+Imports Zalmetec
+
+Public Module Program
+
+    Private sqlConn As String
+    Private efConn As String
+    Private usuario As String
+
+    <STAThread>
+    Public Function Main(ByVal args As String()) As Integer
+        Dim s = ConfigurationManager.AppSettings
+        Dim port As String = If(Environment.GetEnvironmentVariable("WELTAREX_SQL_PORT"), s("Port"))
+        Dim server As String = s("Server") & "," & port
+        sqlConn = "Data Source=" & server & ";Initial Catalog=" & s("Database") & ";User ID=" & s("User") & ";Password=" & s("Password") & ";"
+        efConn = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;" &
+                 "provider=System.Data.SqlClient;provider connection string=""" & sqlConn & "MultipleActiveResultSets=True"""
+        usuario = s("Usuario")
+        Globalvar.codUsuario = usuario
+
+        If args.Length = 0 Then
+            Console.WriteLine("usage: WeltaRex.Example <job> [arguments]   (README.md lists the jobs)")
+            Return 1
+        End If
+        If args(0).ToLowerInvariant() = "setup" Then
+            Setup(s("Database"), s("Server") & "," & port, s("User"), s("Password"))
+            Return 0
+        End If
+        Application.EnableVisualStyles()
+        Dim a As String() = args.Skip(1).ToArray()
+        Select Case args(0).ToLowerInvariant()
+            Case "error"
+                Dim ex As Exception
+                Try
+                    Throw New InvalidOperationException(If(a.Length > 0, a(0), "Sample error"))
+                Catch e As Exception
+                    ex = e
+                End Try
+                Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
+                f.ShowDialog()
+            Case Else
+                Console.WriteLine("unknown job: " & args(0))
+                Return 1
+        End Select
+        Return 0
+    End Function
+
+    Private Function NewDataManager() As clsDataManager
+        Dim dm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
+        dm.OpenConnection()
+        Return dm
+    End Function
+
+    ''' <summary>Creates the company database when missing, then loads the library's schema and the sample data.</summary>
+    Private Sub Setup(ByVal db As String, ByVal server As String, ByVal user As String, ByVal pwd As String)
+        Dim master As New clsDataManager("Data Source=" & server & ";Initial Catalog=master;User ID=" & user & ";Password=" & pwd & ";", clsDataManager.providerType.SqlClient)
+        master.OpenConnection()
+        Dim cmd = master.GetCommand("SELECT COUNT(*) FROM master.dbo.sysdatabases WHERE name = @name")
+        Dim p = cmd.CreateParameter()
+        p.ParameterName = "@name"
+        p.Value = db
+        cmd.Parameters.Add(p)
+        Dim exists As Boolean = CInt(cmd.ExecuteScalar()) > 0
+        If Not exists Then master.ExecuteQuery("CREATE DATABASE " & db)
+        master.CloseConnection()
+        If exists Then
+            Console.WriteLine("database " & db & " is there already")
+            Return
+        End If
+        Dim dm = NewDataManager()
+        For Each f In {"WeltaRex.sql", "sample-data.sql"}
+            dm.ExecuteQuery(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, f)))
+        Next
+        dm.CloseConnection()
+        Console.WriteLine("database " & db & " ready")
+    End Sub
+
+End Module
