@@ -48,6 +48,7 @@ Public Class FormEnviarMail
 
                 If Mail Is Nothing Then
                     XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, "Falta el nombre de la empresa", "Advertencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
                 End If
                 txtSubject.Text = String.Format("Error en la empresa {0}", Mail.ZALMETEC_DESCCONFIG)
             End If
@@ -147,6 +148,7 @@ Public Class FormEnviarMail
                 XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, "Falta el nombre de la empresa", "Advertencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
+            If {servidorSMTP, puertoSMTP, esSSL, mailOrigen, passwordMailOrigen, mailDestino, empresa}.Contains(Nothing) Then Return
             ' SSL is used only when the config value is exactly "S". The port text is converted
             ' with CInt, so a non-numeric value throws and lands in the Catch below.
             Dim svcEmail As New cEmailSenderService(servidorSMTP.ZALMETEC_DESCCONFIG, CInt(puertoSMTP.ZALMETEC_DESCCONFIG), esSSL.ZALMETEC_DESCCONFIG.Equals("S"), mailOrigen.ZALMETEC_DESCCONFIG, passwordMailOrigen.ZALMETEC_DESCCONFIG)
