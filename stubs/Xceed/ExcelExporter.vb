@@ -60,32 +60,32 @@ Namespace Xceed.Grid.Exporting
             Using w = XmlWriter.Create(fileName, settings)
                 w.WriteStartDocument()
                 w.WriteProcessingInstruction("mso-application", "progid=""Excel.Sheet""")
-                w.WriteStartElement("Workbook", NS)
+                w.WriteStartElement("", "Workbook", NS)
                 w.WriteAttributeString("xmlns", "ss", Nothing, NS)
-                w.WriteStartElement("Styles", NS)
+                w.WriteStartElement("", "Styles", NS)
                 WriteStyle(w, "Default", Nothing)
                 WriteStyle(w, "h", If(ColumnHeaderStyle, New ExcelStyle()))
                 For i = 0 To colours.Count - 1
                     WriteStyle(w, "c" & i, New ExcelStyle With {.BackColor = colours(i)})
                 Next
                 w.WriteEndElement()
-                w.WriteStartElement("Worksheet", NS)
-                w.WriteAttributeString("Name", NS, If(String.IsNullOrEmpty(grid.Name), "Grid", grid.Name))
-                w.WriteStartElement("Table", NS)
+                w.WriteStartElement("", "Worksheet", NS)
+                w.WriteAttributeString("ss", "Name", NS, If(String.IsNullOrEmpty(grid.Name), "Grid", grid.Name))
+                w.WriteStartElement("", "Table", NS)
                 For Each c In master.Concat(detail)
-                    w.WriteStartElement("Column", NS)
-                    w.WriteAttributeString("Width", NS, (c.Width * 0.75).ToString(CultureInfo.InvariantCulture))
+                    w.WriteStartElement("", "Column", NS)
+                    w.WriteAttributeString("ss", "Width", NS, (c.Width * 0.75).ToString(CultureInfo.InvariantCulture))
                     w.WriteEndElement()
                 Next
                 If IncludeColumnHeaders Then
-                    w.WriteStartElement("Row", NS)
+                    w.WriteStartElement("", "Row", NS)
                     For Each c In master.Concat(detail)
                         WriteCell(w, "h", c.Title, "String")
                     Next
                     w.WriteEndElement()
                 End If
                 For Each l In lines
-                    w.WriteStartElement("Row", NS)
+                    w.WriteStartElement("", "Row", NS)
                     Dim style = If(colours.Contains(l.Item3), "c" & colours.IndexOf(l.Item3), Nothing)
                     For Each c In master
                         WriteValue(w, style, c, If(l.Item1 Is Nothing, Nothing, l.Item1.Cells(c.FieldName)))
@@ -126,11 +126,11 @@ Namespace Xceed.Grid.Exporting
         End Function
 
         Private Shared Sub WriteCell(ByVal w As XmlWriter, ByVal style As String, ByVal text As String, ByVal type As String)
-            w.WriteStartElement("Cell", NS)
-            If style IsNot Nothing Then w.WriteAttributeString("StyleID", NS, style)
+            w.WriteStartElement("", "Cell", NS)
+            If style IsNot Nothing Then w.WriteAttributeString("ss", "StyleID", NS, style)
             If type IsNot Nothing Then
-                w.WriteStartElement("Data", NS)
-                w.WriteAttributeString("Type", NS, type)
+                w.WriteStartElement("", "Data", NS)
+                w.WriteAttributeString("ss", "Type", NS, type)
                 w.WriteString(text)
                 w.WriteEndElement()
             End If
@@ -138,34 +138,35 @@ Namespace Xceed.Grid.Exporting
         End Sub
 
         Private Sub WriteStyle(ByVal w As XmlWriter, ByVal id As String, ByVal s As ExcelStyle)
-            w.WriteStartElement("Style", NS)
-            w.WriteAttributeString("ID", NS, id)
-            If Not GridLineColor.IsEmpty Then
-                w.WriteStartElement("Borders", NS)
+            w.WriteStartElement("", "Style", NS)
+            w.WriteAttributeString("ss", "ID", NS, id)
+            If id <> "Default" Then w.WriteAttributeString("ss", "Parent", NS, "Default")
+            If id = "Default" AndAlso Not GridLineColor.IsEmpty Then
+                w.WriteStartElement("", "Borders", NS)
                 For Each side In {"Bottom", "Left", "Right", "Top"}
-                    w.WriteStartElement("Border", NS)
-                    w.WriteAttributeString("Position", NS, side)
-                    w.WriteAttributeString("LineStyle", NS, "Continuous")
-                    w.WriteAttributeString("Weight", NS, "1")
-                    w.WriteAttributeString("Color", NS, Html(GridLineColor))
+                    w.WriteStartElement("", "Border", NS)
+                    w.WriteAttributeString("ss", "Position", NS, side)
+                    w.WriteAttributeString("ss", "LineStyle", NS, "Continuous")
+                    w.WriteAttributeString("ss", "Weight", NS, "1")
+                    w.WriteAttributeString("ss", "Color", NS, Html(GridLineColor))
                     w.WriteEndElement()
                 Next
                 w.WriteEndElement()
             End If
             If s IsNot Nothing Then
                 Dim a = s.Alignment.ToString()
-                w.WriteStartElement("Alignment", NS)
-                w.WriteAttributeString("Horizontal", NS, If(a.EndsWith("Left"), "Left", If(a.EndsWith("Right"), "Right", "Center")))
-                w.WriteAttributeString("Vertical", NS, If(a.StartsWith("Top"), "Top", If(a.StartsWith("Bottom"), "Bottom", "Center")))
+                w.WriteStartElement("", "Alignment", NS)
+                w.WriteAttributeString("ss", "Horizontal", NS, If(a.EndsWith("Left"), "Left", If(a.EndsWith("Right"), "Right", "Center")))
+                w.WriteAttributeString("ss", "Vertical", NS, If(a.StartsWith("Top"), "Top", If(a.StartsWith("Bottom"), "Bottom", "Center")))
                 w.WriteEndElement()
-                w.WriteStartElement("Font", NS)
-                If s.Font IsNot Nothing AndAlso s.Font.Bold Then w.WriteAttributeString("Bold", NS, "1")
-                If Not s.ForeColor.IsEmpty Then w.WriteAttributeString("Color", NS, Html(s.ForeColor))
+                w.WriteStartElement("", "Font", NS)
+                If s.Font IsNot Nothing AndAlso s.Font.Bold Then w.WriteAttributeString("ss", "Bold", NS, "1")
+                If Not s.ForeColor.IsEmpty Then w.WriteAttributeString("ss", "Color", NS, Html(s.ForeColor))
                 w.WriteEndElement()
                 If Not s.BackColor.IsEmpty Then
-                    w.WriteStartElement("Interior", NS)
-                    w.WriteAttributeString("Color", NS, Html(s.BackColor))
-                    w.WriteAttributeString("Pattern", NS, "Solid")
+                    w.WriteStartElement("", "Interior", NS)
+                    w.WriteAttributeString("ss", "Color", NS, Html(s.BackColor))
+                    w.WriteAttributeString("ss", "Pattern", NS, "Solid")
                     w.WriteEndElement()
                 End If
             End If

@@ -35,6 +35,8 @@ Namespace Xceed.Grid
         Private m_colSig As String = ""
         Private m_dirty, m_pending, m_updating As Boolean
         Private m_editCell As Cell
+        Private m_editChanged As Boolean
+        Private m_curRow As DataRow
         Private m_sortCol As Column
         Private m_sortDesc As Boolean
         Private m_selectionMode As System.Windows.Forms.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
@@ -72,7 +74,8 @@ Namespace Xceed.Grid
             AddHandler m_view.CellEndEdit, AddressOf View_CellEndEdit
             AddHandler m_view.CellValueChanged, AddressOf View_CellValueChanged
             AddHandler m_view.CurrentCellDirtyStateChanged, AddressOf View_DirtyStateChanged
-            AddHandler m_view.RowValidated, AddressOf View_RowValidated
+            AddHandler m_view.CellContentClick, AddressOf View_CellContentClick
+            AddHandler m_view.CurrentCellChanged, AddressOf View_CurrentCellChanged
             AddHandler m_view.CellClick, AddressOf View_CellClick
             AddHandler m_view.CellDoubleClick, AddressOf View_CellDoubleClick
             AddHandler m_view.ColumnHeaderMouseClick, AddressOf View_HeaderClick
@@ -388,6 +391,16 @@ Namespace Xceed.Grid
             Return g
         End Function
 
+        ' An item of a drop-down cell: shows its text, stands for its value.
+        Private Class ComboItem
+            Public Key As Object
+            Public Text As String
+
+            Public Overrides Function ToString() As String
+                Return Text
+            End Function
+        End Class
+
         Private Shared Function Expander(ByVal r As DataRow) As String
             For Each d In r.DetailGrids
                 If Not d.Collapsed Then Return "-"
@@ -402,7 +415,7 @@ Namespace Xceed.Grid
             If col.CellEditorManager IsNot Nothing Then
                 Dim c As New DataGridViewComboBoxCell() With {.FlatStyle = FlatStyle.Flat, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
                 For Each it In col.CellEditorManager.Items()
-                    If it.Key IsNot Nothing Then c.Items.Add(it.Key)
+                    If it.Key IsNot Nothing Then c.Items.Add(New ComboItem With {.Key = it.Key, .Text = it.Value})
                 Next
                 Return c
             End If
@@ -414,8 +427,12 @@ Namespace Xceed.Grid
                 cell.Value = TypeOf v Is Boolean AndAlso CBool(v)
             ElseIf TypeOf cell Is DataGridViewComboBoxCell Then
                 Dim items = DirectCast(cell, DataGridViewComboBoxCell).Items
-                If v IsNot Nothing AndAlso Not items.Contains(v) Then items.Add(v)
-                cell.Value = v
+                Dim item = items.OfType(Of ComboItem)().FirstOrDefault(Function(it) Convert.ToString(it.Key) = Convert.ToString(v))
+                If item Is Nothing AndAlso v IsNot Nothing Then
+                    item = New ComboItem With {.Key = v, .Text = col.Display(v)}
+                    items.Add(item)
+                End If
+                cell.Value = item
             Else
                 cell.ValueType = If(v Is Nothing, col.DataType, v.GetType())
                 cell.Value = v
@@ -477,13 +494,14 @@ Namespace Xceed.Grid
                 Return
             End If
             m_editCell = c
-            c.ParentRow.BeginEdit()
+            m_editChanged = False
         End Sub
 
+        ' Leaving a cell whose value the user changed raises its EditLeft.
         Private Sub View_CellEndEdit(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
             Dim c = m_editCell
             m_editCell = Nothing
-            If c IsNot Nothing Then c.RaiseEditLeft()
+            If c IsNot Nothing AndAlso m_editChanged Then c.RaiseEditLeft()
         End Sub
 
         ' A check box change is committed at once.
@@ -493,10 +511,19 @@ Namespace Xceed.Grid
             End If
         End Sub
 
+        Private Sub View_CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+            If m_view.IsCurrentCellInEditMode AndAlso TypeOf m_view.CurrentCell Is DataGridViewCheckBoxCell Then m_view.EndEdit()
+        End Sub
+
+        ' A changed value goes to the cell and puts its row in edit.
         Private Sub View_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
             If m_updating OrElse e.RowIndex < 0 Then Return
             Dim c = CellAt(e.RowIndex, e.ColumnIndex)
             If c Is Nothing Then Return
+            Dim v = m_view.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+            If TypeOf v Is ComboItem Then v = DirectCast(v, ComboItem).Key
+            If TypeOf v Is DBNull Then v = Nothing
+            If Object.Equals(v, c.Value) OrElse (TypeOf v Is Boolean AndAlso c.Value Is Nothing AndAlso Not CBool(v)) Then Return
             If c.ReadOnly Then
                 m_updating = True
                 ShowValue(m_view.Rows(e.RowIndex).Cells(e.ColumnIndex), c.ParentColumn, c.Value)
@@ -504,14 +531,16 @@ Namespace Xceed.Grid
                 Return
             End If
             c.ParentRow.BeginEdit()
-            c.SetFromScreen(m_view.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+            c.SetFromScreen(v)
+            If c Is m_editCell Then m_editChanged = True
         End Sub
 
-        ' Leaving a row the user edited ends its edit (EditEnded).
-        Private Sub View_RowValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
-            If m_updating Then Return
-            Dim r = DataRowAt(e.RowIndex)
-            If r IsNot Nothing AndAlso r.IsBeingEdited Then r.EndEdit()
+        ' Moving to another row ends the edit of the row left (EditEnded).
+        Private Sub View_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim r = If(m_view.CurrentCell Is Nothing, Nothing, DataRowAt(m_view.CurrentCell.RowIndex))
+            Dim left = m_curRow
+            m_curRow = r
+            If Not m_updating AndAlso left IsNot Nothing AndAlso left IsNot r AndAlso left.IsBeingEdited Then left.EndEdit()
         End Sub
 
         ' The first column expands or collapses a master row's detail grids.
