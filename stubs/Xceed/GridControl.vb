@@ -39,6 +39,8 @@ Namespace Xceed.Grid
         Private m_curRow As DataRow
         Private m_sortCol As Column
         Private m_sortDesc As Boolean
+        Private m_dragCol As Column
+        Private m_dragFrom As Point
         Private m_selectionMode As System.Windows.Forms.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Private m_scroll As GridScrollBars = GridScrollBars.Both
 
@@ -66,6 +68,10 @@ Namespace Xceed.Grid
             m_strip.BackColor = SystemColors.ControlDark
             m_strip.ForeColor = SystemColors.ControlLightLight
             m_strip.Visible = False
+            m_strip.AllowDrop = True
+            AddHandler m_strip.DragEnter, Sub(s, e) e.Effect = If(e.Data.GetDataPresent(GroupFormat), DragDropEffects.Move, DragDropEffects.None)
+            AddHandler m_strip.DragDrop, AddressOf Strip_DragDrop
+            AddHandler m_strip.MouseClick, AddressOf Strip_MouseClick
             Controls.Add(m_view)
             Controls.Add(m_strip)
             AddHandler m_view.CellFormatting, AddressOf View_CellFormatting
@@ -81,9 +87,12 @@ Namespace Xceed.Grid
             AddHandler m_view.ColumnHeaderMouseClick, AddressOf View_HeaderClick
             AddHandler m_view.RowPostPaint, AddressOf View_RowPostPaint
             AddHandler m_view.DataError, Sub(s, e) e.ThrowException = False
-            AddHandler m_view.MouseDown, Sub(s, e) RaiseMouse(0, e)
-            AddHandler m_view.MouseUp, Sub(s, e) RaiseMouse(1, e)
-            AddHandler m_view.MouseMove, Sub(s, e) RaiseMouse(2, e)
+            AddHandler m_view.MouseDown, AddressOf View_MouseDown
+            AddHandler m_view.MouseUp, Sub(s, e)
+                                           m_dragCol = Nothing
+                                           RaiseMouse(1, e)
+                                       End Sub
+            AddHandler m_view.MouseMove, AddressOf View_MouseMove
             AddHandler m_view.DragEnter, AddressOf View_DragEnter
         End Sub
 
@@ -315,7 +324,7 @@ Namespace Xceed.Grid
             m_strip.Visible = strip IsNot Nothing
             If strip IsNot Nothing AndAlso Not strip.BackColor.IsEmpty Then m_strip.BackColor = strip.BackColor
             Dim names = m_groups.Select(Function(g) If(m_columns(g.GroupBy) Is Nothing, g.GroupBy, m_columns(g.GroupBy).Title)).ToList()
-            m_strip.Text = If(names.Count = 0, " (sin agrupar)", " Agrupado por: " & String.Join(", ", names))
+            m_strip.Text = If(names.Count = 0, " Arrastre aquí el título de una columna para agrupar", " Agrupado por: " & String.Join(", ", names) & "   (clic derecho: desagrupar)")
         End Sub
 
         Private Shared Function CellValue(ByVal r As CellRow, ByVal field As String) As Object
@@ -577,6 +586,42 @@ Namespace Xceed.Grid
                 e.Graphics.FillRectangle(back, b.X, b.Y, b.Width, b.Height - 1)
                 e.Graphics.DrawString(ln.Text, f, SystemBrushes.ControlText, b.X + 4 + 12 * ln.Depth, b.Y + 3)
             End Using
+        End Sub
+
+        ' Dragging a column title onto the strip groups by that column; a right click on the strip ungroups.
+        Private Const GroupFormat As String = "Xceed.Grid.GroupBy"
+
+        Private Sub View_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Dim hit = m_view.HitTest(e.X, e.Y)
+            Dim master = Shown(m_columns)
+            Dim k = hit.ColumnIndex - m_lead
+            m_dragCol = If(hit.Type = DataGridViewHitTestType.ColumnHeader AndAlso k >= 0 AndAlso k < master.Count, master(k), Nothing)
+            m_dragFrom = e.Location
+            RaiseMouse(0, e)
+        End Sub
+
+        Private Sub View_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+            If m_dragCol IsNot Nothing AndAlso m_strip.Visible AndAlso e.Button = MouseButtons.Left AndAlso
+               (Math.Abs(e.X - m_dragFrom.X) > SystemInformation.DragSize.Width OrElse Math.Abs(e.Y - m_dragFrom.Y) > SystemInformation.DragSize.Height) Then
+                Dim field = m_dragCol.FieldName
+                m_dragCol = Nothing
+                m_view.DoDragDrop(New DataObject(GroupFormat, field), DragDropEffects.Move)
+                Return
+            End If
+            RaiseMouse(2, e)
+        End Sub
+
+        Private Sub Strip_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+            Dim field = CStr(e.Data.GetData(GroupFormat))
+            If m_groups.Any(Function(g) g.GroupBy = field) Then Return
+            m_groups.Add(New Group With {.GroupBy = field})
+            Touch()
+        End Sub
+
+        Private Sub Strip_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
+            If e.Button <> MouseButtons.Right OrElse m_groups.Count = 0 Then Return
+            m_groups.Clear()
+            Touch()
         End Sub
 
         Private Sub RaiseMouse(ByVal kind As Integer, ByVal e As MouseEventArgs)
