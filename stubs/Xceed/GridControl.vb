@@ -324,7 +324,7 @@ Namespace Xceed.Grid
             m_strip.Visible = strip IsNot Nothing
             If strip IsNot Nothing AndAlso Not strip.BackColor.IsEmpty Then m_strip.BackColor = strip.BackColor
             Dim names = m_groups.Select(Function(g) If(m_columns(g.GroupBy) Is Nothing, g.GroupBy, m_columns(g.GroupBy).Title)).ToList()
-            m_strip.Text = If(names.Count = 0, " Arrastre aquí el título de una columna para agrupar", " Agrupado por: " & String.Join(", ", names) & "   (clic derecho: desagrupar)")
+            m_strip.Text = If(names.Count = 0, " Arrastre aquí una columna para agrupar por ella", " Agrupado por: " & String.Join(", ", names) & "   (clic derecho: desagrupar)")
         End Sub
 
         Private Shared Function CellValue(ByVal r As CellRow, ByVal field As String) As Object
