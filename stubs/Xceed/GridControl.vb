@@ -12,6 +12,16 @@ Namespace Xceed.Grid
         Inherits UserControl
         Implements ISupportInitialize, IGridPart
 
+        ' The DataGridView. Under Mono a drop-down editor, when it opens, passes a binding context change up to the
+        ' grid, whose rebinding ends the edit at once with an empty value; the grid is never bound, so that is skipped.
+        Private Class View
+            Inherits DataGridView
+
+            Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+                If Not IsCurrentCellInEditMode Then MyBase.OnBindingContextChanged(e)
+            End Sub
+        End Class
+
         ' One line on screen: a data row (0), a detail grid's title row (1) or a group header (2).
         Private Class Line
             Public Kind As Integer
@@ -22,7 +32,7 @@ Namespace Xceed.Grid
             Public Back As Color
         End Class
 
-        Private ReadOnly m_view As New DataGridView()
+        Private ReadOnly m_view As New View()
         Private ReadOnly m_strip As New Label()
         Private ReadOnly m_columns As ColumnList
         Private ReadOnly m_rows As DataRowList
@@ -295,6 +305,11 @@ Namespace Xceed.Grid
                 If current IsNot Nothing AndAlso m_lineOf.TryGetValue(current, ci) AndAlso curCol >= 0 AndAlso curCol < n Then
                     m_view.CurrentCell = m_view.Rows(ci).Cells(curCol)
                     m_view.Rows(ci).Selected = True
+                ElseIf m_lineOf.Count > 0 AndAlso (m_view.CurrentCell Is Nothing OrElse DataRowAt(m_view.CurrentCell.RowIndex) Is Nothing) Then
+                    ' As a grid just filled, the first data row is the current one.
+                    ci = m_lineOf.Values.Min()
+                    m_view.CurrentCell = m_view.Rows(ci).Cells(n - 1)
+                    m_view.Rows(ci).Selected = True
                 End If
                 If first >= 0 AndAlso m_view.Rows.Count > 0 Then m_view.FirstDisplayedScrollingRowIndex = Math.Min(first, m_view.Rows.Count - 1)
             Catch ex As InvalidOperationException
@@ -395,20 +410,17 @@ Namespace Xceed.Grid
                 ln.Back = g.DefaultCellStyle.BackColor
             Else
                 g.DefaultCellStyle.BackColor = If(ln.Kind = 1, ln.Back, SystemColors.ControlLight)
-                g.DefaultCellStyle.Font = New Font(Font, FontStyle.Bold)
+                g.DefaultCellStyle.Font = BoldFont()
             End If
             Return g
         End Function
 
-        ' An item of a drop-down cell: shows its text, stands for its value.
-        Private Class ComboItem
-            Public Key As Object
-            Public Text As String
+        Private m_bold As Font
 
-            Public Overrides Function ToString() As String
-                Return Text
-            End Function
-        End Class
+        Private Function BoldFont() As Font
+            If m_bold Is Nothing OrElse Not m_bold.FontFamily.Equals(Font.FontFamily) OrElse m_bold.Size <> Font.Size Then m_bold = New Font(Font, FontStyle.Bold)
+            Return m_bold
+        End Function
 
         Private Shared Function Expander(ByVal r As DataRow) As String
             For Each d In r.DetailGrids
@@ -424,7 +436,7 @@ Namespace Xceed.Grid
             If col.CellEditorManager IsNot Nothing Then
                 Dim c As New DataGridViewComboBoxCell() With {.FlatStyle = FlatStyle.Flat, .DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing}
                 For Each it In col.CellEditorManager.Items()
-                    If it.Key IsNot Nothing Then c.Items.Add(New ComboItem With {.Key = it.Key, .Text = it.Value})
+                    If it.Key IsNot Nothing AndAlso Not c.Items.Contains(it.Value) Then c.Items.Add(it.Value)
                 Next
                 Return c
             End If
@@ -435,13 +447,11 @@ Namespace Xceed.Grid
             If TypeOf cell Is DataGridViewCheckBoxCell Then
                 cell.Value = TypeOf v Is Boolean AndAlso CBool(v)
             ElseIf TypeOf cell Is DataGridViewComboBoxCell Then
+                ' The drop-down holds the items' texts; the cell's value is the text of its value.
+                Dim text = If(v Is Nothing, Nothing, col.Display(v))
                 Dim items = DirectCast(cell, DataGridViewComboBoxCell).Items
-                Dim item = items.OfType(Of ComboItem)().FirstOrDefault(Function(it) Convert.ToString(it.Key) = Convert.ToString(v))
-                If item Is Nothing AndAlso v IsNot Nothing Then
-                    item = New ComboItem With {.Key = v, .Text = col.Display(v)}
-                    items.Add(item)
-                End If
-                cell.Value = item
+                If text IsNot Nothing AndAlso Not items.Contains(text) Then items.Add(text)
+                cell.Value = text
             Else
                 cell.ValueType = If(v Is Nothing, col.DataType, v.GetType())
                 cell.Value = v
@@ -475,7 +485,7 @@ Namespace Xceed.Grid
         ' Typed text goes back as the column's type (numbers and dates in the current culture); bad text keeps the old value.
         Private Sub View_CellParsing(ByVal sender As Object, ByVal e As DataGridViewCellParsingEventArgs)
             Dim col = ColumnAt(e.RowIndex, e.ColumnIndex)
-            If col Is Nothing OrElse Not TypeOf e.Value Is String Then Return
+            If col Is Nothing OrElse Not TypeOf e.Value Is String OrElse Not TypeOf m_view.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewTextBoxCell Then Return
             Dim text = CStr(e.Value)
             Dim t = col.DataType
             Try
@@ -530,7 +540,15 @@ Namespace Xceed.Grid
             Dim c = CellAt(e.RowIndex, e.ColumnIndex)
             If c Is Nothing Then Return
             Dim v = m_view.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
-            If TypeOf v Is ComboItem Then v = DirectCast(v, ComboItem).Key
+            If TypeOf m_view.Rows(e.RowIndex).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell AndAlso c.ParentColumn.CellEditorManager IsNot Nothing Then
+                Dim text = Convert.ToString(v)
+                For Each it In c.ParentColumn.CellEditorManager.Items()
+                    If it.Value = text Then
+                        v = it.Key
+                        Exit For
+                    End If
+                Next
+            End If
             If TypeOf v Is DBNull Then v = Nothing
             If Object.Equals(v, c.Value) OrElse (TypeOf v Is Boolean AndAlso c.Value Is Nothing AndAlso Not CBool(v)) Then Return
             If c.ReadOnly Then
@@ -582,10 +600,8 @@ Namespace Xceed.Grid
             Dim ln = m_lines(e.RowIndex)
             Dim b = e.RowBounds
             b.Width = Math.Min(b.Width, m_view.ClientSize.Width)
-            Using back As New SolidBrush(SystemColors.ControlLight), f As New Font(Font, FontStyle.Bold)
-                e.Graphics.FillRectangle(back, b.X, b.Y, b.Width, b.Height - 1)
-                e.Graphics.DrawString(ln.Text, f, SystemBrushes.ControlText, b.X + 4 + 12 * ln.Depth, b.Y + 3)
-            End Using
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, b.X, b.Y, b.Width, b.Height - 1)
+            e.Graphics.DrawString(ln.Text, BoldFont(), SystemBrushes.ControlText, b.X + 4 + 12 * ln.Depth, b.Y + 3)
         End Sub
 
         ' Dragging a column title onto the strip groups by that column; a right click on the strip ungroups.
