@@ -95,8 +95,6 @@ Namespace ComponentFactory.Krypton.Toolkit
         Inherits Panel
         Implements ISupportInitialize
 
-        Public Property PaletteMode As PaletteMode = PaletteMode.Global
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
@@ -151,8 +149,6 @@ Namespace ComponentFactory.Krypton.Toolkit
 
         Public ReadOnly Property Values As ContentValues
 
-        Public Property PaletteMode As PaletteMode = PaletteMode.Global
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
@@ -169,8 +165,6 @@ Namespace ComponentFactory.Krypton.Toolkit
         End Sub
 
         Public ReadOnly Property Values As ContentValues
-
-        Public Property PaletteMode As PaletteMode = PaletteMode.Global
     End Class
 
     ' Stands in for KryptonLabel: a Label, text in Values.Text, bold with LabelStyle.BoldControl.
@@ -235,14 +229,6 @@ Namespace ComponentFactory.Krypton.Toolkit
 
         Public Shared Function Show(ByVal text As String, ByVal caption As String) As DialogResult
             Return MessageBox.Show(text, caption)
-        End Function
-
-        Public Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons) As DialogResult
-            Return MessageBox.Show(text, caption, buttons)
-        End Function
-
-        Public Shared Function Show(ByVal text As String, ByVal caption As String, ByVal buttons As MessageBoxButtons, ByVal icon As MessageBoxIcon) As DialogResult
-            Return MessageBox.Show(text, caption, buttons, icon)
         End Function
     End Class
 

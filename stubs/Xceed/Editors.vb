@@ -53,16 +53,6 @@ Namespace Xceed.Editors
 
         Public Property DropDownButton As WinButton
 
-        <Browsable(True), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
-        Public Overrides Property Text As String
-            Get
-                Return m_area.Text
-            End Get
-            Set(ByVal value As String)
-                m_area.Text = value
-            End Set
-        End Property
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 

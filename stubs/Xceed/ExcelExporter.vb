@@ -14,7 +14,7 @@ Namespace Xceed.Grid.Exporting
 
     ' Stands in for ExcelStyle: back colour, fore colour, font and alignment of exported cells.
     Public Class ExcelStyle
-        Public Sub New()
+        Friend Sub New()
         End Sub
 
         Public Sub New(ByVal backColor As Color, ByVal foreColor As Color, ByVal font As Font, ByVal alignment As ContentAlignment)

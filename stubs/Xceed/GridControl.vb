@@ -1,6 +1,7 @@
 ' Stand-in for Xceed's GridControl: an unbound grid shown on a DataGridView. Master rows, group headers
 ' (one per GroupBy value), and under an expanded master row its detail grid's title row and rows, all in one
-' list. The first column holds the +/- that expands a master row. Clicking a column title sorts. Edits on
+' list. The first column holds the +/- that expands a master row. Clicking a column title sorts; dragging it
+' onto the GroupByRow strip groups. Boolean columns show check boxes, combo columns drop-downs. Edits on
 ' screen go back to the cells; cell and row events (EditLeft, DoubleClick, mouse, drag, EditEnded) are raised
 ' with the cell or row as sender.
 Imports System.Globalization
@@ -338,7 +339,7 @@ Namespace Xceed.Grid
             Dim strip = m_fixed.OfType(Of GroupByRow)().FirstOrDefault(Function(r) r.Visible)
             m_strip.Visible = strip IsNot Nothing
             If strip IsNot Nothing AndAlso Not strip.BackColor.IsEmpty Then m_strip.BackColor = strip.BackColor
-            Dim names = m_groups.Select(Function(g) If(m_columns(g.GroupBy) Is Nothing, g.GroupBy, m_columns(g.GroupBy).Title)).ToList()
+            Dim names = m_groups.Select(Function(g) If(m_columns.Find(g.GroupBy) Is Nothing, g.GroupBy, m_columns.Find(g.GroupBy).Title)).ToList()
             m_strip.Text = If(names.Count = 0, " Arrastre aquí una columna para agrupar por ella", " Agrupado por: " & String.Join(", ", names) & "   (clic derecho: desagrupar)")
         End Sub
 
@@ -358,7 +359,7 @@ Namespace Xceed.Grid
         Private Sub AddLines(ByVal rows As List(Of DataRow), ByVal level As Integer, ByVal master As List(Of Column))
             If level < m_groups.Count AndAlso Not String.IsNullOrEmpty(m_groups(level).GroupBy) Then
                 Dim g = m_groups(level)
-                Dim col = m_columns(g.GroupBy)
+                Dim col = m_columns.Find(g.GroupBy)
                 Dim groups = rows.GroupBy(Function(r) Convert.ToString(CellValue(r, g.GroupBy))).ToList()
                 groups.Sort(Function(a, b) CompareValues(CellValue(a.First(), g.GroupBy), CellValue(b.First(), g.GroupBy)))
                 For Each grp In groups

@@ -79,7 +79,6 @@ Namespace Xceed.Grid
         Private ReadOnly m_cells As New CellList()
         Private m_editing As Boolean
 
-        Public Event EditBegun As EventHandler
         Public Event EditEnded As EventHandler
 
         ' Cells follow the columns of the grid the row belongs to (columns added later get a cell too).
@@ -101,9 +100,7 @@ Namespace Xceed.Grid
         End Property
 
         Public Sub BeginEdit()
-            If m_editing Then Return
             m_editing = True
-            RaiseEvent EditBegun(Me, EventArgs.Empty)
         End Sub
 
         ' Ends the edit (a pending edit on screen is committed first) and raises EditEnded.
@@ -176,7 +173,6 @@ Namespace Xceed.Grid
 
         Public Event DoubleClick As EventHandler
         Public Event EditLeft As EventHandler
-        Public Event ValueChanged As EventHandler
         Public Event MouseDown As MouseEventHandler
         Public Event MouseUp As MouseEventHandler
         Public Event MouseMove As MouseEventHandler
@@ -193,7 +189,7 @@ Namespace Xceed.Grid
             End Get
         End Property
 
-        Public ReadOnly Property ParentColumn As Column
+        Friend ReadOnly Property ParentColumn As Column
             Get
                 Return m_column
             End Get
@@ -212,7 +208,6 @@ Namespace Xceed.Grid
             Set(ByVal value As Object)
                 If TypeOf value Is DBNull Then value = Nothing
                 m_value = value
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
                 m_row.CellChanged(Me)
             End Set
         End Property
@@ -231,7 +226,6 @@ Namespace Xceed.Grid
         Friend Sub SetFromScreen(ByVal value As Object)
             If TypeOf value Is DBNull Then value = Nothing
             m_value = value
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
         Friend Sub RaiseDoubleClick()
@@ -579,11 +573,9 @@ Namespace Xceed.Grid.Collections
             m_owner = owner
         End Sub
 
-        Default Public Overloads ReadOnly Property Item(ByVal fieldName As String) As Column
-            Get
-                Return Me.FirstOrDefault(Function(c) String.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase))
-            End Get
-        End Property
+        Friend Function Find(ByVal fieldName As String) As Column
+            Return Me.FirstOrDefault(Function(c) String.Equals(c.FieldName, fieldName, StringComparison.OrdinalIgnoreCase))
+        End Function
 
         Friend Sub AddShared(ByVal col As Column)
             MyBase.InsertItem(Count, col)
