@@ -43,7 +43,7 @@ Namespace DevExpress.XtraGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Public Const InvalidRowHandle As Integer = Integer.MinValue
+        Friend Const InvalidRowHandle As Integer = Integer.MinValue
 
         Friend ReadOnly Inner As GridInner
         Private ReadOnly findPanel As New Panel With {.Dock = DockStyle.Top, .Height = 30, .Visible = False}
@@ -252,6 +252,25 @@ Namespace DevExpress.XtraGrid
             Return If(wanted, checkCol, Nothing)
         End Function
 
+        ''' <summary>With ColumnAutoWidth, shares the width out among the visible columns by their Width.</summary>
+        Friend Sub FillColumns()
+            Dim v = View
+            If v Is Nothing OrElse Not v.OptionsView.ColumnAutoWidth Then Return
+            Dim cols = v.VisibleColumnOrder.Where(Function(c) c.DgvColumn IsNot Nothing).ToList()
+            Dim room = ClientSize.Width - If(RowHeadersVisible, RowHeadersWidth, 0) - If(VerticalScrollBar.Visible, VerticalScrollBar.Width, 0) - 2
+            If checkCol IsNot Nothing AndAlso checkCol.DataGridView Is Me Then room -= checkCol.Width
+            Dim total = cols.Sum(Function(c) c.Width)
+            If cols.Count = 0 OrElse total <= 0 OrElse room < cols.Count * 20 Then Return
+            For Each c In cols
+                c.DgvColumn.Width = Math.Max(20, CInt(room * c.Width / total))
+            Next
+        End Sub
+
+        Protected Overrides Sub OnClientSizeChanged(e As EventArgs)
+            MyBase.OnClientSizeChanged(e)
+            FillColumns()
+        End Sub
+
         Private Function IsCheckColumn(index As Integer) As Boolean
             Return checkCol IsNot Nothing AndAlso checkCol.DataGridView Is Me AndAlso index = checkCol.Index
         End Function
@@ -323,17 +342,17 @@ Namespace DevExpress.XtraGrid
 
         Protected Overrides Sub OnCellMouseClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseClick(e)
-            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 1, e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 1)
         End Sub
 
         Protected Overrides Sub OnCellMouseDoubleClick(e As DataGridViewCellMouseEventArgs)
             MyBase.OnCellMouseDoubleClick(e)
-            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 2, e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso Not IsCheckColumn(e.ColumnIndex) Then View?.RaiseRowCellClick(ToOwner(e), 2)
         End Sub
 
         Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
             MyBase.OnCellValueChanged(e)
-            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then View?.RaiseCellValueChanged(e.RowIndex, Columns(e.ColumnIndex))
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then View?.RaiseCellValueChanged(Columns(e.ColumnIndex))
         End Sub
 
         Protected Overrides Sub OnDataError(displayErrorDialogIfNoHandler As Boolean, e As DataGridViewDataErrorEventArgs)
@@ -355,9 +374,8 @@ Namespace DevExpress.XtraGrid
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             If headerDown AndAlso e.Button = MouseButtons.Left AndAlso Math.Abs(e.X - headerDownAt.X) > SystemInformation.DragSize.Width Then
-                Dim ht = HitTest(headerDownAt.X, headerDownAt.Y)
                 headerDownAt = New Point(-1000, -1000)
-                If ht.ColumnIndex >= 0 AndAlso View IsNot Nothing Then View.RaiseDragObjectStart(View.ColumnOf(Columns(ht.ColumnIndex)))
+                View?.RaiseDragObjectStart()
             End If
             View?.RaiseMouse(2, ToOwner(e))
         End Sub
