@@ -396,7 +396,7 @@ Namespace Xceed.Grid
                     ShowValue(cell, col, CellValue(ln.Row, col.FieldName))
                 Else
                     cell = New DataGridViewTextBoxCell()
-                    If ln.Kind = 0 Then
+                    If ln.Kind = 0 AndAlso j < m_lead Then
                         cell.Value = Expander(ln.Row)
                     ElseIf ln.Kind = 1 AndAlso col IsNot Nothing Then
                         cell.Value = col.Title
