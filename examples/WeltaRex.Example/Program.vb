@@ -43,6 +43,20 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            ' J5, J6, J12: date-range controls, small dialogs, settings editor
+            Case "fechas"
+                Dim de As New Zalmetec_FechaDE(), lite As New Zalmetec_FechaDE_Lite(), ldx As New Zalmetec_Fecha_Lite_DevExpress()
+                Dim f As New Form With {.Text = "Fechas", .AutoSize = True}
+                Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True}
+                Dim ok As New Button With {.Text = "Aceptar", .DialogResult = DialogResult.OK}
+                panel.Controls.AddRange({de, lite, ldx, ok})
+                f.AcceptButton = ok
+                f.CancelButton = ok
+                f.Controls.Add(panel)
+                f.ShowDialog()
+                For Each c As Object In {de, lite, ldx}
+                    Console.WriteLine(c.GetType().Name & ": " & CDate(c.FechaInicial).ToShortDateString() & " - " & CDate(c.FechaFinal).ToShortDateString())
+                Next
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
