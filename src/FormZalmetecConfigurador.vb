@@ -37,6 +37,7 @@ Public Class FormZalmetecConfigurador
 
             If cerrar Then
                 Me.Close()
+                Exit Sub
             End If
 
             reload()

@@ -171,4 +171,182 @@ Public Class SettingsAndDatesTests
         Next
     End Sub
 
+    ' ---- J12: settings editor ----
+
+    ''' <summary>Answers the configurator login with the credentials typed here.</summary>
+    Private Shared Sub LogIn(ByVal f As Form, ByVal user As String, ByVal pass As String)
+        Dim login = TryCast(f, FormLoginZalmetecConfig)
+        If login Is Nothing Then
+            Accept(f)
+            Return
+        End If
+        login.txtUsuario.Text = user
+        login.txtPassword.Text = pass
+        ' A wrong login says so and stays open: the user then gives up with Cancelar.
+        login.BeginInvoke(Sub()
+                              login.butAccept.PerformClick()
+                              If Not login.islogin Then login.butCancel.PerformClick()
+                          End Sub)
+    End Sub
+
+    ''' <summary>A data manager on a fresh database with the project's tables, as the host hands it in.</summary>
+    Private Shared Function ConfigDm() As Zalmetec.clsDataManager
+        Return New Zalmetec.clsDataManager(ConnectionString(CreateSchemaDatabase()), Zalmetec.clsDataManager.providerType.SqlClient)
+    End Function
+
+    ''' <summary>The stored settings: ID|Parametro|Descripcion, by ID.</summary>
+    Private Shared Function Configs(ByVal dm As Zalmetec.clsDataManager) As String
+        dm.OpenConnection()
+        Try
+            Dim t = dm.ExecuteQueryDS("SELECT ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG, ZALMETEC_EXPLICACIONLINEA FROM ZALMETEC_CONFIG ORDER BY ZALMETEC_IDCONFIG").Tables(0)
+            Return String.Join(";", t.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)))
+        Finally
+            dm.CloseConnection()
+        End Try
+    End Function
+
+    ''' <summary>The grid's rows as the user sees them: ID|Parametro|Descripcion.</summary>
+    Private Shared Function Listed(ByVal f As FormZalmetecConfigurador) As String
+        Dim v = f.GridViewConfig
+        Return String.Join(";", Enumerable.Range(0, v.RowCount).Select(Function(h) v.GetRowCellValue(h, "ZALMETEC_IDCONFIG") & "|" &
+            v.GetRowCellValue(h, "ZALMETEC_DESCCONFIG") & "|" & v.GetRowCellValue(h, "ZALMETEC_EXPLICACIONLINEA")))
+    End Function
+
+    ''' <summary>The user picks the row with this ID in the grid.</summary>
+    Private Shared Sub PickRow(ByVal f As FormZalmetecConfigurador, ByVal id As String)
+        Dim v = f.GridViewConfig
+        v.FocusedRowHandle = Enumerable.Range(0, v.RowCount).First(Function(h) CStr(v.GetRowCellValue(h, "ZALMETEC_IDCONFIG")) = id)
+    End Sub
+
+    ''' <summary>A double click on the grid's focused row (its inner DataGridView), the pointer over that row.</summary>
+    Private Shared Sub DoubleClickRow(ByVal f As FormZalmetecConfigurador)
+        Dim inner = f.GridControlConfig.Controls.OfType(Of DataGridView)().First()
+        Dim r = inner.GetRowDisplayRectangle(inner.CurrentCellAddress.Y, False)
+        Cursor.Position = inner.PointToScreen(New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(inner, {EventArgs.Empty})
+    End Sub
+
+    Private shownInEditor As String
+
+    ''' <summary>Answers the settings dialog: keeps what it showed, types ID, Parametro (and Descripcion), then Guardar.</summary>
+    Private Function Editor(ByVal id As String, ByVal parametro As String, Optional ByVal descripcion As String = Nothing) As Action(Of Form)
+        Return Sub(w)
+                   Dim ed = TryCast(w, FormEditarCrearZalmetecConfig)
+                   If ed Is Nothing Then
+                       Accept(w)
+                       Return
+                   End If
+                   shownInEditor = ed.txtId.Text & "|" & ed.txtParametro.Text
+                   ed.txtId.Text = id
+                   ed.txtParametro.Text = parametro
+                   If descripcion IsNot Nothing Then ed.txtDescripcion.Text = descripcion
+                   ed.BeginInvoke(New Action(AddressOf ed.SimpleButton1.PerformClick))
+               End Sub
+    End Function
+
+    ''' <summary>Creates the settings editor as a caller not yet logged in does, the login answered with user and pass.</summary>
+    Private Shared Function NewConfigurador(ByVal dm As Zalmetec.clsDataManager, ByVal user As String, ByVal pass As String,
+                                            ByRef logged As Boolean, ByRef said As List(Of String)) As FormZalmetecConfigurador
+        Dim f As FormZalmetecConfigurador = Nothing
+        Dim ok As Boolean = False
+        said = WithModals(Sub(w) LogIn(w, user, pass), Sub() f = New FormZalmetecConfigurador(dm, ok))
+        logged = ok
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Configurador_LogsInAddsEditsWithRenamedKeyAndDeletes()
+        Dim dm = ConfigDm()
+        Dim logged As Boolean
+        Dim f = NewConfigurador(dm, "Zalmetec", "password_placeholder", logged, Nothing)
+        Assert.True(logged)
+        Try
+            f.Show()
+            Pump()
+            Dim said = WithModals(Editor("ZALMETEC_SMTPSERVER", "smtp.example.com", "Servidor d'envio"), AddressOf f.BTALTA.PerformClick)
+            Assert.Contains(said, Function(s) s.Contains("Guardado correctamente"))
+            Assert.Equal("ZALMETEC_SMTPSERVER|smtp.example.com|Servidor d'envio", Listed(f))
+
+            PickRow(f, "ZALMETEC_SMTPSERVER")
+            WithModals(Editor("S3_SMTP", "mail.example.com"), Sub() DoubleClickRow(f))
+            Assert.Equal("ZALMETEC_SMTPSERVER|smtp.example.com", shownInEditor)
+            Assert.Equal("S3_SMTP|mail.example.com|Servidor d'envio", Listed(f))
+            Assert.Equal("S3_SMTP|mail.example.com|Servidor d'envio", Configs(dm))
+
+            PickRow(f, "S3_SMTP")
+            WithModals(AddressOf Accept, AddressOf f.BorrarZalmetecConfigToolStripMenuItem.PerformClick)
+            Assert.Equal("", Listed(f))
+            Assert.Equal("", Configs(dm))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Configurador_WrongLoginOpensNothing()
+        Dim logged As Boolean
+        Dim said As List(Of String) = Nothing
+        Dim f = NewConfigurador(ConfigDm(), "zalmetec", "otra", logged, said)
+        Try
+            said.AddRange(WithModals(AddressOf Accept, Sub() f.ShowDialog()))
+            Assert.False(logged)
+            Assert.Contains(said, Function(s) s.Contains("Login Incorrecto"))
+            Assert.DoesNotContain(said, Function(s) s.StartsWith("Zalmetec Config"))
+            Assert.Null(f.GridControlConfig.DataSource)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' ---- J6: small dialogs ----
+
+    ''' <summary>Shows dialog d modally, as callers do; the user's part is done by answer.</summary>
+    Private Shared Sub Answer(ByVal d As Form, ByVal answer As Action)
+        WithModals(Sub(w) If w Is d Then d.BeginInvoke(answer) Else Accept(w), Sub() d.ShowDialog())
+        d.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SmallDialogs_ReturnWhatWasTyped_NothingOnCancel()
+        Dim shown As Object = Nothing
+        Dim fecha As New FormEditFecha With {.Fecha = New Date(2024, 3, 15)}
+        Answer(fecha, Sub()
+                          shown = fecha.txtDate.Value
+                          fecha.txtDate.Value = New Date(2024, 12, 31)
+                          fecha.ButAccept.PerformClick()
+                      End Sub)
+        Assert.Equal(New Date(2024, 3, 15), shown)
+        Assert.Equal(New Date(2024, 12, 31), fecha.Fecha.Value)
+        fecha = New FormEditFecha With {.Fecha = New Date(2024, 3, 15)}
+        Answer(fecha, AddressOf fecha.butCancel.PerformClick)
+        Assert.Null(fecha.Fecha)
+
+        Dim obs As New FormEditFechaObservaciones With {.Fecha = New Date(2024, 3, 15), .Observaciones = "Pendiente"}
+        Answer(obs, Sub()
+                        shown = obs.txtDate.Value.ToShortDateString() & " " & obs.txtObservaciones.Text
+                        obs.txtDate.Value = New Date(2025, 1, 2)
+                        obs.txtObservaciones.Text = "Entregado"
+                        obs.ButAccept.PerformClick()
+                    End Sub)
+        Assert.Equal("15/03/2024 Pendiente", shown)
+        Assert.Equal(New Date(2025, 1, 2), obs.Fecha.Value)
+        Assert.Equal("Entregado", obs.Observaciones)
+        obs = New FormEditFechaObservaciones With {.Fecha = New Date(2024, 3, 15), .Observaciones = "Pendiente"}
+        Answer(obs, AddressOf obs.butCancel.PerformClick)
+        Assert.Null(obs.Fecha)
+        Assert.Null(obs.Observaciones)
+
+        Dim memo As New FormEditMemo("Primera linea")
+        Answer(memo, Sub()
+                         shown = memo.txtEdit.Text
+                         memo.txtEdit.Text = "Otra" & vbCrLf & "nota"
+                         memo.buttAceptar.PerformClick()
+                     End Sub)
+        Assert.Equal("Primera linea", shown)
+        Assert.Equal("Otra" & vbCrLf & "nota", memo.objRetorno)
+        memo = New FormEditMemo(New List(Of String) From {"a", "b"})
+        Answer(memo, AddressOf memo.SimpleButton2.PerformClick)
+        Assert.Null(memo.objRetorno)
+    End Sub
+
 End Class

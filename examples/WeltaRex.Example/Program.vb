@@ -57,6 +57,23 @@ Public Module Program
                 For Each c As Object In {de, lite, ldx}
                     Console.WriteLine(c.GetType().Name & ": " & CDate(c.FechaInicial).ToShortDateString() & " - " & CDate(c.FechaFinal).ToShortDateString())
                 Next
+            Case "fecha"
+                Dim f As New FormEditFecha With {.Fecha = Today}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing"))
+            Case "fechaobs"
+                Dim f As New FormEditFechaObservaciones With {.Fecha = Today, .Observaciones = If(a.Length > 0, a(0), "")}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing") & ", Observaciones: " & If(f.Observaciones, "Nothing"))
+            Case "memo"
+                Dim f As New FormEditMemo(If(a.Length > 0, a(0), "Texto de ejemplo"))
+                f.ShowDialog()
+                Console.WriteLine("objRetorno: " & If(f.objRetorno, "Nothing"))
+            Case "config"
+                Dim logged As Boolean = False
+                Dim f As New FormZalmetecConfigurador(NewDataManager(), logged)
+                f.ShowDialog()
+                Console.WriteLine("logged in: " & logged)
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
