@@ -43,6 +43,37 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            ' J5, J6, J12: date-range controls, small dialogs, settings editor
+            Case "fechas"
+                Dim de As New Zalmetec_FechaDE(), lite As New Zalmetec_FechaDE_Lite(), ldx As New Zalmetec_Fecha_Lite_DevExpress()
+                Dim f As New Form With {.Text = "Fechas", .AutoSize = True}
+                Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True}
+                Dim ok As New Button With {.Text = "Aceptar", .DialogResult = DialogResult.OK}
+                panel.Controls.AddRange({de, lite, ldx, ok})
+                f.AcceptButton = ok
+                f.CancelButton = ok
+                f.Controls.Add(panel)
+                f.ShowDialog()
+                For Each c As Object In {de, lite, ldx}
+                    Console.WriteLine(c.GetType().Name & ": " & CDate(c.FechaInicial).ToShortDateString() & " - " & CDate(c.FechaFinal).ToShortDateString())
+                Next
+            Case "fecha"
+                Dim f As New FormEditFecha With {.Fecha = Today}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing"))
+            Case "fechaobs"
+                Dim f As New FormEditFechaObservaciones With {.Fecha = Today, .Observaciones = If(a.Length > 0, a(0), "")}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing") & ", Observaciones: " & If(f.Observaciones, "Nothing"))
+            Case "memo"
+                Dim f As New FormEditMemo(If(a.Length > 0, a(0), "Texto de ejemplo"))
+                f.ShowDialog()
+                Console.WriteLine("objRetorno: " & If(f.objRetorno, "Nothing"))
+            Case "config"
+                Dim logged As Boolean = False
+                Dim f As New FormZalmetecConfigurador(NewDataManager(), logged)
+                f.ShowDialog()
+                Console.WriteLine("logged in: " & logged)
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
