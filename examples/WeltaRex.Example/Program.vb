@@ -21,6 +21,9 @@ Public Module Program
         efConn = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;" &
                  "provider=System.Data.SqlClient;provider connection string=""" & sqlConn & "MultipleActiveResultSets=True"""
         usuario = s("Usuario")
+        ' The host's culture: the library's date texts are day-first.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(s("Cultura"))
+        Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
         Globalvar.codUsuario = usuario
 
         If args.Length = 0 Then
