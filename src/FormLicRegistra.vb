@@ -7,6 +7,7 @@ Public Class FormLicRegistra
         Xceed.Grid.Licenser.LicenseKey = "XXXXX-XXXXX-XXXXX-GRID"
         Xceed.Editors.Licenser.LicenseKey = "XXXXX-XXXXX-XXXXX-EDIT"
         Xceed.Validation.Licenser.LicenseKey = "XXXXX-XXXXX-XXXXX-VALI"
+        apendm = papendm
         lic = plic
         InitializeComponent()
 

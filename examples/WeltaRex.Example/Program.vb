@@ -43,6 +43,27 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "licencias", "conexiones"
+                ' The host builds clsLicencia first. Under Mono its constructor creates the ZALMETEC_LIC database
+                ' through dm, then stops at WindowsIdentity.User, so the form is given Nothing: its grids show their
+                ' columns and no rows. What the forms' own code lets through (a dialog's Load meets the missing
+                ' licence object) is reported here, as a host does; without a handler Mono closes every form.
+                Dim dm = NewDataManager()
+                Dim lic As clsLicencia = Nothing
+                Try
+                    lic = New clsLicencia(dm, "12345", "Producto de ejemplo", sqlConn)
+                Catch ex As Exception
+                    Console.WriteLine("clsLicencia: " & ex.GetType().Name & ": " & ex.Message)
+                End Try
+                AddHandler Application.ThreadException,
+                    Sub(o, e)
+                        Console.WriteLine("error: " & e.Exception.GetType().Name & ": " & e.Exception.Message)
+                        MessageBox.Show(e.Exception.Message, "Error")
+                    End Sub
+                Dim f As Form
+                If args(0).ToLowerInvariant() = "licencias" Then f = New FormLicRegistra(dm, lic) Else f = New FormLicConexiones(dm, lic)
+                f.ShowDialog()
+                Console.WriteLine("closed")
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
