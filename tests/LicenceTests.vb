@@ -5,8 +5,8 @@ Imports Zalmetec
 ''' <summary>
 ''' J13, J14, J15: licence administration. clsLicencia can't be created under Mono (DESIGN.md decision 3): its
 ''' constructor ends at WindowsIdentity.User, and all its reads and writes go through OleDb. So the forms get the
-''' licence object a host has here, Nothing, as the example gives them. Only the product-prefix check reads the
-''' object before anything else; it gets a clsLicencia whose constructor could not run and that carries just the
+''' licence object a host has here, Nothing, as the example gives them. The product-prefix check is the first step
+''' that reads the object: for it the dialogs get a clsLicencia made without its constructor, carrying only the
 ''' product id. Nothing here computes an activation code or writes a licence row.
 ''' </summary>
 Public Class LicenceTests
