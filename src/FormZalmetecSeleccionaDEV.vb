@@ -146,7 +146,7 @@ Public Class FormZalmetecSeleccionaDEV
         tbTextToFind.Focus()
 
     End Sub
-    Private Sub GridView1_PopupMenuShowing(sender As Object, e As DevExpress.XtraGrid.Views.Grid.PopupMenuShowingEventArgs)
+    Private Sub GridView1_PopupMenuShowing(sender As Object, e As DevExpress.XtraGrid.Views.Grid.PopupMenuShowingEventArgs) Handles GridView1.PopupMenuShowing
         Try
 
             Dim item As New DevExpress.Utils.Menu.DXMenuItem(IIf(Not GridView1.OptionsView.ShowFooter, "Mostrar pie", "Quitar pie"), New EventHandler(AddressOf ItemClick))
@@ -310,7 +310,7 @@ Public Class FormZalmetecSeleccionaDEV
 
     End Sub
 
-    Private Sub gridview1_rowstyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs)
+    Private Sub gridview1_rowstyle(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowStyleEventArgs) Handles GridView1.RowStyle
         If colores Then
             Dim view As DevExpress.XtraGrid.Views.Grid.GridView = sender
             If e.RowHandle >= 0 Then
@@ -324,7 +324,7 @@ Public Class FormZalmetecSeleccionaDEV
     End Sub
 
 
-    Private Sub gridpaint_paint(sender As Object, ByVal e As PaintEventArgs)
+    Private Sub gridpaint_paint(sender As Object, ByVal e As PaintEventArgs) Handles GridControl1.Paint
         Dim GC As GridControl = CType(sender, GridControl)
         Dim GV As GridView = CType(GC.MainView, GridView)
         Dim GVInfo As GridViewInfo = CType(GV.GetViewInfo(), GridViewInfo)

@@ -165,11 +165,11 @@ Module ZalmetecGrid
                 ' set. An empty grid is not stored unless forced.
                 If grid.RowCount > 0 Then
                     oDataManager.ExecuteScalarQuery("insert into ZALMETEC_VISTASCONFIG (ZALMETEC_CODPAN, ZALMETEC_USER) values ('" & Replace(nombreConElQueGuardar, "'", "''") & "', '" & Replace(codUsuario, "'", "''") & "')", False)
-                    guardarGrid(grid, nombreConElQueGuardar, formulario)
+                    guardarGrid(grid, nombreConElQueGuardar, formulario, , conect)
                 Else
                     If ForzarInsert Then
                         oDataManager.ExecuteScalarQuery("insert into ZALMETEC_VISTASCONFIG (ZALMETEC_CODPAN, ZALMETEC_USER) values ('" & Replace(nombreConElQueGuardar, "'", "''") & "', '" & Replace(codUsuario, "'", "''") & "')", False)
-                        guardarGrid(grid, nombreConElQueGuardar, formulario)
+                        guardarGrid(grid, nombreConElQueGuardar, formulario, , conect)
                     End If
                 End If
 
