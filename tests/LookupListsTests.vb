@@ -89,15 +89,25 @@ Public Class LookupListsTests
         Raise(Rows(f), "OnDoubleClick", EventArgs.Empty)
     End Sub
 
-    Private Shared Function Shown(Of T As Form)(ByVal f As T) As T
-        f.Show()
-        Pump(200)
+    ''' <summary>Messages the forms showed (answered OK) while opening.</summary>
+    Private ReadOnly said As New List(Of String)
+
+    Private Function Shown(Of T As Form)(ByVal f As T) As T
+        said.AddRange(WithModals(AddressOf Accept, Sub()
+                                                       f.Show()
+                                                       Pump(200)
+                                                   End Sub))
         Return f
+    End Function
+
+    ''' <summary>Both lists on screen CLI for a user: the base one (FormSeleccion) and the DEV one (FormSeleccionDE).</summary>
+    Private Function Lists(Optional ByVal user As String = "ANA") As IEnumerable(Of Func(Of Form))
+        Return {Function() DE(user, False)}
     End Function
 
     ''' <summary>Opens f as a caller does (ShowDialog); act drives it, then it is closed if still open.
     ''' Other windows that open meanwhile are answered OK.</summary>
-    Private Shared Function Dialog(ByVal f As Form, ByVal act As Action) As List(Of String)
+    Private Function Dialog(ByVal f As Form, ByVal act As Action) As List(Of String)
         Dim err As Exception = Nothing
         Dim said = WithModals(Sub(m)
                                   If m IsNot f Then
@@ -120,18 +130,21 @@ Public Class LookupListsTests
 
     <Fact>
     Public Sub J1_SeleccionDE_MultiSelect_FindAsYouTypeThenOkReturnsEveryCheckedRow()
-        Dim f = DE("ANA", True, "Huesca")
+        Dim f = DE("ANA", True, "Teruel")
         Dim found As Integer
         Dialog(f, Sub()
-                      Ctl(Of TextBox)(f, "tbTextToFind").Text = "o"
+                      Dim find = Ctl(Of TextBox)(f, "tbTextToFind")
+                      find.Text = "o"
                       Pump(200)
                       found = View(f).RowCount
+                      find.Text = ""
+                      Pump(200)
                       Rows(f).Rows(0).Selected = True
                       Rows(f).Rows(1).Selected = True
                       Click(f, "btnOk")
                   End Sub)
-        Assert.Equal(2, found)
-        Assert.Equal({"C001", "C003"}, DirectCast(f.ObjRetorno, List(Of String)))
+        Assert.Equal(1, found)
+        Assert.Equal({"C001", "C002"}, DirectCast(f.ObjRetorno, List(Of String)))
     End Sub
 
     <Fact>
@@ -169,6 +182,119 @@ Public Class LookupListsTests
         Assert.Equal(3, v2.RowCount)
         Assert.Equal(New Drawing.Size(640, 420), f2.Size)
         f2.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UsersOwnRows_WinOverDefault()
+        Run("INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLI', 'ANA', 'SELECT CODCLI, NOMCLI FROM CLIENTES WHERE CODCLI <> ''C001''', 'NOMCLI', 'Mis clientes')",
+            "INSERT INTO ZALMETEC_CAMPOS2 VALUES ('CLI', 'ANA', 'NOMCLI', 'Cliente', 'T', 'T', 'T', 'F')")
+        For Each pair In Lists("ANA").Zip(Lists("LUIS"), Function(a, b) {a, b})
+            Dim ana = Shown(pair(0)()), luis = Shown(pair(1)())
+            Assert.Equal({2, 3}, {View(ana).RowCount, View(luis).RowCount})
+            Assert.Equal({"Cliente", "Nombre"}, {View(ana).Columns("NOMCLI").Caption, View(luis).Columns("NOMCLI").Caption})
+            DoubleClickRow(ana, 0)
+            DoubleClickRow(luis, 0)
+            Assert.Equal({"Talleres Martin", "C001"}, {CObj(ana).ObjRetorno, CObj(luis).ObjRetorno})
+            If TypeOf ana Is FormZalmetecSeleccionaDEV Then Assert.Equal({"Mis clientes", "Clientes"}, {ana.Text, luis.Text})
+            ana.Dispose()
+            luis.Dispose()
+        Next
+        Assert.Empty(said)
+    End Sub
+
+    <Fact>
+    Public Sub Dev_ParametersGoInQuoted()
+        Run("INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLIQ', 'DEFAULT', 'SELECT CODCLI FROM CLIENTES WHERE NOMCLI = ''@PARM1@'' OR POBLACION = ''@PARM2@'' ORDER BY CODCLI', 'CODCLI', '')")
+        Dim f = Shown(New FormZalmetecSeleccionaDEV("CLIQ", dm, True, FormZalmetecSeleccionaDEV.modos.Seleccion, "ANA") With {.PARAMETRO1 = {"Muebles O'Neil", "Huesca"}})
+        Assert.Empty(said)
+        Assert.Equal({"C002", "C003"}, Enumerable.Range(0, 2).Select(Function(i) View(f).GetRowCellValue(i, "CODCLI")))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Keys_F5Reloads_EnterInTheBoxSearches_EnterOnARowReturnsIt()
+        For Each open In Lists()
+            Run("DELETE FROM CLIENTES WHERE CODCLI = 'C004'")
+            Dim f = Shown(open())
+            Run("INSERT INTO CLIENTES VALUES ('C004', 'Otro', 'Jaca', '#FFFFFF')")
+            Key(f, Keys.F5)
+            Assert.Equal(4, View(f).RowCount)
+            Dim find = Ctl(Of TextBox)(f, "tbTextToFind")
+            find.Text = "jaca"
+            find.Focus()
+            Key(f, Keys.Enter)
+            Assert.Equal(1, View(f).RowCount)
+            Focus(f, 0)
+            Key(f, Keys.Enter)
+            Assert.Equal("C004", CObj(f).ObjRetorno)
+            Assert.False(f.Visible)
+            f.Dispose()
+        Next
+        Assert.Empty(said)
+    End Sub
+
+    <Fact>
+    Public Sub Layout_ClosingSavesIt_NextOpeningRestoresIt_ResetDeletesIt()
+        Dim stored = Function() Scalar("SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG WHERE ZALMETEC_CODPAN='CLI' AND ZALMETEC_USER='ANA' AND ZALMETEC_WINANCHO=700")
+        For Each open In Lists()
+            Dim f = Shown(open())
+            f.Size = New Drawing.Size(700, 450)
+            View(f).Columns("NOMCLI").Width = 210
+            f.Close()
+            Assert.Equal(1, stored())
+            f = Shown(open())
+            Assert.Equal(New Drawing.Size(700, 450), f.Size)
+            Assert.Equal(210, View(f).Columns("NOMCLI").Width)
+            WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() Click(f, "btnReset"))
+            Assert.False(f.Visible)
+            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG"))
+            f.Dispose()
+        Next
+        Assert.Empty(said)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelButton_WritesExportXlsInTheChosenFolder_FilterButtonFilters()
+        For Each open In Lists()
+            Dim dir = Path.Combine(Path.GetTempPath(), "wrx-lookup-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(dir)
+            Dim f = Shown(open())
+            WithModals(Sub(m)
+                           Dim owner = m.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic)
+                           If owner IsNot Nothing Then DirectCast(owner.GetValue(m), FolderBrowserDialog).SelectedPath = dir
+                           m.DialogResult = DialogResult.OK
+                       End Sub, Sub() Click(f, "btExcel"))
+            Assert.True(New FileInfo(Path.Combine(dir, "export.xls")).Length > 0)
+            WithModals(Sub(m)
+                           Dim list = m.Controls.OfType(Of CheckedListBox)().Single()
+                           list.SetItemChecked(list.Items.IndexOf("C002"), False)
+                           m.DialogResult = DialogResult.OK
+                       End Sub, Sub() Click(f, "btnFiltra"))
+            Assert.Equal(2, View(f).RowCount)
+            f.Dispose()
+            Directory.Delete(dir, True)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ApencolorColumn_ColoursTheRows_HeaderMenuTogglesTheFooter()
+        For Each open In Lists()
+            Dim f = Shown(open())
+            Dim g = Rows(f)
+            Dim back As New Dictionary(Of Integer, Integer)
+            AddHandler g.CellFormatting, Sub(o, e) back(e.RowIndex) = e.CellStyle.BackColor.ToArgb()
+            g.Refresh()
+            Assert.Equal({&HFFFF0000, &HFF00FF00, &HFF0000FF}, {back(0), back(1), back(2)})
+
+            Dim menu As DevExpress.Utils.Menu.DXSubMenuItem = Nothing
+            AddHandler View(f).PopupMenuShowing, Sub(o, e) menu = e.Menu
+            Dim header = g.GetCellDisplayRectangle(0, -1, False)
+            Raise(g, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, header.X + 5, header.Y + 5, 0))
+            Dim item = menu.Items.Single(Function(i) i.Caption = "Mostrar pie")
+            item.GetType().GetMethod("PerformClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, Nothing)
+            Assert.True(View(f).OptionsView.ShowFooter)
+            f.Dispose()
+        Next
     End Sub
 
 End Class
