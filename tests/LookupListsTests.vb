@@ -44,11 +44,31 @@ Public Class LookupListsTests
         End Try
     End Function
 
-    Private Function DE(ByVal user As String, ByVal multi As Boolean, ParamArray pars As String()) As FormZalmetecSeleccionaDEV
-        Dim f As New FormZalmetecSeleccionaDEV("CLI", dm, True, If(multi, FormZalmetecSeleccionaDEV.modos.MultiSeleccion, FormZalmetecSeleccionaDEV.modos.Seleccion), user)
-        f.PARAMETRO1 = pars
-        Return f
+    Private Function DE(ByVal user As String, ByVal multi As Boolean, ParamArray pars As String()) As FormSeleccionDE
+        Return New FormSeleccionDE(dm, "CLI", user, multi, pars)
     End Function
+
+    ''' <summary>A host's maintenance list (J2): the overrides note what they were given.</summary>
+    Private Class Mantenimiento
+        Inherits FormZalmetecSelecciona
+        Public ReadOnly Calls As New List(Of String)
+        Public Sub New(ByVal dm As clsDataManager)
+            MyBase.New("CLI", dm, False, modos.Mantenimiento, "ANA")
+        End Sub
+        Public Overrides Sub DoNuevo()
+            Calls.Add("nuevo")
+        End Sub
+        Public Overrides Sub DoEditar(ByVal sender As Object)
+            Calls.Add("editar " & sender)
+        End Sub
+        Public Overrides Sub DoBorra(ByVal sender As Object)
+            Calls.Add("borra " & sender)
+            deleteSelectedRow()
+        End Sub
+        Public Overrides Sub DobleClick(ByVal sender As Object)
+            Calls.Add("doble " & sender)
+        End Sub
+    End Class
 
 #Region "Driving the forms"
     Private Shared Function Ctl(Of T As Control)(ByVal f As Control, ByVal name As String) As T
@@ -84,6 +104,13 @@ Public Class LookupListsTests
         g.CurrentCell = g.Rows(row).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.Visible)
     End Sub
 
+    ''' <summary>Clicks the row's selector check box (-1: the one in the header, all rows).</summary>
+    Private Shared Sub CheckBox(ByVal f As Form, ByVal row As Integer)
+        Dim g = Rows(f)
+        Dim r = g.GetCellDisplayRectangle(0, row, False)
+        Raise(g, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0))
+    End Sub
+
     Private Shared Sub DoubleClickRow(ByVal f As Form, ByVal row As Integer)
         Focus(f, row)
         Raise(Rows(f), "OnDoubleClick", EventArgs.Empty)
@@ -102,7 +129,7 @@ Public Class LookupListsTests
 
     ''' <summary>Both lists on screen CLI for a user: the base one (FormSeleccion) and the DEV one (FormSeleccionDE).</summary>
     Private Function Lists(Optional ByVal user As String = "ANA") As IEnumerable(Of Func(Of Form))
-        Return {Function() DE(user, False)}
+        Return {Function() New FormSeleccion(dm, "CLI", Nothing, user), Function() DE(user, False)}
     End Function
 
     ''' <summary>Opens f as a caller does (ShowDialog); act drives it, then it is closed if still open.
@@ -129,6 +156,20 @@ Public Class LookupListsTests
 #End Region
 
     <Fact>
+    Public Sub J1_Seleccion_ParameterAndSearchButtonNarrowTheList_DoubleClickReturnsTheRow()
+        Dim f As New FormSeleccion(dm, "CLI", "Zaragoza", "ANA")
+        Dim found As Integer
+        Dialog(f, Sub()
+                      Ctl(Of TextBox)(f, "tbTextToFind").Text = "o"
+                      Click(f, "SimpleButton1")
+                      found = View(f).RowCount
+                      DoubleClickRow(f, 0)
+                  End Sub)
+        Assert.Equal(1, found)
+        Assert.Equal("C003", f.ObjRetorno)
+    End Sub
+
+    <Fact>
     Public Sub J1_SeleccionDE_MultiSelect_FindAsYouTypeThenOkReturnsEveryCheckedRow()
         Dim f = DE("ANA", True, "Teruel")
         Dim found As Integer
@@ -139,12 +180,28 @@ Public Class LookupListsTests
                       found = View(f).RowCount
                       find.Text = ""
                       Pump(200)
-                      Rows(f).Rows(0).Selected = True
-                      Rows(f).Rows(1).Selected = True
+                      For Each row In {-1, -1, 0, 1}
+                          CheckBox(f, row)
+                      Next
                       Click(f, "btnOk")
                   End Sub)
         Assert.Equal(1, found)
         Assert.Equal({"C001", "C002"}, DirectCast(f.ObjRetorno, List(Of String)))
+    End Sub
+
+    <Fact>
+    Public Sub J2_Maintenance_ButtonsAndDoubleClickCallTheHostsOverridesWithTheRowsCode()
+        Dim f = Shown(New Mantenimiento(dm))
+        Assert.True(Ctl(Of Control)(f, "GRUPOBOTON").Visible)
+        Click(f, "btnNuevo")
+        Focus(f, 1)
+        Click(f, "btnEdit")
+        Click(f, "btnDelete")
+        DoubleClickRow(f, 1)
+        Assert.Equal({"nuevo", "editar C002", "borra C002", "doble C003"}, f.Calls)
+        Assert.Equal(2, View(f).RowCount)
+        f.Dispose()
+        Assert.Empty(said)
     End Sub
 
     <Fact>
@@ -205,7 +262,7 @@ Public Class LookupListsTests
     <Fact>
     Public Sub Dev_ParametersGoInQuoted()
         Run("INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLIQ', 'DEFAULT', 'SELECT CODCLI FROM CLIENTES WHERE NOMCLI = ''@PARM1@'' OR POBLACION = ''@PARM2@'' ORDER BY CODCLI', 'CODCLI', '')")
-        Dim f = Shown(New FormZalmetecSeleccionaDEV("CLIQ", dm, True, FormZalmetecSeleccionaDEV.modos.Seleccion, "ANA") With {.PARAMETRO1 = {"Muebles O'Neil", "Huesca"}})
+        Dim f = Shown(New FormSeleccionDE(dm, "CLIQ", "ANA", False, "Muebles O'Neil", "Huesca"))
         Assert.Empty(said)
         Assert.Equal({"C002", "C003"}, Enumerable.Range(0, 2).Select(Function(i) View(f).GetRowCellValue(i, "CODCLI")))
         f.Dispose()

@@ -43,6 +43,21 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "seleccion", "seleccionde"
+                ' Lookup lists (J1): seleccion <screen> [par] (FormSeleccion), seleccionde <screen> [multi] (FormSeleccionDE).
+                Dim lookupDm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
+                Dim screen As String = If(a.Length > 0, a(0), "CLIENTES")
+                Dim f As Form
+                If args(0).ToLowerInvariant() = "seleccion" Then
+                    f = New FormSeleccion(lookupDm, screen, If(a.Length > 1, a(1), Nothing), usuario)
+                Else
+                    f = New FormSeleccionDE(lookupDm, screen, Nothing, usuario, a.Length > 1 AndAlso a(1).ToLowerInvariant() = "multi")
+                End If
+                f.ShowDialog()
+                Dim chosen As Object = CObj(f).ObjRetorno
+                For Each v In If(TryCast(chosen, List(Of String)), New List(Of String) From {CStr(chosen)})
+                    Console.WriteLine("ObjRetorno: " & v)
+                Next
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1

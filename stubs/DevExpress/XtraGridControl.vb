@@ -361,6 +361,11 @@ Namespace DevExpress.XtraGrid
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             Dim ht = HitTest(e.X, e.Y)
+            If e.Button = MouseButtons.Left AndAlso IsCheckColumn(ht.ColumnIndex) Then
+                ' Mono's DataGridView selects the pressed row alone before it raises CellMouseDown, so the check cell is handled first.
+                OnCellMouseDown(New DataGridViewCellMouseEventArgs(ht.ColumnIndex, ht.RowIndex, e.X, e.Y, e))
+                Return
+            End If
             headerDown = ht.Type = DataGridViewHitTestType.ColumnHeader
             headerDownAt = e.Location
             If e.Button = MouseButtons.Right AndAlso ht.RowIndex >= 0 AndAlso Not Rows(ht.RowIndex).Selected Then
