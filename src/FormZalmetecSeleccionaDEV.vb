@@ -486,7 +486,7 @@ Public Class FormZalmetecSeleccionaDEV
             Dim raiz As XmlNode = docXml.DocumentElement
             count = raiz.ChildNodes.Count - 1
 
-            For i = 0 To count
+            For i = count To 0 Step -1
                 'Para cada columna del listado anterior
                 Dim nodo As XmlNode = raiz.ChildNodes(i)
                 If nodo IsNot Nothing AndAlso nodo.Attributes IsNot Nothing Then
