@@ -133,10 +133,10 @@ Public Class LookupListsTests
     End Function
 
     ''' <summary>Opens f as a caller does (ShowDialog); act drives it, then it is closed if still open.
-    ''' Other windows that open meanwhile are answered OK.</summary>
-    Private Function Dialog(ByVal f As Form, ByVal act As Action) As List(Of String)
+    ''' Other windows that open meanwhile are answered OK (and noted in said).</summary>
+    Private Sub Dialog(ByVal f As Form, ByVal act As Action)
         Dim err As Exception = Nothing
-        Dim said = WithModals(Sub(m)
+        said.AddRange(WithModals(Sub(m)
                                   If m IsNot f Then
                                       m.DialogResult = DialogResult.OK
                                       Return
@@ -148,11 +148,10 @@ Public Class LookupListsTests
                                       err = ex
                                   End Try
                                   If f.Visible Then f.Close()
-                              End Sub, Sub() f.ShowDialog())
+                              End Sub, Sub() f.ShowDialog()).Skip(1))
         f.Dispose()
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
-        Return said
-    End Function
+    End Sub
 #End Region
 
     <Fact>
@@ -167,6 +166,7 @@ Public Class LookupListsTests
                   End Sub)
         Assert.Equal(1, found)
         Assert.Equal("C003", f.ObjRetorno)
+        Assert.Empty(said)
     End Sub
 
     <Fact>
@@ -187,6 +187,7 @@ Public Class LookupListsTests
                   End Sub)
         Assert.Equal(1, found)
         Assert.Equal({"C001", "C002"}, DirectCast(f.ObjRetorno, List(Of String)))
+        Assert.Empty(said)
     End Sub
 
     <Fact>
