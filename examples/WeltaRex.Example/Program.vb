@@ -21,6 +21,9 @@ Public Module Program
         efConn = "metadata=res://*/Model.ZalmetecToolsV6.csdl|res://*/Model.ZalmetecToolsV6.ssdl|res://*/Model.ZalmetecToolsV6.msl;" &
                  "provider=System.Data.SqlClient;provider connection string=""" & sqlConn & "MultipleActiveResultSets=True"""
         usuario = s("Usuario")
+        ' The host's culture: the library's date texts are day-first.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(s("Cultura"))
+        Threading.Thread.CurrentThread.CurrentUICulture = Threading.Thread.CurrentThread.CurrentCulture
         Globalvar.codUsuario = usuario
 
         If args.Length = 0 Then
@@ -58,6 +61,58 @@ Public Module Program
                 For Each v In If(TryCast(chosen, List(Of String)), New List(Of String) From {CStr(chosen)})
                     Console.WriteLine("ObjRetorno: " & v)
                 Next
+            Case "licencias", "conexiones"
+                ' The host builds clsLicencia first. Under Mono its constructor creates the ZALMETEC_LIC database
+                ' through dm, then stops at WindowsIdentity.User, so the form is given Nothing: its grids show their
+                ' columns and no rows. What the forms' own code lets through (a dialog's Load meets the missing
+                ' licence object) is reported here, as a host does; without a handler Mono closes every form.
+                Dim dm = NewDataManager()
+                Dim lic As clsLicencia = Nothing
+                Try
+                    lic = New clsLicencia(dm, "12345", "Producto de ejemplo", sqlConn)
+                Catch ex As Exception
+                    Console.WriteLine("clsLicencia: " & ex.GetType().Name & ": " & ex.Message)
+                End Try
+                AddHandler Application.ThreadException,
+                    Sub(o, e)
+                        Console.WriteLine("error: " & e.Exception.GetType().Name & ": " & e.Exception.Message)
+                        MessageBox.Show(e.Exception.Message, "Error")
+                    End Sub
+                Dim f As Form
+                If args(0).ToLowerInvariant() = "licencias" Then f = New FormLicRegistra(dm, lic) Else f = New FormLicConexiones(dm, lic)
+                f.ShowDialog()
+                Console.WriteLine("closed")
+            ' J5, J6, J12: date-range controls, small dialogs, settings editor
+            Case "fechas"
+                Dim de As New Zalmetec_FechaDE(), lite As New Zalmetec_FechaDE_Lite(), ldx As New Zalmetec_Fecha_Lite_DevExpress()
+                Dim f As New Form With {.Text = "Fechas", .AutoSize = True}
+                Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True}
+                Dim ok As New Button With {.Text = "Aceptar", .DialogResult = DialogResult.OK}
+                panel.Controls.AddRange({de, lite, ldx, ok})
+                f.AcceptButton = ok
+                f.CancelButton = ok
+                f.Controls.Add(panel)
+                f.ShowDialog()
+                For Each c As Object In {de, lite, ldx}
+                    Console.WriteLine(c.GetType().Name & ": " & CDate(c.FechaInicial).ToShortDateString() & " - " & CDate(c.FechaFinal).ToShortDateString())
+                Next
+            Case "fecha"
+                Dim f As New FormEditFecha With {.Fecha = Today}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing"))
+            Case "fechaobs"
+                Dim f As New FormEditFechaObservaciones With {.Fecha = Today, .Observaciones = If(a.Length > 0, a(0), "")}
+                f.ShowDialog()
+                Console.WriteLine("Fecha: " & If(f.Fecha.HasValue, f.Fecha.Value.ToShortDateString(), "Nothing") & ", Observaciones: " & If(f.Observaciones, "Nothing"))
+            Case "memo"
+                Dim f As New FormEditMemo(If(a.Length > 0, a(0), "Texto de ejemplo"))
+                f.ShowDialog()
+                Console.WriteLine("objRetorno: " & If(f.objRetorno, "Nothing"))
+            Case "config"
+                Dim logged As Boolean = False
+                Dim f As New FormZalmetecConfigurador(NewDataManager(), logged)
+                f.ShowDialog()
+                Console.WriteLine("logged in: " & logged)
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
