@@ -43,6 +43,14 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            ' ---- J16, J18: stored reports, exports to Excel ----
+            Case "excel"
+                Dim file As String = If(a.Length > 0, a(0), Path.Combine(Path.GetTempPath(), "clientes.xls"))
+                Dim dm = NewDataManager()
+                dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, POBLACION, FECHAALTA FROM CLIENTES ORDER BY CODCLI"), file, False)
+                dm.CloseConnection()
+                Console.WriteLine("written: " & file)
+            ' ---- end J16, J18 ----
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
