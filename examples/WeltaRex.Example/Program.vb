@@ -44,6 +44,12 @@ Public Module Program
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
             ' ---- J16, J18: stored reports, exports to Excel ----
+            Case "report"
+                ' The entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
+                Dim cliente = New With {.CODCLI = "C001", .ANYO = 2024}
+                Dim f As New FormZalmetecViewReport(sqlConn, If(a.Length > 0, CInt(a(0)), 1), cliente, a.Length > 1 AndAlso a(1) = "print")
+                f.ShowDialog()
+                Console.WriteLine("closed: " & f.Text)
             Case "excel"
                 Dim file As String = If(a.Length > 0, a(0), Path.Combine(Path.GetTempPath(), "clientes.xls"))
                 Dim dm = NewDataManager()
