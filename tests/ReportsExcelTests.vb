@@ -1,7 +1,7 @@
 Imports NPOI.HSSF.UserModel
 Imports WeltaRex
 
-''' <summary>J16 (stored report viewer), J18 (exports to Excel).</summary>
+''' <summary>J16 (stored report viewer), J18 (exports to Excel), J19 (clsTools).</summary>
 Public Class ReportsExcelTests
 
     Private Shared Function TempFile(ByVal ext As String) As String
@@ -157,6 +157,18 @@ Public Class ReportsExcelTests
             Threading.Thread.CurrentThread.CurrentCulture = culture
             IO.File.Delete(file)
         End Try
+    End Sub
+
+    ' ---- J19: clsTools (its file helpers' own test is in ToolsTests) ----
+
+    <Fact>
+    Public Sub FileHelpers_AFailureIsShownAndTheCallerCarriesOn()
+        Dim t As New clsTools()
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "wrx-" & Guid.NewGuid().ToString("N"))
+        Dim count As Integer = -1
+        Dim said = UiTest.WithModals(AddressOf UiTest.Accept, Sub() count = t.Files_CuentaArchivos(dir))
+        Assert.Equal(0, count)
+        Assert.StartsWith("Error en Files_CuentaArchivos", Assert.Single(said))
     End Sub
 
 End Class
