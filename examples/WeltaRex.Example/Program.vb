@@ -61,6 +61,20 @@ Public Module Program
                 For Each v In If(TryCast(chosen, List(Of String)), New List(Of String) From {CStr(chosen)})
                     Console.WriteLine("ObjRetorno: " & v)
                 Next
+            ' ---- J16, J18: stored reports, exports to Excel ----
+            Case "report"
+                ' The entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
+                Dim cliente = New With {.CODCLI = "C001", .ANYO = 2024}
+                Dim f As New FormZalmetecViewReport(sqlConn, If(a.Length > 0, CInt(a(0)), 1), cliente, a.Length > 1 AndAlso a(1) = "print")
+                f.ShowDialog()
+                Console.WriteLine("closed: " & f.Text)
+            Case "excel"
+                Dim file As String = If(a.Length > 0, a(0), Path.Combine(Path.GetTempPath(), "clientes.xls"))
+                Dim dm = NewDataManager()
+                dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, POBLACION, FECHAALTA FROM CLIENTES ORDER BY CODCLI"), file, False)
+                dm.CloseConnection()
+                Console.WriteLine("written: " & file)
+            ' ---- end J16, J18 ----
             Case "licencias", "conexiones"
                 ' The host builds clsLicencia first. Under Mono its constructor creates the ZALMETEC_LIC database
                 ' through dm, then stops at WindowsIdentity.User, so the form is given Nothing: its grids show their
