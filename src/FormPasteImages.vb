@@ -248,7 +248,7 @@ Public Class FormPasteImages
             ruta = raiz + "\" + tipo + "\"
             tools.files_CreaCarpeta(ruta)
 
-            rutac = ruta + file.Substring(file.LastIndexOf("\") + 1)
+            rutac = ruta + file.Substring(file.LastIndexOfAny({"\"c, "/"c}) + 1)
             If tools.files_ExisteArchivo(rutac) Then
                 Dim respuesta As DialogResult = MessageBox.Show("Este archivo ya existe en la carpeta destino. Desea sobrescribirlo?", "Mover Archivo", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
 

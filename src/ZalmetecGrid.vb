@@ -165,7 +165,7 @@ Module ZalmetecGrid
                 ' set. An empty grid is not stored unless forced.
                 If grid.RowCount > 0 Then
                     oDataManager.ExecuteScalarQuery("insert into ZALMETEC_VISTASCONFIG (ZALMETEC_CODPAN, ZALMETEC_USER) values ('" & Replace(nombreConElQueGuardar, "'", "''") & "', '" & Replace(codUsuario, "'", "''") & "')", False)
-                    guardarGrid(grid, nombreConElQueGuardar, formulario)
+                    guardarGrid(grid, nombreConElQueGuardar, formulario, False, conect)
                 Else
                     If ForzarInsert Then
                         oDataManager.ExecuteScalarQuery("insert into ZALMETEC_VISTASCONFIG (ZALMETEC_CODPAN, ZALMETEC_USER) values ('" & Replace(nombreConElQueGuardar, "'", "''") & "', '" & Replace(codUsuario, "'", "''") & "')", False)

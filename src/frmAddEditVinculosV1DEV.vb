@@ -311,15 +311,15 @@ Public Class frmAddEditVinculosV1DEV
     End Sub
     ''' <summary>
     ''' Copies the file into raiz\tipo\ under its own name, e.g. raiz "C:\Docs\C7", tipo "FACT",
-    ''' file "D:\in\a.pdf" gives "C:\Docs\C7\FACT\a.pdf". A name with no backslash gives LastIndexOf
-    ''' -1, so the whole name is kept.
+    ''' file "D:\in\a.pdf" gives "C:\Docs\C7\FACT\a.pdf". A name with no "\" or "/" gives
+    ''' LastIndexOfAny -1, so the whole name is kept.
     ''' </summary>
     Private Function preparacarpetafinal(ByVal tipo As String, ByVal file As String) As String
         Try
             Dim nuevoarchivo As String
             Dim rutacarpeta As String = raiz & "\" & tipo & "\"
             tools.files_CreaCarpeta(rutacarpeta)
-            nuevoarchivo = rutacarpeta & file.Substring(file.LastIndexOf("\") + 1)
+            nuevoarchivo = rutacarpeta & file.Substring(file.LastIndexOfAny({"\"c, "/"c}) + 1)
             If tools.files_ExisteArchivo(nuevoarchivo) = True Then
                 Dim x = MessageBox.Show("Este archivo ya existe en la carpeta destino. Desea sobrescribirlo?", "Mover Archivo", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                 ' If the user declines, the existing file stays and its path is still returned and

@@ -367,7 +367,7 @@ Public Class grZalmetecGestionVinculos
         tools.files_CreaCarpeta(raizcompleta)
         ' The file keeps its name and only the folder changes. For example, "C:\tmp\a.pdf" with
         ' raiz "C:\Docs\7" and subfolder "FACT" gives "C:\Docs\7\FACT\a.pdf".
-        Dim archivoorigen As String = raizcompleta + file.Substring(file.LastIndexOf("\") + 1)
+        Dim archivoorigen As String = raizcompleta + file.Substring(file.LastIndexOfAny({"\"c, "/"c}) + 1)
         If pmove Then
             ' If the user declines to overwrite, nothing is moved. The returned path still names
             ' the file already in the destination, and that path is what gets stored.

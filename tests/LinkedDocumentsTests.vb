@@ -1,0 +1,367 @@
+' J7-J9: the documents linked to a record (ZALMETEC_VINCULCAB / VINCULTIP / VINCULDET), through the
+' V1 and V3 forms, their add/edit dialogs and the paste dialog, on the SQL Server stand-in and a
+' temporary folder. Programs the code starts (iexplore.exe, explorer.exe) are small scripts put
+' first on PATH that write what they were handed to a log. Mono 6.8 opens a document with
+' Process.Start only when the file itself can run (its xdg-open fallback gives up before starting
+' it), so the document linked in these tests is such a script: opened, it logs its own path.
+Imports System.Diagnostics
+Imports System.Windows.Forms
+Imports WeltaRex
+Imports Zalmetec
+
+Public Class LinkedDocumentsTests
+    Implements IDisposable
+
+    Private ReadOnly conn As String
+    Private ReadOnly tmp As String = Path.Combine(Path.GetTempPath(), "wrx-links-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Private ReadOnly oldConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+
+    ''' <summary>The record's folder: the root of VINCULCAB.RUTA plus CLIENTES.CARPETA of C001.</summary>
+    Private ReadOnly Property Folder As String
+        Get
+            Return Path.Combine(tmp, "docs", "C001")
+        End Get
+    End Property
+
+    Private ReadOnly Property Log As String
+        Get
+            Return Path.Combine(tmp, "opened.log")
+        End Get
+    End Property
+
+    Public Sub New()
+        conn = ConnectionString(CreateSchemaDatabase("LNK"))
+        ' The root ends in "/" before the "\@@CARPETA" segment the code splits on, so the folder
+        ' survives Mono's shell-style splitting of the arguments handed to explorer.exe.
+        Rows("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, CARPETA varchar(255) NULL);" &
+             "INSERT INTO CLIENTES VALUES ('C001', ' C001 ');" &
+             "INSERT INTO ZALMETEC_VINCULCAB (ZALMETEC_MANTENIMIENTO, ZALMETEC_CAMPOCLAVEMANT, ZALMETEC_RUTA) VALUES ('CLIENTES', 'CODCLI', '" & tmp & "/docs/\@@CARPETA@@');" &
+             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Docs', 'Documentos', 'FIC');" &
+             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Fotos', 'Imagenes', 'FIC');" &
+             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Carpetas', 'Carpeta', 'CAR');" &
+             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Web', 'URL', 'WEB');" &
+             "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('S3I_VINCULTIP', 'Imagenes');" &
+             "CREATE TABLE VINCULOS (IDENT varchar(20), IDENTHIJO varchar(255), TIPO varchar(20), TIPOHIJO varchar(20), FECHA datetime NULL, ZALMETEC_ONLINE varchar(1) NULL);" &
+             "INSERT INTO VINCULOS VALUES ('C001', '/srv/a3/contrato.pdf', 'CLIENTES', 'FICHERO', NULL, NULL);")
+        Dim bin = Path.Combine(tmp, "bin")
+        Directory.CreateDirectory(bin)
+        For Each p In {"iexplore.exe", "explorer.exe"}
+            Script(Path.Combine(bin, p), "echo """ & p & " $*"" >> '" & Log & "'")
+        Next
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(tmp, "config"))
+        Globalvar.codUsuario = "ANA"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", oldPath)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldConfig)
+        Try
+            Directory.Delete(tmp, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+#Region "Helpers"
+    ''' <summary>Runs SQL on the test database; the rows of its first result, if any.</summary>
+    Private Function Rows(sql As String) As DataRowCollection
+        Dim dm As New clsDataManager(conn, clsDataManager.providerType.SqlClient)
+        dm.OpenConnection()
+        Try
+            Dim ds = dm.ExecuteQueryDS(sql, False)
+            Return If(ds.Tables.Count > 0, ds.Tables(0).Rows, Nothing)
+        Finally
+            dm.CloseConnection()
+        End Try
+    End Function
+
+    ''' <summary>Writes an executable shell script.</summary>
+    Private Shared Sub Script(file As String, body As String)
+        IO.File.WriteAllText(file, "#!/bin/sh" & vbLf & body & vbLf)
+        Process.Start(New ProcessStartInfo("chmod", "+x '" & file & "'") With {.UseShellExecute = False}).WaitForExit()
+    End Sub
+
+    ''' <summary>A document to link: a script that, opened, logs the path it was opened by.</summary>
+    Private Function Document(name As String) As String
+        Dim dir = Path.Combine(tmp, "in")
+        Directory.CreateDirectory(dir)
+        Dim file = Path.Combine(dir, name)
+        Script(file, "echo ""open $(readlink -f ""$0"")"" >> '" & Log & "'")
+        Return file
+    End Function
+
+    ''' <summary>The lines the started programs logged (waits a little for them).</summary>
+    Private Function Opened(count As Integer) As String()
+        Dim until = DateTime.Now.AddSeconds(5)
+        Do
+            Pump(50)
+            Dim lines = If(IO.File.Exists(Log), IO.File.ReadAllLines(Log), New String() {})
+            If lines.Length >= count OrElse DateTime.Now > until Then Return lines
+        Loop
+    End Function
+
+    ''' <summary>Mono's file name for a stored path (the code builds paths with "\").</summary>
+    Private Shared Function Real(stored As String) As String
+        Return Path.GetFullPath(stored.Replace("\", "/"))
+    End Function
+
+    ''' <summary>Focuses the grid row whose link has this description.</summary>
+    Private Shared Sub Focus(view As DevExpress.XtraGrid.Views.Grid.GridView, descripcion As String)
+        For h = 0 To view.RowCount - 1
+            If CType(view.GetRow(h), v10ZalmetecModel.ZALMETEC_VINCULDET).ZALMETEC_DESCRIPCION = descripcion Then
+                view.FocusedRowHandle = h
+                Return
+            End If
+        Next
+        Throw New InvalidOperationException("no row " & descripcion)
+    End Sub
+
+    ''' <summary>Raises a control's own event method (OnDoubleClick, OnDragDrop...), as the mouse does.</summary>
+    Private Shared Sub Invoke(c As Control, method As String, e As EventArgs)
+        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>Double-clicks the grid's rows.</summary>
+    Private Shared Sub DoubleClick(grid As DevExpress.XtraGrid.GridControl)
+        Invoke(grid.Controls.OfType(Of DataGridView)().Single(), "OnDoubleClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' Runs action; the dialog of type T that it opens is handed to answer, which closes it; message
+    ''' boxes get reply. Returns the messages' texts. A failure in answer closes the dialog and is
+    ''' thrown afterwards.
+    ''' </summary>
+    Private Shared Function Fill(Of T As Form)(answer As Action(Of T), action As Action, Optional reply As DialogResult = DialogResult.OK) As List(Of String)
+        Dim failed As Exception = Nothing
+        Dim dialogs As New List(Of Integer)
+        Dim n = 0
+        Dim said = WithModals(Sub(m)
+                                  Dim d = TryCast(m, T)
+                                  If d Is Nothing Then
+                                      m.DialogResult = reply
+                                  Else
+                                      dialogs.Add(n)
+                                      Try
+                                          answer(d)
+                                      Catch ex As Exception
+                                          failed = ex
+                                          d.Close()
+                                      End Try
+                                  End If
+                                  n += 1
+                              End Sub, action)
+        If failed IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failed).Throw()
+        Return said.Where(Function(x, i) Not dialogs.Contains(i)).ToList()
+    End Function
+
+    ''' <summary>Shows the form as a host does (no message may come up while it loads), runs body, closes it.</summary>
+    Private Shared Sub Show(f As Form, body As Action)
+        Try
+            Assert.Empty(WithModals(AddressOf Accept, Sub()
+                                                          f.Show()
+                                                          Pump()
+                                                      End Sub))
+            body()
+        Finally
+            f.Close()
+            f.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Eliminar on the link with this description, answered Yes: its row leaves the table and the grid, its file stays.</summary>
+    Private Sub Delete(view As DevExpress.XtraGrid.Views.Grid.GridView, descripcion As String, item As ToolStripItem, file As String)
+        Focus(view, descripcion)
+        Dim before = view.RowCount
+        WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() item.PerformClick())
+        Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET WHERE ZALMETEC_DESCRIPCION = '" & descripcion & "'"))
+        Assert.Equal(before - 1, view.RowCount)
+        Assert.True(IO.File.Exists(file))
+    End Sub
+#End Region
+
+    <Fact>
+    Public Sub V1_AddsOpensEditsAndDeletesLinks()
+        Dim plano = Document("plano.pdf")
+        Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
+        Show(f, Sub()
+            ' "Añadir archivo" copies a file into the record's folder, under its type's sub-folder;
+            ' a web link (type "URL") is stored as typed.
+            Dim searchable As New List(Of Boolean)
+            For Each t In {({"Documentos", "Plano", plano}), ({"URL", "Ficha", "http://www.example.com/ficha?c=C001"})}
+                Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
+                                                                   d.cbtipos.EditValue = t(0)
+                                                                   searchable.Add(d.butSearch.Enabled)
+                                                                   d.txtDescripcion.Text = t(1)
+                                                                   d.txtArchivo.Text = t(2)
+                                                                   d.buttGrabar.PerformClick()
+                                                               End Sub, Sub() f.buttNuevo.PerformClick()))
+            Next
+            Assert.Equal({True, False}, searchable)
+            Dim stored = Path.Combine(Folder, "Docs", "plano.pdf")
+            Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO, ZALMETEC_CLAVE, ZALMETEC_USER FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
+            Assert.Equal({"1", stored, "Documentos", "C001", "ANA"}, {r(0)(0).ToString(), Real(r(0)(1)), r(0)(2), r(0)(3), r(0)(4)})
+            Assert.Equal("http://www.example.com/ficha?c=C001", r(1)(1))
+            Assert.True(IO.File.Exists(stored))
+            Assert.True(IO.File.Exists(plano))
+            Assert.Equal(2, f.GridViewVinculos.RowCount)
+
+            ' Double-click opens the file, or the address in iexplore.exe; the menu opens its folder.
+            Focus(f.GridViewVinculos, "Plano")
+            DoubleClick(f.GridControlVinculos)
+            f.AbrirCarpetaRaizToolStripMenuItem.PerformClick()
+            Focus(f.GridViewVinculos, "Ficha")
+            DoubleClick(f.GridControlVinculos)
+            Assert.Equal({"explorer.exe /n,/e," & Path.Combine(Folder, "Docs"), "iexplore.exe http://www.example.com/ficha?c=C001", "open " & stored},
+                         Opened(3).OrderBy(Function(x) x))
+
+            ' Editar shows the link; a new description is saved.
+            Focus(f.GridViewVinculos, "Plano")
+            Dim tipo As Object = Nothing
+            Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
+                                                  tipo = d.cbtipos.EditValue
+                                                  d.txtDescripcion.Text = "Plano nuevo"
+                                                  d.buttGrabar.PerformClick()
+                                              End Sub, Sub() f.EditarToolStripMenuItem.PerformClick())
+            Assert.Equal("Documentos", tipo)
+            Assert.Equal("Plano nuevo", Rows("SELECT ZALMETEC_DESCRIPCION FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 1")(0)(0))
+
+            Delete(f.GridViewVinculos, "Plano nuevo", f.EliminarToolStripMenuItem, stored)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub V1_DroppedFileOpensTheAddDialogWithTheConfiguredType()
+        Dim foto = Document("foto.jpg")
+        Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
+        Show(f, Sub()
+            Dim rowsView = f.GridControlVinculos.Controls.OfType(Of DataGridView)().Single()
+            Dim drag = Function(files As String()) New DragEventArgs(New DataObject(DataFormats.FileDrop, files), 0, 10, 10, DragDropEffects.All, DragDropEffects.None)
+            Dim over = drag({foto, foto})
+            Invoke(rowsView, "OnDragOver", over)
+            Assert.Equal(DragDropEffects.None, over.Effect)
+            over = drag({foto})
+            Invoke(rowsView, "OnDragOver", over)
+            Assert.Equal(DragDropEffects.All, over.Effect)
+            Dim shown As String() = Nothing
+            Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
+                                                               shown = {d.txtArchivo.Text, d.cbtipos.EditValue}
+                                                               d.txtDescripcion.Text = "Fachada"
+                                                               d.buttGrabar.PerformClick()
+                                                           End Sub, Sub() Invoke(rowsView, "OnDragDrop", drag({foto}))))
+            Assert.Equal({foto, "Imagenes"}, shown)
+            Dim r = Rows("SELECT ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO FROM ZALMETEC_VINCULDET")
+            Assert.Equal({Path.Combine(Folder, "Fotos", "foto.jpg"), "Imagenes"}, {Real(r(0)(0)), r(0)(1)})
+            Assert.True(IO.File.Exists(Path.Combine(Folder, "Fotos", "foto.jpg")))
+            Assert.Equal(1, f.GridViewVinculos.RowCount)
+        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' J8. Mono's clipboard gives no images, so the image goes into the editor through its
+    ''' document, where a paste puts it.
+    ''' </summary>
+    <Fact>
+    Public Sub PastedImageAndTextAreSavedAsPdfAndLinked()
+        Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
+        Show(f, Sub()
+            Assert.Empty(Fill(Of FormPasteImages)(Sub(p)
+                                                       p.richcontrol.Text = "Averia en la puerta" & vbLf
+                                                       Using bmp As New Drawing.Bitmap(40, 30), ms As New MemoryStream()
+                                                           bmp.Save(ms, Drawing.Imaging.ImageFormat.Png)
+                                                           p.richcontrol.Document.Images.Insert(p.richcontrol.Document.Range.End, DevExpress.XtraRichEdit.API.Native.DocumentImageSource.FromStream(ms))
+                                                       End Using
+                                                       p.txtDescripcion.Text = "Averia"
+                                                       p.buttguardar.PerformClick()
+                                                   End Sub, Sub() f.buttAñadirConImagen.PerformClick()))
+            Dim pdf = Path.Combine(Folder, "Fotos", "Averia.pdf")
+            Dim r = Rows("SELECT ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION FROM ZALMETEC_VINCULDET")
+            Assert.Equal({pdf, "Imagenes", "Averia"}, {Real(r(0)(0)), r(0)(1), r(0)(2)})
+            Dim content = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(pdf))
+            Assert.StartsWith("%PDF", content)
+            Assert.Contains("/Subtype/Image/", content)
+            Assert.False(IO.File.Exists(Path.Combine(tmp, "config", "BriletorDocs", "Averia.pdf")))
+            Assert.Equal(1, f.GridViewVinculos.RowCount)
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub V3_ListsBothKindsAddsThreeTypesOpensEditsAndDeletes()
+        Dim informe = Document("informe.pdf")
+        Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
+        Show(f, Sub()
+            Assert.Equal(1, f.GridViewVinculos.RowCount)
+            ' Añadir stores the path as given, whatever the type; nothing is copied.
+            Dim searchable As New List(Of Boolean)
+            For Each t In {({"Documentos", "Informe", informe}), ({"Carpeta", "Expediente", Path.Combine(tmp, "in")}), ({"URL", "Ficha", "http://www.example.com/c001"})}
+                Assert.Empty(Fill(Of frmAddEditVinculosV3DEV)(Sub(d)
+                                                                   d.cbtipos.EditValue = t(0)
+                                                                   searchable.Add(d.butSearch.Enabled)
+                                                                   d.txtDescripcion.Text = t(1)
+                                                                   d.txtArchivo.Text = t(2)
+                                                                   d.buttGrabar.PerformClick()
+                                                               End Sub, Sub() f.buttNuevo.PerformClick()))
+            Next
+            Assert.Equal({True, True, False}, searchable)
+            Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_TIPOARCHIVO, ZALMETEC_NOMBREARCHIVO, ZALMETEC_USER FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
+            Assert.Equal({"1 Documentos " & informe & " ANA", "2 Carpeta " & Path.Combine(tmp, "in") & " ANA", "3 URL http://www.example.com/c001 ANA"},
+                         r.Cast(Of DataRow)().Select(Function(x) String.Join(" ", x.ItemArray)))
+            Assert.False(Directory.Exists(Folder))
+            Assert.Equal(4, f.GridViewVinculos.RowCount)
+
+            ' Double-click opens a file with Process.Start and an address in iexplore.exe.
+            Focus(f.GridViewVinculos, "Informe")
+            DoubleClick(f.GridControlVinculos)
+            Focus(f.GridViewVinculos, "Ficha")
+            DoubleClick(f.GridControlVinculos)
+            Assert.Equal({"iexplore.exe http://www.example.com/c001", "open " & informe}, Opened(2).OrderBy(Function(x) x))
+
+            ' Editar changes the stored path; the host's own rows can be neither edited nor deleted.
+            Focus(f.GridViewVinculos, "Expediente")
+            Dim shown As String = Nothing
+            Assert.Empty(Fill(Of frmAddEditVinculosV3DEV)(Sub(d)
+                                                               shown = d.txtArchivo.Text
+                                                               d.txtArchivo.Text = tmp
+                                                               d.buttGrabar.PerformClick()
+                                                           End Sub, Sub() f.EditarToolStripMenuItem.PerformClick()))
+            Assert.Equal(Path.Combine(tmp, "in"), shown)
+            Assert.Equal(tmp, Rows("SELECT ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 2")(0)(0))
+            Focus(f.GridViewVinculos, "Vinculos A3ERP")
+            Assert.Contains("No se puede editar un vinculo de a3erp", WithModals(AddressOf Accept, Sub() f.EditarToolStripMenuItem.PerformClick()).Single())
+            Assert.Contains("No se puede eliminar un vinculo de a3erp", WithModals(AddressOf Accept, Sub() f.EliminarToolStripMenuItem1.PerformClick()).Single())
+            Assert.Equal(1, Rows("SELECT * FROM VINCULOS").Count)
+
+            Delete(f.GridViewVinculos, "Informe", f.EliminarToolStripMenuItem1, informe)
+        End Sub)
+    End Sub
+
+    ''' <summary>J9: own links keep the flag in ZALMETEC_VINCULDET, the host's in VINCULOS.</summary>
+    <Fact>
+    Public Sub V3_MarksAndUnmarksLinksForThePortalInBothTables()
+        Rows("INSERT INTO ZALMETEC_VINCULDET (ZALMETEC_ID, ZALMETEC_CLAVE, ZALMETEC_MANTENIMIENTO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION, ZALMETEC_NOMBREARCHIVO, ZALMETEC_USER, ZALMETEC_FECHAALTA) " &
+             "VALUES (7, 'C001', 'CLIENTES', 'Documentos', 'Oferta', '/srv/docs/oferta.pdf', 'ANA', '2025-05-02')")
+        Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
+        Dim stored = Function() Rows("SELECT ZALMETEC_ONLINE FROM ZALMETEC_VINCULDET")(0)(0).ToString() & Rows("SELECT ZALMETEC_ONLINE FROM VINCULOS")(0)(0).ToString()
+        Dim shown = Function() String.Concat({"Oferta", "Vinculos A3ERP"}.Select(Function(d)
+                                                                                    Focus(f.GridViewVinculos, d)
+                                                                                    Return If(CType(f.GridViewVinculos.GetFocusedRow(), v10ZalmetecModel.ZALMETEC_VINCULDET).VisibleOnline, "T", "F")
+                                                                                End Function))
+        Show(f, Sub()
+            Assert.Equal("FF", shown())
+            For Each d In {"Oferta", "Vinculos A3ERP"}
+                Focus(f.GridViewVinculos, d)
+                f.MarcarVisibleIntranetToolStripMenuItem.PerformClick()
+            Next
+            Assert.Equal("TT", stored())
+            Assert.Equal("TT", shown())
+            Focus(f.GridViewVinculos, "Vinculos A3ERP")
+            f.DesmarcarVisibleIntranetToolStripMenuItem.PerformClick()
+            Assert.Equal("TF", stored())
+            Focus(f.GridViewVinculos, "Oferta")
+            f.DesmarcarVisibleIntranetToolStripMenuItem.PerformClick()
+            Assert.Equal("FF", stored())
+            Assert.Equal("FF", shown())
+        End Sub)
+    End Sub
+
+End Class
