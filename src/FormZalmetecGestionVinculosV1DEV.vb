@@ -69,8 +69,8 @@ Public Class FormZalmetecGestionVinculosV1DEV
                 vinculo.ZALMETEC_NOMBREARCHIVO = row(1)
                 vinculo.ZALMETEC_TIPOARCHIVO = row(2)
                 vinculo.ZALMETEC_DESCRIPCION = row(3)
-                vinculo.ZALMETEC_USER = row(4)
-                vinculo.ZALMETEC_FECHAALTA = row(5)
+                vinculo.ZALMETEC_USER = If(IsDBNull(row(4)), Nothing, row(4))
+                vinculo.ZALMETEC_FECHAALTA = If(IsDBNull(row(5)), Nothing, row(5))
                 ' Keeps only the text after the last backslash. For example, "C:\docs\plano.pdf"
                 ' shows as "plano.pdf". With no backslash, LastIndexOf gives -1, so the whole
                 ' value is kept and web addresses show in full.

@@ -128,8 +128,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
                 obj.ZALMETEC_NOMBREARCHIVO = rw(1)
                 obj.ZALMETEC_TIPOARCHIVO = rw(2)
                 obj.ZALMETEC_DESCRIPCION = rw(3)
-                obj.ZALMETEC_USER = rw(4)
-                obj.ZALMETEC_FECHAALTA = rw(5)
+                obj.ZALMETEC_USER = If(IsDBNull(rw(4)), Nothing, rw(4))
+                obj.ZALMETEC_FECHAALTA = If(IsDBNull(rw(5)), Nothing, rw(5))
                 ' Keeps the text after the last backslash, e.g. "C:\docs\plan.pdf" gives
                 ' "plan.pdf". With no backslash, LastIndexOf gives -1, so the whole name is kept.
                 obj.NombreAcortado = rw(1).Substring(rw(1).LastIndexOf("\") + 1)

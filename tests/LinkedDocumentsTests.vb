@@ -364,4 +364,15 @@ Public Class LinkedDocumentsTests
         End Sub)
     End Sub
 
+    ''' <summary>A link stored with no user or date (the control stores no user when its host gives none) is listed.</summary>
+    <Fact>
+    Public Sub V1AndV3_ListLinksStoredWithoutUserOrDate()
+        Rows("INSERT INTO ZALMETEC_VINCULDET (ZALMETEC_ID, ZALMETEC_CLAVE, ZALMETEC_MANTENIMIENTO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION, ZALMETEC_NOMBREARCHIVO) " &
+             "VALUES (3, 'C001', 'CLIENTES', 'Documentos', 'Acta', '/srv/docs/acta.pdf')")
+        Dim v1 As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
+        Show(v1, Sub() Assert.Equal(1, v1.GridViewVinculos.RowCount))
+        Dim v3 As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
+        Show(v3, Sub() Assert.Equal(2, v3.GridViewVinculos.RowCount))
+    End Sub
+
 End Class

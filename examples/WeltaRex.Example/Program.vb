@@ -43,6 +43,14 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "vinculosv1"
+                ' J7, J8: the documents linked to a customer (first argument, C001 by default).
+                Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, "", usuario)
+                f.ShowDialog()
+            Case "vinculosv3"
+                ' J7, J9: the same with the host's VINCULOS rows and the portal flag.
+                Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, usuario)
+                f.ShowDialog()
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
