@@ -12,7 +12,8 @@ Imports Zalmetec
 Public Class LinkedDocumentsTests
     Implements IDisposable
 
-    Private ReadOnly conn As String
+    Private ReadOnly db As String = CreateSchemaDatabase("LNK")
+    Private ReadOnly conn As String = ConnectionString(db)
     Private ReadOnly tmp As String = Path.Combine(Path.GetTempPath(), "wrx-links-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
     Private ReadOnly oldConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
@@ -31,7 +32,6 @@ Public Class LinkedDocumentsTests
     End Property
 
     Public Sub New()
-        conn = ConnectionString(CreateSchemaDatabase("LNK"))
         ' The root ends in "/" before the "\@@CARPETA" segment the code splits on, so the folder
         ' survives Mono's shell-style splitting of the arguments handed to explorer.exe.
         Rows("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, CARPETA varchar(255) NULL);" &
@@ -119,7 +119,7 @@ Public Class LinkedDocumentsTests
 
     ''' <summary>Raises a control's own event method (OnDoubleClick, OnDragDrop...), as the mouse does.</summary>
     Private Shared Sub Invoke(c As Control, method As String, e As EventArgs)
-        GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     ''' <summary>Double-clicks the grid's rows.</summary>
@@ -373,6 +373,111 @@ Public Class LinkedDocumentsTests
         Show(v1, Sub() Assert.Equal(1, v1.GridViewVinculos.RowCount))
         Dim v3 As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
         Show(v3, Sub() Assert.Equal(2, v3.GridViewVinculos.RowCount))
+    End Sub
+
+    ''' <summary>The control on a host form, set to customer C001.</summary>
+    Private Function Control(Optional key As String = "C001", Optional path As String = "") As grZalmetecGestionVinculos
+        Dim c As New grZalmetecGestionVinculos With {.Dock = DockStyle.Fill}
+        Dim host As New Form With {.ClientSize = New Drawing.Size(700, 500)}
+        host.Controls.Add(c)
+        c.setdc("CLIENTES", key, EntityConnectionString(db), "ANA", path)
+        Return c
+    End Function
+
+    ''' <summary>Clicks the control's grid cell that shows this text (it becomes current, its row selected).</summary>
+    Private Shared Function ClickCell(c As grZalmetecGestionVinculos, text As String) As DataGridViewCell
+        Pump()
+        Dim v = c.GRIDCABE.Controls.OfType(Of DataGridView)().Single()
+        v.CurrentCell = v.Rows.Cast(Of DataGridViewRow)().SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)()).First(Function(x) Equals(x.Value, text))
+        Return v.CurrentCell
+    End Function
+
+    Private Shared Sub DoubleClickCell(c As grZalmetecGestionVinculos, text As String)
+        Dim cell = ClickCell(c, text)
+        Invoke(cell.DataGridView, "OnCellDoubleClick", New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex))
+    End Sub
+
+    <Fact>
+    Public Sub Control_MovesAFileInOpensEditsAndDeletesIt()
+        Dim plano = Document("plano.pdf")
+        Dim c = Control()
+        Show(c.ParentForm, Sub()
+            ' BTALTA opens the panel; BTGRABA moves the file into the record's folder.
+            c.BTALTA.PerformClick()
+            Assert.Equal({"Carpeta", "Documentos", "Imagenes", "URL"}, c.CBTIPO.Items.Cast(Of Object)().Select(Function(x) CStr(x.CODIGO)).OrderBy(Function(x) x))
+            c.CBTIPO.SelectedValue = "Documentos"
+            c.TBDESCRIP.TextBoxArea.Text = "Plano"
+            c.TBFILE.TextBoxArea.Text = plano
+            c.BTGRABA.PerformClick()
+            Dim stored = Path.Combine(Folder, "Docs", "plano.pdf")
+            Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO, ZALMETEC_CLAVE, ZALMETEC_USER FROM ZALMETEC_VINCULDET")
+            Assert.Equal({"1", stored, "Documentos", "C001", "ANA"}, {r(0)(0).ToString(), Real(r(0)(1)), r(0)(2), r(0)(3), r(0)(4)})
+            Assert.True(IO.File.Exists(stored))
+            Assert.False(IO.File.Exists(plano))
+            Assert.False(c.PANEL.Visible)
+            Assert.Equal(1, c.GRIDCABE.DataRows.Count)
+
+            ' The file-name cell opens the file; BTRAIZ opens the record's folder.
+            DoubleClickCell(c, r(0)(1))
+            c.BTRAIZ.PerformClick()
+            Assert.Equal({"explorer.exe /n,/e," & Folder, "open " & stored}, Opened(2).OrderBy(Function(x) x))
+
+            ' Another cell loads the link into the panel; BTGRABA saves description and type only.
+            DoubleClickCell(c, "Plano")
+            Assert.Equal(r(0)(1), c.TBFILE.TextBoxArea.Text)
+            c.TBDESCRIP.TextBoxArea.Text = "Plano firmado"
+            c.CBTIPO.SelectedValue = "Imagenes"
+            c.BTGRABA.PerformClick()
+            r = Rows("SELECT ZALMETEC_DESCRIPCION, ZALMETEC_TIPOARCHIVO, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET")
+            Assert.Equal({"Plano firmado", "Imagenes", stored}, {r(0)(0), r(0)(1), Real(r(0)(2))})
+
+            ' BTBORRA, answered Yes, deletes the row; the file stays.
+            ClickCell(c, "Plano firmado")
+            WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() c.BTBORRA.PerformClick())
+            Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET"))
+            Assert.Equal(0, c.GRIDCABE.DataRows.Count)
+            Assert.True(IO.File.Exists(stored))
+            ' With no row left, BTBORRA does nothing.
+            Assert.Empty(WithModals(AddressOf Accept, Sub() c.BTBORRA.PerformClick()))
+        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The root folder: RUTA's last segment names the record's column (its value trimmed), or the
+    ''' path the host gives is put under RUTA unless it holds it already.
+    ''' </summary>
+    <Fact>
+    Public Sub RootFolderComesFromTheColumnNamedInRuta()
+        Rows("INSERT INTO CLIENTES VALUES ('O''B', 'OBRIEN')")
+        Assert.Equal(Folder, Real(Control().raiz))
+        Assert.Equal(Path.Combine(tmp, "docs", "OBRIEN"), Real(Control("O'B").raiz))
+        Dim ruta = tmp & "/docs/\@@CARPETA@@"
+        Assert.Equal(ruta & "\extra", Control(path:="\extra").raiz)
+        Assert.Equal(ruta & "\extra", Control(path:=ruta & "\extra").raiz)
+        Dim c As grZalmetecGestionVinculos = Nothing
+        Dim said = WithModals(AddressOf Accept, Sub() c = Control("C999"))
+        Assert.Contains("Error en consulta de directorio raiz", said.Single())
+        Assert.Null(c.raiz)
+    End Sub
+
+    ''' <summary>
+    ''' A new link's id is the highest of the whole table plus one (1 in an empty table); its file
+    ''' goes into the type's sub-folder, or straight into the root when the type has no row.
+    ''' </summary>
+    <Fact>
+    Public Sub NewLinkTakesNextIdAndItsTypesSubFolder()
+        Dim c = Control()
+        Dim foto = Document("foto.jpg")
+        c.AltaArchivo("Foto", "", foto, "Imagenes", False)
+        Rows("UPDATE ZALMETEC_VINCULDET SET ZALMETEC_CLAVE = 'C002', ZALMETEC_ID = 41")
+        c.AltaArchivo("Otro", "", foto, "Otros", True)
+        Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
+        Assert.Equal({"41 " & Path.Combine(Folder, "Fotos", "foto.jpg"), "42 " & Path.Combine(Folder, "foto.jpg")},
+                     r.Cast(Of DataRow)().Select(Function(x) x(0).ToString() & " " & Real(x(1))))
+        Assert.Equal("Fotos", c.getSubCarpetaFromTipo("Imagenes"))
+        Assert.True(IO.File.Exists(Path.Combine(Folder, "foto.jpg")))
+        Assert.False(IO.File.Exists(foto))
+        c.ParentForm.Dispose()
     End Sub
 
 End Class

@@ -43,6 +43,14 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "vinculos"
+                ' J7: the linked-documents control on a host form, set to a customer (C001 by default).
+                Dim f As New Form With {.Text = "Vinculos", .ClientSize = New Drawing.Size(720, 485)}
+                Dim c As New grZalmetecGestionVinculos With {.Dock = DockStyle.Fill}
+                f.Controls.Add(c)
+                c.setdc("CLIENTES", If(a.Length > 0, a(0), "C001"), efConn, usuario)
+                f.ShowDialog()
+                Console.WriteLine("folder: " & c.raiz)
             Case "vinculosv1"
                 ' J7, J8: the documents linked to a customer (first argument, C001 by default).
                 Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, "", usuario)
