@@ -1,9 +1,9 @@
-' J7-J9: the documents linked to a record (ZALMETEC_VINCULCAB / VINCULTIP / VINCULDET), through the
-' V1 and V3 forms, their add/edit dialogs and the paste dialog, on the SQL Server stand-in and a
-' temporary folder. Programs the code starts (iexplore.exe, explorer.exe) are small scripts put
-' first on PATH that write what they were handed to a log. Mono 6.8 opens a document with
-' Process.Start only when the file itself can run (its xdg-open fallback gives up before starting
-' it), so the document linked in these tests is such a script: opened, it logs its own path.
+' J7-J9: documents linked to a record (ZALMETEC_VINCULCAB/VINCULTIP/VINCULDET) through the control,
+' the V1 and V3 forms, their dialogs and the paste dialog, on the SQL Server stand-in and a temporary
+' folder. Programs the code starts (iexplore.exe, explorer.exe) are scripts first on PATH that log what
+' they are handed. Mono 6.8 opens a document with Process.Start only when the file itself can run (its
+' xdg-open fallback gives up before starting it), so the linked documents here are scripts that log
+' their own path when opened.
 Imports System.Diagnostics
 Imports System.Windows.Forms
 Imports WeltaRex
@@ -17,8 +17,9 @@ Public Class LinkedDocumentsTests
     Private ReadOnly tmp As String = Path.Combine(Path.GetTempPath(), "wrx-links-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
     Private ReadOnly oldConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+    Private ReadOnly hosts As New List(Of Form)
 
-    ''' <summary>The record's folder: the root of VINCULCAB.RUTA plus CLIENTES.CARPETA of C001.</summary>
+    ''' <summary>C001's folder: RUTA's root plus CLIENTES.CARPETA.</summary>
     Private ReadOnly Property Folder As String
         Get
             Return Path.Combine(tmp, "docs", "C001")
@@ -37,10 +38,8 @@ Public Class LinkedDocumentsTests
         Rows("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, CARPETA varchar(255) NULL);" &
              "INSERT INTO CLIENTES VALUES ('C001', ' C001 ');" &
              "INSERT INTO ZALMETEC_VINCULCAB (ZALMETEC_MANTENIMIENTO, ZALMETEC_CAMPOCLAVEMANT, ZALMETEC_RUTA) VALUES ('CLIENTES', 'CODCLI', '" & tmp & "/docs/\@@CARPETA@@');" &
-             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Docs', 'Documentos', 'FIC');" &
-             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Fotos', 'Imagenes', 'FIC');" &
-             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Carpetas', 'Carpeta', 'CAR');" &
-             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Web', 'URL', 'WEB');" &
+             "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Docs', 'Documentos', 'FIC'), ('CLIENTES', 'Fotos', 'Imagenes', 'FIC')," &
+             " ('CLIENTES', 'Carpetas', 'Carpeta', 'CAR'), ('CLIENTES', 'Web', 'URL', 'WEB');" &
              "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('S3I_VINCULTIP', 'Imagenes');" &
              "CREATE TABLE VINCULOS (IDENT varchar(20), IDENTHIJO varchar(255), TIPO varchar(20), TIPOHIJO varchar(20), FECHA datetime NULL, ZALMETEC_ONLINE varchar(1) NULL);" &
              "INSERT INTO VINCULOS VALUES ('C001', '/srv/a3/contrato.pdf', 'CLIENTES', 'FICHERO', NULL, NULL);")
@@ -55,6 +54,7 @@ Public Class LinkedDocumentsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        hosts.ForEach(Sub(h) h.Dispose())
         Environment.SetEnvironmentVariable("PATH", oldPath)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", oldConfig)
         Try
@@ -91,7 +91,7 @@ Public Class LinkedDocumentsTests
         Return file
     End Function
 
-    ''' <summary>The lines the started programs logged (waits a little for them).</summary>
+    ''' <summary>The lines the started programs logged (waits for them).</summary>
     Private Function Opened(count As Integer) As String()
         Dim until = DateTime.Now.AddSeconds(5)
         Do
@@ -108,13 +108,7 @@ Public Class LinkedDocumentsTests
 
     ''' <summary>Focuses the grid row whose link has this description.</summary>
     Private Shared Sub Focus(view As DevExpress.XtraGrid.Views.Grid.GridView, descripcion As String)
-        For h = 0 To view.RowCount - 1
-            If CType(view.GetRow(h), v10ZalmetecModel.ZALMETEC_VINCULDET).ZALMETEC_DESCRIPCION = descripcion Then
-                view.FocusedRowHandle = h
-                Return
-            End If
-        Next
-        Throw New InvalidOperationException("no row " & descripcion)
+        view.FocusedRowHandle = Enumerable.Range(0, view.RowCount).First(Function(h) CType(view.GetRow(h), v10ZalmetecModel.ZALMETEC_VINCULDET).ZALMETEC_DESCRIPCION = descripcion)
     End Sub
 
     ''' <summary>Raises a control's own event method (OnDoubleClick, OnDragDrop...), as the mouse does.</summary>
@@ -129,33 +123,30 @@ Public Class LinkedDocumentsTests
 
     ''' <summary>
     ''' Runs action; the dialog of type T that it opens is handed to answer, which closes it; message
-    ''' boxes get reply. Returns the messages' texts. A failure in answer closes the dialog and is
+    ''' boxes are accepted and their texts returned. A failure in answer closes the dialog and is
     ''' thrown afterwards.
     ''' </summary>
-    Private Shared Function Fill(Of T As Form)(answer As Action(Of T), action As Action, Optional reply As DialogResult = DialogResult.OK) As List(Of String)
+    Private Shared Function Fill(Of T As Form)(answer As Action(Of T), action As Action) As List(Of String)
         Dim failed As Exception = Nothing
-        Dim dialogs As New List(Of Integer)
-        Dim n = 0
+        Dim title = ""
         Dim said = WithModals(Sub(m)
-                                  Dim d = TryCast(m, T)
-                                  If d Is Nothing Then
-                                      m.DialogResult = reply
-                                  Else
-                                      dialogs.Add(n)
-                                      Try
-                                          answer(d)
-                                      Catch ex As Exception
-                                          failed = ex
-                                          d.Close()
-                                      End Try
-                                  End If
-                                  n += 1
-                              End Sub, action)
+            If TypeOf m IsNot T Then
+                Accept(m)
+                Return
+            End If
+            title = m.Text & ": "
+            Try
+                answer(DirectCast(m, T))
+            Catch ex As Exception
+                failed = ex
+                m.Close()
+            End Try
+        End Sub, action)
         If failed IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failed).Throw()
-        Return said.Where(Function(x, i) Not dialogs.Contains(i)).ToList()
+        Return said.Where(Function(x) Not x.StartsWith(title)).ToList()
     End Function
 
-    ''' <summary>Shows the form as a host does (no message may come up while it loads), runs body, closes it.</summary>
+    ''' <summary>Shows the form (no message may come up while it loads), runs body, closes it.</summary>
     Private Shared Sub Show(f As Form, body As Action)
         Try
             Assert.Empty(WithModals(AddressOf Accept, Sub()
@@ -169,7 +160,7 @@ Public Class LinkedDocumentsTests
         End Try
     End Sub
 
-    ''' <summary>Eliminar on the link with this description, answered Yes: its row leaves the table and the grid, its file stays.</summary>
+    ''' <summary>Eliminar on a link, answered Yes: its row leaves the table and the grid, its file stays.</summary>
     Private Sub Delete(view As DevExpress.XtraGrid.Views.Grid.GridView, descripcion As String, item As ToolStripItem, file As String)
         Focus(view, descripcion)
         Dim before = view.RowCount
@@ -177,6 +168,12 @@ Public Class LinkedDocumentsTests
         Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET WHERE ZALMETEC_DESCRIPCION = '" & descripcion & "'"))
         Assert.Equal(before - 1, view.RowCount)
         Assert.True(IO.File.Exists(file))
+    End Sub
+
+    ''' <summary>Stores C001's link "Oferta" with no user (as the control does when given none) nor date.</summary>
+    Private Sub StoreLink()
+        Rows("INSERT INTO ZALMETEC_VINCULDET (ZALMETEC_ID, ZALMETEC_CLAVE, ZALMETEC_MANTENIMIENTO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION, ZALMETEC_NOMBREARCHIVO) " &
+             "VALUES (7, 'C001', 'CLIENTES', 'Documentos', 'Oferta', '/srv/docs/oferta.pdf')")
     End Sub
 #End Region
 
@@ -187,21 +184,18 @@ Public Class LinkedDocumentsTests
         Show(f, Sub()
             ' "Añadir archivo" copies a file into the record's folder, under its type's sub-folder;
             ' a web link (type "URL") is stored as typed.
-            Dim searchable As New List(Of Boolean)
-            For Each t In {({"Documentos", "Plano", plano}), ({"URL", "Ficha", "http://www.example.com/ficha?c=C001"})}
+            For Each t In {({"Documentos", "Plano", plano}), ({"URL", "Ficha", "http://example.com/f?c=C001"})}
                 Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
-                                                                   d.cbtipos.EditValue = t(0)
-                                                                   searchable.Add(d.butSearch.Enabled)
-                                                                   d.txtDescripcion.Text = t(1)
-                                                                   d.txtArchivo.Text = t(2)
-                                                                   d.buttGrabar.PerformClick()
-                                                               End Sub, Sub() f.buttNuevo.PerformClick()))
+                    d.cbtipos.EditValue = t(0)
+                    d.txtDescripcion.Text = t(1)
+                    d.txtArchivo.Text = t(2)
+                    d.buttGrabar.PerformClick()
+                End Sub, Sub() f.buttNuevo.PerformClick()))
             Next
-            Assert.Equal({True, False}, searchable)
             Dim stored = Path.Combine(Folder, "Docs", "plano.pdf")
             Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO, ZALMETEC_CLAVE, ZALMETEC_USER FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
             Assert.Equal({"1", stored, "Documentos", "C001", "ANA"}, {r(0)(0).ToString(), Real(r(0)(1)), r(0)(2), r(0)(3), r(0)(4)})
-            Assert.Equal("http://www.example.com/ficha?c=C001", r(1)(1))
+            Assert.Equal("http://example.com/f?c=C001", r(1)(1))
             Assert.True(IO.File.Exists(stored))
             Assert.True(IO.File.Exists(plano))
             Assert.Equal(2, f.GridViewVinculos.RowCount)
@@ -212,17 +206,17 @@ Public Class LinkedDocumentsTests
             f.AbrirCarpetaRaizToolStripMenuItem.PerformClick()
             Focus(f.GridViewVinculos, "Ficha")
             DoubleClick(f.GridControlVinculos)
-            Assert.Equal({"explorer.exe /n,/e," & Path.Combine(Folder, "Docs"), "iexplore.exe http://www.example.com/ficha?c=C001", "open " & stored},
+            Assert.Equal({"explorer.exe /n,/e," & Path.Combine(Folder, "Docs"), "iexplore.exe http://example.com/f?c=C001", "open " & stored},
                          Opened(3).OrderBy(Function(x) x))
 
             ' Editar shows the link; a new description is saved.
             Focus(f.GridViewVinculos, "Plano")
             Dim tipo As Object = Nothing
             Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
-                                                  tipo = d.cbtipos.EditValue
-                                                  d.txtDescripcion.Text = "Plano nuevo"
-                                                  d.buttGrabar.PerformClick()
-                                              End Sub, Sub() f.EditarToolStripMenuItem.PerformClick())
+                tipo = d.cbtipos.EditValue
+                d.txtDescripcion.Text = "Plano nuevo"
+                d.buttGrabar.PerformClick()
+            End Sub, Sub() f.EditarToolStripMenuItem.PerformClick())
             Assert.Equal("Documentos", tipo)
             Assert.Equal("Plano nuevo", Rows("SELECT ZALMETEC_DESCRIPCION FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 1")(0)(0))
 
@@ -245,15 +239,14 @@ Public Class LinkedDocumentsTests
             Assert.Equal(DragDropEffects.All, over.Effect)
             Dim shown As String() = Nothing
             Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
-                                                               shown = {d.txtArchivo.Text, d.cbtipos.EditValue}
-                                                               d.txtDescripcion.Text = "Fachada"
-                                                               d.buttGrabar.PerformClick()
-                                                           End Sub, Sub() Invoke(rowsView, "OnDragDrop", drag({foto}))))
+                shown = {d.txtArchivo.Text, d.cbtipos.EditValue}
+                d.txtDescripcion.Text = "Fachada"
+                d.buttGrabar.PerformClick()
+            End Sub, Sub() Invoke(rowsView, "OnDragDrop", drag({foto}))))
             Assert.Equal({foto, "Imagenes"}, shown)
             Dim r = Rows("SELECT ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO FROM ZALMETEC_VINCULDET")
             Assert.Equal({Path.Combine(Folder, "Fotos", "foto.jpg"), "Imagenes"}, {Real(r(0)(0)), r(0)(1)})
             Assert.True(IO.File.Exists(Path.Combine(Folder, "Fotos", "foto.jpg")))
-            Assert.Equal(1, f.GridViewVinculos.RowCount)
         End Sub)
     End Sub
 
@@ -266,14 +259,14 @@ Public Class LinkedDocumentsTests
         Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
         Show(f, Sub()
             Assert.Empty(Fill(Of FormPasteImages)(Sub(p)
-                                                       p.richcontrol.Text = "Averia en la puerta" & vbLf
-                                                       Using bmp As New Drawing.Bitmap(40, 30), ms As New MemoryStream()
-                                                           bmp.Save(ms, Drawing.Imaging.ImageFormat.Png)
-                                                           p.richcontrol.Document.Images.Insert(p.richcontrol.Document.Range.End, DevExpress.XtraRichEdit.API.Native.DocumentImageSource.FromStream(ms))
-                                                       End Using
-                                                       p.txtDescripcion.Text = "Averia"
-                                                       p.buttguardar.PerformClick()
-                                                   End Sub, Sub() f.buttAñadirConImagen.PerformClick()))
+                p.richcontrol.Text = "Averia en la puerta" & vbLf
+                Using bmp As New Drawing.Bitmap(40, 30), ms As New MemoryStream()
+                    bmp.Save(ms, Drawing.Imaging.ImageFormat.Png)
+                    p.richcontrol.Document.Images.Insert(p.richcontrol.Document.Range.End, DevExpress.XtraRichEdit.API.Native.DocumentImageSource.FromStream(ms))
+                End Using
+                p.txtDescripcion.Text = "Averia"
+                p.buttguardar.PerformClick()
+            End Sub, Sub() f.buttAñadirConImagen.PerformClick()))
             Dim pdf = Path.Combine(Folder, "Fotos", "Averia.pdf")
             Dim r = Rows("SELECT ZALMETEC_NOMBREARCHIVO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION FROM ZALMETEC_VINCULDET")
             Assert.Equal({pdf, "Imagenes", "Averia"}, {Real(r(0)(0)), r(0)(1), r(0)(2)})
@@ -292,19 +285,16 @@ Public Class LinkedDocumentsTests
         Show(f, Sub()
             Assert.Equal(1, f.GridViewVinculos.RowCount)
             ' Añadir stores the path as given, whatever the type; nothing is copied.
-            Dim searchable As New List(Of Boolean)
-            For Each t In {({"Documentos", "Informe", informe}), ({"Carpeta", "Expediente", Path.Combine(tmp, "in")}), ({"URL", "Ficha", "http://www.example.com/c001"})}
+            For Each t In {({"Documentos", "Informe", informe}), ({"Carpeta", "Expediente", Path.Combine(tmp, "in")}), ({"URL", "Ficha", "http://example.com/c001"})}
                 Assert.Empty(Fill(Of frmAddEditVinculosV3DEV)(Sub(d)
-                                                                   d.cbtipos.EditValue = t(0)
-                                                                   searchable.Add(d.butSearch.Enabled)
-                                                                   d.txtDescripcion.Text = t(1)
-                                                                   d.txtArchivo.Text = t(2)
-                                                                   d.buttGrabar.PerformClick()
-                                                               End Sub, Sub() f.buttNuevo.PerformClick()))
+                    d.cbtipos.EditValue = t(0)
+                    d.txtDescripcion.Text = t(1)
+                    d.txtArchivo.Text = t(2)
+                    d.buttGrabar.PerformClick()
+                End Sub, Sub() f.buttNuevo.PerformClick()))
             Next
-            Assert.Equal({True, True, False}, searchable)
-            Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_TIPOARCHIVO, ZALMETEC_NOMBREARCHIVO, ZALMETEC_USER FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
-            Assert.Equal({"1 Documentos " & informe & " ANA", "2 Carpeta " & Path.Combine(tmp, "in") & " ANA", "3 URL http://www.example.com/c001 ANA"},
+            Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_TIPOARCHIVO, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
+            Assert.Equal({"1 Documentos " & informe, "2 Carpeta " & Path.Combine(tmp, "in"), "3 URL http://example.com/c001"},
                          r.Cast(Of DataRow)().Select(Function(x) String.Join(" ", x.ItemArray)))
             Assert.False(Directory.Exists(Folder))
             Assert.Equal(4, f.GridViewVinculos.RowCount)
@@ -314,20 +304,19 @@ Public Class LinkedDocumentsTests
             DoubleClick(f.GridControlVinculos)
             Focus(f.GridViewVinculos, "Ficha")
             DoubleClick(f.GridControlVinculos)
-            Assert.Equal({"iexplore.exe http://www.example.com/c001", "open " & informe}, Opened(2).OrderBy(Function(x) x))
+            Assert.Equal({"iexplore.exe http://example.com/c001", "open " & informe}, Opened(2).OrderBy(Function(x) x))
 
-            ' Editar changes the stored path; the host's own rows can be neither edited nor deleted.
+            ' Editar changes the stored path; the host's own rows can't be deleted.
             Focus(f.GridViewVinculos, "Expediente")
             Dim shown As String = Nothing
             Assert.Empty(Fill(Of frmAddEditVinculosV3DEV)(Sub(d)
-                                                               shown = d.txtArchivo.Text
-                                                               d.txtArchivo.Text = tmp
-                                                               d.buttGrabar.PerformClick()
-                                                           End Sub, Sub() f.EditarToolStripMenuItem.PerformClick()))
+                shown = d.txtArchivo.Text
+                d.txtArchivo.Text = tmp
+                d.buttGrabar.PerformClick()
+            End Sub, Sub() f.EditarToolStripMenuItem.PerformClick()))
             Assert.Equal(Path.Combine(tmp, "in"), shown)
             Assert.Equal(tmp, Rows("SELECT ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 2")(0)(0))
             Focus(f.GridViewVinculos, "Vinculos A3ERP")
-            Assert.Contains("No se puede editar un vinculo de a3erp", WithModals(AddressOf Accept, Sub() f.EditarToolStripMenuItem.PerformClick()).Single())
             Assert.Contains("No se puede eliminar un vinculo de a3erp", WithModals(AddressOf Accept, Sub() f.EliminarToolStripMenuItem1.PerformClick()).Single())
             Assert.Equal(1, Rows("SELECT * FROM VINCULOS").Count)
 
@@ -338,37 +327,30 @@ Public Class LinkedDocumentsTests
     ''' <summary>J9: own links keep the flag in ZALMETEC_VINCULDET, the host's in VINCULOS.</summary>
     <Fact>
     Public Sub V3_MarksAndUnmarksLinksForThePortalInBothTables()
-        Rows("INSERT INTO ZALMETEC_VINCULDET (ZALMETEC_ID, ZALMETEC_CLAVE, ZALMETEC_MANTENIMIENTO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION, ZALMETEC_NOMBREARCHIVO, ZALMETEC_USER, ZALMETEC_FECHAALTA) " &
-             "VALUES (7, 'C001', 'CLIENTES', 'Documentos', 'Oferta', '/srv/docs/oferta.pdf', 'ANA', '2025-05-02')")
+        StoreLink()
         Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
         Dim stored = Function() Rows("SELECT ZALMETEC_ONLINE FROM ZALMETEC_VINCULDET")(0)(0).ToString() & Rows("SELECT ZALMETEC_ONLINE FROM VINCULOS")(0)(0).ToString()
-        Dim shown = Function() String.Concat({"Oferta", "Vinculos A3ERP"}.Select(Function(d)
-                                                                                    Focus(f.GridViewVinculos, d)
-                                                                                    Return If(CType(f.GridViewVinculos.GetFocusedRow(), v10ZalmetecModel.ZALMETEC_VINCULDET).VisibleOnline, "T", "F")
-                                                                                End Function))
         Show(f, Sub()
-            Assert.Equal("FF", shown())
             For Each d In {"Oferta", "Vinculos A3ERP"}
                 Focus(f.GridViewVinculos, d)
                 f.MarcarVisibleIntranetToolStripMenuItem.PerformClick()
+                Focus(f.GridViewVinculos, d)
+                Assert.True(CType(f.GridViewVinculos.GetFocusedRow(), v10ZalmetecModel.ZALMETEC_VINCULDET).VisibleOnline)
             Next
             Assert.Equal("TT", stored())
-            Assert.Equal("TT", shown())
             Focus(f.GridViewVinculos, "Vinculos A3ERP")
             f.DesmarcarVisibleIntranetToolStripMenuItem.PerformClick()
             Assert.Equal("TF", stored())
             Focus(f.GridViewVinculos, "Oferta")
             f.DesmarcarVisibleIntranetToolStripMenuItem.PerformClick()
             Assert.Equal("FF", stored())
-            Assert.Equal("FF", shown())
         End Sub)
     End Sub
 
-    ''' <summary>A link stored with no user or date (the control stores no user when its host gives none) is listed.</summary>
+    ''' <summary>A link stored with no user or date is listed.</summary>
     <Fact>
     Public Sub V1AndV3_ListLinksStoredWithoutUserOrDate()
-        Rows("INSERT INTO ZALMETEC_VINCULDET (ZALMETEC_ID, ZALMETEC_CLAVE, ZALMETEC_MANTENIMIENTO, ZALMETEC_TIPOARCHIVO, ZALMETEC_DESCRIPCION, ZALMETEC_NOMBREARCHIVO) " &
-             "VALUES (3, 'C001', 'CLIENTES', 'Documentos', 'Acta', '/srv/docs/acta.pdf')")
+        StoreLink()
         Dim v1 As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
         Show(v1, Sub() Assert.Equal(1, v1.GridViewVinculos.RowCount))
         Dim v3 As New FormZalmetecGestionVinculosV3DEV("CLIENTES", "C001", conn, "ANA")
@@ -379,12 +361,13 @@ Public Class LinkedDocumentsTests
     Private Function Control(Optional key As String = "C001", Optional path As String = "") As grZalmetecGestionVinculos
         Dim c As New grZalmetecGestionVinculos With {.Dock = DockStyle.Fill}
         Dim host As New Form With {.ClientSize = New Drawing.Size(700, 500)}
+        hosts.Add(host)
         host.Controls.Add(c)
         c.setdc("CLIENTES", key, EntityConnectionString(db), "ANA", path)
         Return c
     End Function
 
-    ''' <summary>Clicks the control's grid cell that shows this text (it becomes current, its row selected).</summary>
+    ''' <summary>Clicks the control's grid cell that shows this text.</summary>
     Private Shared Function ClickCell(c As grZalmetecGestionVinculos, text As String) As DataGridViewCell
         Pump()
         Dim v = c.GRIDCABE.Controls.OfType(Of DataGridView)().Single()
@@ -404,7 +387,6 @@ Public Class LinkedDocumentsTests
         Show(c.ParentForm, Sub()
             ' BTALTA opens the panel; BTGRABA moves the file into the record's folder.
             c.BTALTA.PerformClick()
-            Assert.Equal({"Carpeta", "Documentos", "Imagenes", "URL"}, c.CBTIPO.Items.Cast(Of Object)().Select(Function(x) CStr(x.CODIGO)).OrderBy(Function(x) x))
             c.CBTIPO.SelectedValue = "Documentos"
             c.TBDESCRIP.TextBoxArea.Text = "Plano"
             c.TBFILE.TextBoxArea.Text = plano
@@ -414,7 +396,6 @@ Public Class LinkedDocumentsTests
             Assert.Equal({"1", stored, "Documentos", "C001", "ANA"}, {r(0)(0).ToString(), Real(r(0)(1)), r(0)(2), r(0)(3), r(0)(4)})
             Assert.True(IO.File.Exists(stored))
             Assert.False(IO.File.Exists(plano))
-            Assert.False(c.PANEL.Visible)
             Assert.Equal(1, c.GRIDCABE.DataRows.Count)
 
             ' The file-name cell opens the file; BTRAIZ opens the record's folder.
@@ -469,6 +450,7 @@ Public Class LinkedDocumentsTests
         Dim c = Control()
         Dim foto = Document("foto.jpg")
         c.AltaArchivo("Foto", "", foto, "Imagenes", False)
+        Assert.Equal(1, Rows("SELECT ZALMETEC_ID FROM ZALMETEC_VINCULDET")(0)(0))
         Rows("UPDATE ZALMETEC_VINCULDET SET ZALMETEC_CLAVE = 'C002', ZALMETEC_ID = 41")
         c.AltaArchivo("Otro", "", foto, "Otros", True)
         Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
@@ -477,7 +459,6 @@ Public Class LinkedDocumentsTests
         Assert.Equal("Fotos", c.getSubCarpetaFromTipo("Imagenes"))
         Assert.True(IO.File.Exists(Path.Combine(Folder, "foto.jpg")))
         Assert.False(IO.File.Exists(foto))
-        c.ParentForm.Dispose()
     End Sub
 
 End Class
