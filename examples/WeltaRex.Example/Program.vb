@@ -75,6 +75,22 @@ Public Module Program
                 dm.CloseConnection()
                 Console.WriteLine("written: " & file)
             ' ---- end J16, J18 ----
+            Case "vinculos"
+                ' J7: the linked-documents control on a host form, set to a customer (C001 by default).
+                Dim f As New Form With {.Text = "Vinculos", .ClientSize = New Drawing.Size(720, 485)}
+                Dim c As New grZalmetecGestionVinculos With {.Dock = DockStyle.Fill}
+                f.Controls.Add(c)
+                c.setdc("CLIENTES", If(a.Length > 0, a(0), "C001"), efConn, usuario)
+                f.ShowDialog()
+                Console.WriteLine("folder: " & c.raiz)
+            Case "vinculosv1"
+                ' J7, J8: the documents linked to a customer (first argument, C001 by default).
+                Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, "", usuario)
+                f.ShowDialog()
+            Case "vinculosv3"
+                ' J7, J9: the same with the host's VINCULOS rows and the portal flag.
+                Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, usuario)
+                f.ShowDialog()
             Case "licencias", "conexiones"
                 ' The host builds clsLicencia first. Under Mono its constructor creates the ZALMETEC_LIC database
                 ' through dm, then stops at WindowsIdentity.User, so the form is given Nothing: its grids show their
