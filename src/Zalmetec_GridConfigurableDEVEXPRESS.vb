@@ -169,8 +169,8 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
     Private Sub formatCol(ByRef col As GridColumn, ByVal el As ZALMETEC_GRIDCAMPOS)
         col.Caption = el.ZALMETEC_NOMBRE
         col.Visible = el.ZALMETEC_VISIBLE = cConst.CONST_SI
-        col.OptionsColumn.AllowEdit = el.ZALMETEC_ACTUALIZABLE = cConst.CONST_NO
-        If el.ZALMETEC_ACTUALIZABLE = cConst.CONST_SI Then col.OptionsColumn.AllowEdit = False
+        col.OptionsColumn.AllowEdit = el.ZALMETEC_ACTUALIZABLE = cConst.CONST_SI
+        If el.ZALMETEC_ACTUALIZABLE = cConst.CONST_SI Then col.OptionsColumn.AllowEdit = True
 
         ' Each total starts at 0 and is keyed by field name.
         If el.ZALMETEC_TOTAL = cConst.CONST_SI Then
@@ -238,8 +238,8 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
             ' Only the first result table is shown and totalled.
             Me.GC.DataSource = ds.Tables(0)
 
-            ' Totals are added to the values already in the list. They return to 0 only when
-            ' initializegrid rebuilds it, so a second search adds to the first.
+            ' Totals start again from 0 on each search.
+            Me.m_litotals.ForEach(Sub(t) t.VALUE = 0)
             For Each DR As DataRow In ds.Tables(0).Rows
 
                 For Each C As GridColumn In GW.Columns

@@ -17,16 +17,6 @@ Public Class ServicesTests
         Return code.PadLeft(n)
     End Function
 
-    ''' <summary>A new entity whose required text columns all hold "NO".</summary>
-    Private Shared Function Filled(Of T As New)() As T
-        Dim e As New T
-        For Each p In GetType(T).GetProperties()
-            Dim a = CType(Attribute.GetCustomAttribute(p, GetType(EdmScalarPropertyAttribute)), EdmScalarPropertyAttribute)
-            If a IsNot Nothing AndAlso Not a.IsNullable AndAlso p.PropertyType Is GetType(String) Then p.SetValue(e, "NO")
-        Next
-        Return e
-    End Function
-
     Private Shared Function Grid(ByVal code As String) As ZALMETEC_GRID
         Dim g = Filled(Of ZALMETEC_GRID)()
         g.ZALMETEC_CODGRID = code

@@ -1,5 +1,6 @@
 ' Test helper: connection strings and fresh databases on the SQL Server stand-in (stubs/SqlServer),
 ' which listens on 127.0.0.1 at the port in WELTAREX_SQL_PORT (14330 when unset).
+Imports System.Data.Entity.Core.Objects.DataClasses
 Imports System.Threading
 Imports Zalmetec
 
@@ -60,6 +61,16 @@ Public Module TestDb
             dm.CloseConnection()
         End Try
     End Sub
+
+    ''' <summary>A new Entity Framework entity whose required text columns all hold "NO" (for seeding).</summary>
+    Public Function Filled(Of T As New)() As T
+        Dim e As New T
+        For Each p In GetType(T).GetProperties()
+            Dim a = CType(Attribute.GetCustomAttribute(p, GetType(EdmScalarPropertyAttribute)), EdmScalarPropertyAttribute)
+            If a IsNot Nothing AndAlso Not a.IsNullable AndAlso p.PropertyType Is GetType(String) Then p.SetValue(e, "NO")
+        Next
+        Return e
+    End Function
 
     ''' <summary>A fresh database with the project's tables; returns its name.</summary>
     Public Function CreateSchemaDatabase(Optional ByVal prefix As String = "S") As String

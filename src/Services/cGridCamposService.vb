@@ -117,7 +117,7 @@ Public Class cGridCamposService
     End Function
 
     Public Function getWithColor(pescabecera As String) As ZALMETEC_GRIDCAMPOS
-        Return Me.uofw.Context.ZALMETEC_GRIDCAMPOS.Where(Function(item) item.ZALMETEC_ESCABECERA.Equals(pescabecera) And (Not item.ZALMETEC_POSIBLESCOLORES Is Nothing) AndAlso item.ZALMETEC_POSIBLESOPCIONES.Trim.Length > 0).Select(Function(item) item).FirstOrDefault()
+        Return Me.uofw.Context.ZALMETEC_GRIDCAMPOS.Where(Function(item) item.ZALMETEC_ESCABECERA.Equals(pescabecera) And (Not item.ZALMETEC_POSIBLESCOLORES Is Nothing) AndAlso item.ZALMETEC_POSIBLESCOLORES.Trim.Length > 0).Select(Function(item) item).FirstOrDefault()
     End Function
 End Class
 End Namespace
