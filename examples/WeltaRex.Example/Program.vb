@@ -43,6 +43,52 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "grid", "griddev"
+                ' J3/J4: a form hosting the configurable grid (Xceed, or its DevExpress port): Initialize, then doSearch
+                ' with the header fields. The Xceed one also lets rows be dragged out, checks option SERVIR and opens the column editor.
+                Dim code = If(a.Length > 0, a(0), "PEDIDOS")
+                Dim dm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
+                Dim f As New Form With {.Text = args(0) & " " & code, .Width = 900, .Height = 500}
+                Dim totals As Func(Of List(Of DataLib.LVALUES))
+                If args(0).ToLowerInvariant() = "grid" Then
+                    Dim g As New Zalmetec_GridConfigurable With {.Dock = DockStyle.Fill}
+                    f.Controls.Add(g)
+                    g.Initialize(code, dm, efConn)
+                    g.setDragDrop(True, New List(Of String) From {"IDPED", "CLIENTE"})
+                    g.doSearch(If(a.Length > 1, a(1), "SELECT " & g.getHeaderFieldsSTR() & " FROM PEDCAB"), "")
+                    Dim check As New Button With {.Text = "CanExecProc SERVIR", .AutoSize = True}
+                    AddHandler check.Click, Sub()
+                                                Try
+                                                    g.CanExecProc("SERVIR")
+                                                    MessageBox.Show("SERVIR: OK")
+                                                Catch ex As Exception
+                                                    MessageBox.Show("SERVIR: " & ex.Message)
+                                                End Try
+                                            End Sub
+                    Dim config As New Button With {.Text = "ShowConfig", .AutoSize = True}
+                    AddHandler config.Click, Sub() g.ShowConfig()
+                    Dim drop As New Label With {.Text = "Drop a row here", .AutoSize = True, .AllowDrop = True, .Padding = New Padding(6)}
+                    AddHandler drop.DragEnter, Sub(o, e) e.Effect = DragDropEffects.Move
+                    AddHandler drop.DragDrop, Sub(o, e)
+                                                  Dim d = CType(e.Data.GetData("Dictionary(Of String, String)"), Dictionary(Of String, String))
+                                                  drop.Text = String.Join(", ", d.Select(Function(p) p.Key & "=" & p.Value))
+                                                  Console.WriteLine("dropped: " & drop.Text)
+                                              End Sub
+                    Dim bar As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 34}
+                    bar.Controls.AddRange({check, config, drop})
+                    f.Controls.Add(bar)
+                    totals = Function() g.LiTotals
+                Else
+                    Dim g As New Zalmetec_GridConfigurableDEVEXPRESS With {.Dock = DockStyle.Fill}
+                    f.Controls.Add(g)
+                    g.Initialize(code, dm, efConn)
+                    g.doSearch(If(a.Length > 1, a(1), "SELECT " & g.getHeaderFieldsSTR() & " FROM PEDCAB"), "")
+                    totals = Function() g.LiTotals
+                End If
+                f.ShowDialog()
+                For Each t In totals()
+                    Console.WriteLine("total " & t.CODE & " = " & t.VALUE)
+                Next
             Case Else
                 Console.WriteLine("unknown job: " & args(0))
                 Return 1
