@@ -91,6 +91,7 @@ Public Module Program
                 f.ShowDialog()
                 For Each t In totals()
                     Console.WriteLine("total " & t.CODE & " = " & t.VALUE)
+                Next
             Case "seleccion", "seleccionde"
                 ' Lookup lists (J1): seleccion <screen> [par] (FormSeleccion), seleccionde <screen> [multi] (FormSeleccionDE).
                 Dim lookupDm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
