@@ -46,6 +46,10 @@ Public Module Program
                 End Try
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
+            Case "errormail"
+                ' J11: the error mail without a window, through Chilkat; its licence check refuses here.
+                Dim r As String = New clsTools().EnviaErrorToZalmetec(If(a.Length > 0, a(0), "Sample error"), "Demo S.L.", "127.0.0.1", False, "", "", "errores@demo.test", "soporte@demo.test")
+                Console.WriteLine("EnviaErrorToZalmetec: " & If(r = "", "sent", r))
             Case "grid", "griddev"
                 ' J3/J4: a form hosting the configurable grid (Xceed, or its DevExpress port): Initialize, then doSearch
                 ' with the header fields. The Xceed one also lets rows be dragged out, checks option SERVIR and opens the column editor.
