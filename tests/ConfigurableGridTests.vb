@@ -20,7 +20,7 @@ Public Class ConfigurableGridTests
 
     Public Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-        Exec("CREATE TABLE PEDCAB (IDPED int NOT NULL PRIMARY KEY, CLIENTE varchar(20) NULL, ESTADO varchar(20) NULL, IMPORTE decimal(18,2) NULL, NOTAS varchar(255) NULL)",
+        TestDb.Run(dm, "CREATE TABLE PEDCAB (IDPED int NOT NULL PRIMARY KEY, CLIENTE varchar(20) NULL, ESTADO varchar(20) NULL, IMPORTE decimal(18,2) NULL, NOTAS varchar(255) NULL)",
              "INSERT INTO PEDCAB VALUES (1, 'C001', 'PENDIENTE', 100.50, NULL)",
              "INSERT INTO PEDCAB VALUES (2, 'C002', 'SERVIDO', 20.25, 'urgente')",
              "INSERT INTO PEDCAB VALUES (3, 'C003', 'PENDIENTE', 5, NULL)",
@@ -50,22 +50,7 @@ Public Class ConfigurableGridTests
         Thread.CurrentThread.CurrentCulture = oldCulture
     End Sub
 
-    Private Sub Exec(ParamArray sql As String())
-        dm.OpenConnection()
-        For Each s In sql
-            dm.ExecuteQuery(s)
-        Next
-        dm.CloseConnection()
-    End Sub
 
-    Private Function Scalar(ByVal sql As String) As Object
-        dm.OpenConnection()
-        Try
-            Return dm.ExecuteScalarQueryObject(sql)
-        Finally
-            dm.CloseConnection()
-        End Try
-    End Function
 
     Private Function Campo(ByVal n As Integer, ByVal field As String, ByVal header As String, ByVal type As String) As ZALMETEC_GRIDCAMPOS
         Dim c = Filled(Of ZALMETEC_GRIDCAMPOS)()
@@ -160,7 +145,7 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub ColumnEditor_StoresTickedColumn_RemovesUntickedOne()
-        Exec("INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('PASSGRIDCONFIG', 'clave')")
+        TestDb.Run(dm, "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('PASSGRIDCONFIG', 'clave')")
         Dim grid = ShowGrid()
         Dim listed As String() = Nothing
         Assert.Equal("", ShowConfig(grid, "clave", Sub(e)
@@ -171,12 +156,12 @@ Public Class ConfigurableGridTests
         Assert.Equal({"IDLIN", "ARTICULO", "UNIDADES", "IDPED", "CLIENTE", "ESTADO", "IMPORTE", "NOTAS"}, listed)
         Assert.Equal("IDPED,CLIENTE,ESTADO,IMPORTE,UNIDADES", Stored("SI"))
         Assert.Equal("IDLIN,ARTICULO,UNIDADES", Stored("NO"))
-        Assert.Equal("int", Scalar("SELECT ZALMETEC_DATATYPE FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_CODGRIDCAMPOS = '              9'"))
+        Assert.Equal("int", TestDb.Scalar(dm, "SELECT ZALMETEC_DATATYPE FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_CODGRIDCAMPOS = '              9'"))
     End Sub
 
     <Fact>
     Public Sub ShowConfig_WithWrongPassword_OpensNoEditor()
-        Exec("INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('PASSGRIDCONFIG', 'clave')")
+        TestDb.Run(dm, "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('PASSGRIDCONFIG', 'clave')")
         Dim grid = ShowGrid()
         Assert.Equal("Password incorrecto", ShowConfig(grid, "otra", Sub(e) Tick(e, "NOTAS", False)))
         Assert.Equal("IDPED,CLIENTE,ESTADO,IMPORTE,NOTAS", Stored("SI"))
@@ -219,7 +204,7 @@ Public Class ConfigurableGridTests
     <Fact>
     Public Sub EditedCell_UpdatesConfiguredTableByItsKeys_ForEverySelectedRow()
         Dim grid = ShowGrid()
-        Exec("UPDATE PEDCAB SET CLIENTE = 'C033' WHERE IDPED = 3")
+        TestDb.Run(dm, "UPDATE PEDCAB SET CLIENTE = 'C033' WHERE IDPED = 3")
         Dim v = Screen(grid)
         SelectOnly(v, 0, 4)
         v.Rows(2).Selected = True
@@ -237,7 +222,7 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub MemoAndLookupCells_WriteWhatTheirDialogReturns()
-        Exec("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL, NOMCLI varchar(50) NULL)",
+        TestDb.Run(dm, "CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL, NOMCLI varchar(50) NULL)",
              "INSERT INTO CLIENTES VALUES ('C001', 'Lopez')", "INSERT INTO CLIENTES VALUES ('C009', 'Nuevo')",
              "INSERT INTO ZALMETEC_VISTAS2 (ZALMETEC_CODPAN, ZALMETEC_USER, ZALMETEC_VISTA, ZALMETEC_CAMPORET) VALUES ('CLIENTES', 'DEFAULT', 'SELECT CODCLI, NOMCLI FROM CLIENTES ORDER BY CODCLI', 'CODCLI')")
         Dim grid = ShowGrid()
@@ -266,7 +251,7 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub CanExecProc_RefusesRowMissingRequiredField_PassesRowNamedInException()
-        Exec("INSERT INTO ZALMETEC_GRIDOPCIONES (ZALMETEC_CODGRID, ZALMETEC_CODOPCION, ZALMETEC_NOMBRE, ZALMETEC_ORDEN, ZALMETEC_CAMPOSOBLIGATORIOS, ZALMETEC_CAMPOSOBLIGATORIOSMENSAJE) " &
+        TestDb.Run(dm, "INSERT INTO ZALMETEC_GRIDOPCIONES (ZALMETEC_CODGRID, ZALMETEC_CODOPCION, ZALMETEC_NOMBRE, ZALMETEC_ORDEN, ZALMETEC_CAMPOSOBLIGATORIOS, ZALMETEC_CAMPOSOBLIGATORIOSMENSAJE) " &
              "VALUES ('PEDIDOS', 'SERVIR', 'Servir', 1, 'NOTAS;', 'Falta la nota')",
              "INSERT INTO ZALMETEC_GRIDEXCEPCIONES (ZALMETEC_CAMPOEXCEPCION, ZALMETEC_CODOPCION, ZALMETEC_IDGRIDEXCEPCIONES, ZALMETEC_MENSAJEEXCEPCION, ZALMETEC_VALORESEXCEPCION) " &
              "VALUES ('CLIENTE', 'SERVIR', 1, '', 'C003;C004')")
@@ -282,7 +267,7 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub DevExpressGrid_ShowsHeaderRows_EditableWhereUpdatable_TotalsPerSearch()
-        Exec("UPDATE ZALMETEC_GRIDCAMPOS SET ZALMETEC_ORDEN = 0 WHERE ZALMETEC_CAMPO = 'IMPORTE'")
+        TestDb.Run(dm, "UPDATE ZALMETEC_GRIDCAMPOS SET ZALMETEC_ORDEN = 0 WHERE ZALMETEC_CAMPO = 'IMPORTE'")
         Dim grid As New Zalmetec_GridConfigurableDEVEXPRESS With {.Dock = DockStyle.Fill}
         host.Controls.Add(grid)
         host.Show()

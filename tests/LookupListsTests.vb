@@ -14,7 +14,7 @@ Public Class LookupListsTests
     Private ReadOnly dm As New clsDataManager(TestDb.ConnectionString(db), clsDataManager.providerType.SqlClient)
 
     Public Sub New()
-        Run("CREATE TABLE CLIENTES (CODCLI varchar(20) PRIMARY KEY, NOMCLI varchar(100), POBLACION varchar(100), COLOR varchar(20))",
+        TestDb.Run(dm, "CREATE TABLE CLIENTES (CODCLI varchar(20) PRIMARY KEY, NOMCLI varchar(100), POBLACION varchar(100), COLOR varchar(20))",
             "INSERT INTO CLIENTES VALUES ('C001', 'Ferreteria Lopez', 'Zaragoza', '#FF0000')",
             "INSERT INTO CLIENTES VALUES ('C002', 'Talleres Martin', 'Huesca', '#00FF00')",
             "INSERT INTO CLIENTES VALUES ('C003', 'Muebles O''Neil', 'Teruel', '#0000FF')",
@@ -24,25 +24,7 @@ Public Class LookupListsTests
         Globalvar.codUsuario = "ANA"
     End Sub
 
-    Private Sub Run(ParamArray sql As String())
-        dm.OpenConnection()
-        Try
-            For Each s In sql
-                dm.ExecuteQuery(s)
-            Next
-        Finally
-            dm.CloseConnection()
-        End Try
-    End Sub
 
-    Private Function Scalar(ByVal sql As String) As Object
-        dm.OpenConnection()
-        Try
-            Return dm.ExecuteScalarQueryObject(sql)
-        Finally
-            dm.CloseConnection()
-        End Try
-    End Function
 
     Private Function DE(ByVal user As String, ByVal multi As Boolean, ParamArray pars As String()) As FormSeleccionDE
         Return New FormSeleccionDE(dm, "CLI", user, multi, pars)
@@ -223,7 +205,7 @@ Public Class LookupListsTests
         Dim f1 = open()
         Dim v1 = View(f1)
         ZalmetecGrid.cargarGrid(v1, "GV_T", f1, conect:=cs)
-        Assert.Contains("NOMCLI", CStr(Scalar("SELECT ZALMETEC_STREAMCONFIG FROM ZALMETEC_VISTASCONFIG WHERE ZALMETEC_CODPAN='GV_T' AND ZALMETEC_USER='ANA'")))
+        Assert.Contains("NOMCLI", CStr(TestDb.Scalar(dm, "SELECT ZALMETEC_STREAMCONFIG FROM ZALMETEC_VISTASCONFIG WHERE ZALMETEC_CODPAN='GV_T' AND ZALMETEC_USER='ANA'")))
 
         v1.Columns("NOMCLI").Width = 222
         v1.Columns("POBLACION").Visible = False
@@ -244,7 +226,7 @@ Public Class LookupListsTests
 
     <Fact>
     Public Sub UsersOwnRows_WinOverDefault()
-        Run("INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLI', 'ANA', 'SELECT CODCLI, NOMCLI FROM CLIENTES WHERE CODCLI <> ''C001''', 'NOMCLI', 'Mis clientes')",
+        TestDb.Run(dm, "INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLI', 'ANA', 'SELECT CODCLI, NOMCLI FROM CLIENTES WHERE CODCLI <> ''C001''', 'NOMCLI', 'Mis clientes')",
             "INSERT INTO ZALMETEC_CAMPOS2 VALUES ('CLI', 'ANA', 'NOMCLI', 'Cliente', 'T', 'T', 'T', 'F')")
         For Each pair In Lists("ANA").Zip(Lists("LUIS"), Function(a, b) {a, b})
             Dim ana = Shown(pair(0)()), luis = Shown(pair(1)())
@@ -262,7 +244,7 @@ Public Class LookupListsTests
 
     <Fact>
     Public Sub Dev_ParametersGoInQuoted()
-        Run("INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLIQ', 'DEFAULT', 'SELECT CODCLI FROM CLIENTES WHERE NOMCLI = ''@PARM1@'' OR POBLACION = ''@PARM2@'' ORDER BY CODCLI', 'CODCLI', '')")
+        TestDb.Run(dm, "INSERT INTO ZALMETEC_VISTAS2 VALUES ('CLIQ', 'DEFAULT', 'SELECT CODCLI FROM CLIENTES WHERE NOMCLI = ''@PARM1@'' OR POBLACION = ''@PARM2@'' ORDER BY CODCLI', 'CODCLI', '')")
         Dim f = Shown(New FormSeleccionDE(dm, "CLIQ", "ANA", False, "Muebles O'Neil", "Huesca"))
         Assert.Empty(said)
         Assert.Equal({"C002", "C003"}, Enumerable.Range(0, 2).Select(Function(i) View(f).GetRowCellValue(i, "CODCLI")))
@@ -272,9 +254,9 @@ Public Class LookupListsTests
     <Fact>
     Public Sub Keys_F5Reloads_EnterInTheBoxSearches_EnterOnARowReturnsIt()
         For Each open In Lists()
-            Run("DELETE FROM CLIENTES WHERE CODCLI = 'C004'")
+            TestDb.Run(dm, "DELETE FROM CLIENTES WHERE CODCLI = 'C004'")
             Dim f = Shown(open())
-            Run("INSERT INTO CLIENTES VALUES ('C004', 'Otro', 'Jaca', '#FFFFFF')")
+            TestDb.Run(dm, "INSERT INTO CLIENTES VALUES ('C004', 'Otro', 'Jaca', '#FFFFFF')")
             Key(f, Keys.F5)
             Assert.Equal(4, View(f).RowCount)
             Dim find = Ctl(Of TextBox)(f, "tbTextToFind")
@@ -293,7 +275,7 @@ Public Class LookupListsTests
 
     <Fact>
     Public Sub Layout_ClosingSavesIt_NextOpeningRestoresIt_ResetDeletesIt()
-        Dim stored = Function() Scalar("SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG WHERE ZALMETEC_CODPAN='CLI' AND ZALMETEC_USER='ANA' AND ZALMETEC_WINANCHO=700")
+        Dim stored = Function() TestDb.Scalar(dm, "SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG WHERE ZALMETEC_CODPAN='CLI' AND ZALMETEC_USER='ANA' AND ZALMETEC_WINANCHO=700")
         For Each open In Lists()
             Dim f = Shown(open())
             f.Size = New Drawing.Size(700, 450)
@@ -305,7 +287,7 @@ Public Class LookupListsTests
             Assert.Equal(210, View(f).Columns("NOMCLI").Width)
             WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() Click(f, "btnReset"))
             Assert.False(f.Visible)
-            Assert.Equal(0, Scalar("SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG"))
+            Assert.Equal(0, TestDb.Scalar(dm, "SELECT COUNT(*) FROM ZALMETEC_VISTASCONFIG"))
             f.Dispose()
         Next
         Assert.Empty(said)

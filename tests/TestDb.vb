@@ -79,4 +79,26 @@ Public Module TestDb
         Return db
     End Function
 
+    ''' <summary>Runs each statement on dm, with its connection opened for the while.</summary>
+    Public Sub Run(ByVal dm As clsDataManager, ParamArray sql As String())
+        dm.OpenConnection()
+        Try
+            For Each s In sql
+                dm.ExecuteQuery(s)
+            Next
+        Finally
+            dm.CloseConnection()
+        End Try
+    End Sub
+
+    ''' <summary>The first value a query on dm returns.</summary>
+    Public Function Scalar(ByVal dm As clsDataManager, ByVal sql As String) As Object
+        dm.OpenConnection()
+        Try
+            Return dm.ExecuteScalarQueryObject(sql)
+        Finally
+            dm.CloseConnection()
+        End Try
+    End Function
+
 End Module
