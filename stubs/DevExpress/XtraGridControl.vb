@@ -12,26 +12,8 @@ Namespace DevExpress.XtraGrid
         Public Property RelationName As String = ""
     End Class
 
-    Public Class GridLevelNodeCollection
-        Inherits System.Collections.ObjectModel.Collection(Of GridLevelNode)
-        Public Sub AddRange(nodes As GridLevelNode())
-            For Each n In nodes
-                Add(n)
-            Next
-        End Sub
-    End Class
-
     Public Class GridLevelTree
-        Public ReadOnly Property Nodes As New GridLevelNodeCollection()
-    End Class
-
-    Public Class ViewRepositoryCollection
-        Inherits System.Collections.ObjectModel.Collection(Of BaseView)
-        Public Sub AddRange(views As BaseView())
-            For Each v In views
-                Add(v)
-            Next
-        End Sub
+        Public ReadOnly Property Nodes As New DevExpress.Data.ItemCollection(Of GridLevelNode)()
     End Class
 
     ''' <summary>The record navigator under the rows (not shown).</summary>
@@ -56,7 +38,7 @@ Namespace DevExpress.XtraGrid
         Private m_menu As ContextMenuStrip
         Private lockCount As Integer
 
-        Public ReadOnly Property ViewCollection As New ViewRepositoryCollection()
+        Public ReadOnly Property ViewCollection As New DevExpress.Data.ItemCollection(Of BaseView)()
         Public ReadOnly Property LevelTree As New GridLevelTree()
         Public ReadOnly Property EmbeddedNavigator As New ControlNavigator()
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel()
