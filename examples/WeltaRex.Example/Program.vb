@@ -111,20 +111,19 @@ Public Module Program
                 For Each v In If(TryCast(chosen, List(Of String)), New List(Of String) From {CStr(chosen)})
                     Console.WriteLine("ObjRetorno: " & v)
                 Next
-            ' ---- J16, J18: stored reports, exports to Excel ----
             Case "report"
-                ' The entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
+                ' J16: a stored report; the entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
                 Dim cliente = New With {.CODCLI = "C001", .ANYO = 2024}
                 Dim f As New FormZalmetecViewReport(sqlConn, If(a.Length > 0, CInt(a(0)), 1), cliente, a.Length > 1 AndAlso a(1) = "print")
                 f.ShowDialog()
                 Console.WriteLine("closed: " & f.Text)
             Case "excel"
+                ' J18: a query's rows to an .xls file.
                 Dim file As String = If(a.Length > 0, a(0), Path.Combine(Path.GetTempPath(), "clientes.xls"))
                 Dim dm = NewDataManager()
                 dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, POBLACION, FECHAALTA FROM CLIENTES ORDER BY CODCLI"), file, False)
                 dm.CloseConnection()
                 Console.WriteLine("written: " & file)
-            ' ---- end J16, J18 ----
             Case "vinculos"
                 ' J7: the linked-documents control on a host form, set to a customer (C001 by default).
                 Dim f As New Form With {.Text = "Vinculos", .ClientSize = New Drawing.Size(720, 485)}
