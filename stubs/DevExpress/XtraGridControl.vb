@@ -379,7 +379,10 @@ Namespace DevExpress.XtraGrid
                     If menu IsNot Nothing Then
                         Dim strip As New ContextMenuStrip()
                         menu.FillMenu(strip)
-                        AddHandler strip.Closed, Sub() BeginInvoke(New Action(AddressOf strip.Dispose))
+                        ' A menu still open when its grid goes is closed later, with no handle to post to.
+                        AddHandler strip.Closed, Sub()
+                                                     If IsHandleCreated Then BeginInvoke(New Action(AddressOf strip.Dispose))
+                                                 End Sub
                         strip.Show(Me, e.Location)
                     End If
                 Else
