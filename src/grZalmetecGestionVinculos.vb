@@ -215,7 +215,7 @@ Public Class grZalmetecGestionVinculos
 
 
 
-    Private Sub BTSALIR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTSALIR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTSALIR.Click
         MyBase.Dispose()
     End Sub
 

@@ -420,6 +420,12 @@ Public Class LinkedDocumentsTests
             Assert.True(IO.File.Exists(stored))
             ' With no row left, BTBORRA does nothing.
             Assert.Empty(WithModals(AddressOf Accept, Sub() c.BTBORRA.PerformClick()))
+
+            ' BTSALIR closes the control; the host form stays.
+            Dim host = c.ParentForm
+            c.BTSALIR.PerformClick()
+            Assert.True(c.IsDisposed)
+            Assert.False(host.IsDisposed)
         End Sub)
     End Sub
 

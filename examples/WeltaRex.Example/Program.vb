@@ -96,6 +96,10 @@ Public Module Program
                 For Each t In totals()
                     Console.WriteLine("total " & t.CODE & " = " & t.VALUE)
                 Next
+            Case "mantenimiento"
+                ' J2: the maintenance screen a host builds by subclassing FormZalmetecSelecciona (below).
+                Dim f As New MantenimientoForm(If(a.Length > 0, a(0), "CLIENTES"), New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient), usuario)
+                f.ShowDialog()
             Case "seleccion", "seleccionde"
                 ' Lookup lists (J1): seleccion <screen> [par] (FormSeleccion), seleccionde <screen> [multi] (FormSeleccionDE).
                 Dim lookupDm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
@@ -230,3 +234,28 @@ Public Module Program
     End Sub
 
 End Module
+
+''' <summary>A host's maintenance screen: the form's new, edit, delete and double-click actions print what they get.</summary>
+Public Class MantenimientoForm
+    Inherits FormZalmetecSelecciona
+
+    Public Sub New(ByVal screen As String, ByVal dm As clsDataManager, ByVal usuario As String)
+        MyBase.New(screen, dm, False, modos.Mantenimiento, usuario)
+    End Sub
+
+    Public Overrides Sub DoNuevo()
+        Console.WriteLine("DoNuevo")
+    End Sub
+
+    Public Overrides Sub DoEditar(ByVal sender As Object)
+        Console.WriteLine("DoEditar: " & CStr(sender))
+    End Sub
+
+    Public Overrides Sub DoBorra(ByVal sender As Object)
+        Console.WriteLine("DoBorra: " & CStr(sender))
+    End Sub
+
+    Public Overrides Sub DobleClick(ByVal sender As Object)
+        Console.WriteLine("DobleClick: " & CStr(sender))
+    End Sub
+End Class
