@@ -148,7 +148,9 @@ Public Class FormEnviarMail
                 XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, "Falta el nombre de la empresa", "Advertencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
-            If {servidorSMTP, puertoSMTP, esSSL, mailOrigen, passwordMailOrigen, mailDestino, empresa}.Contains(Nothing) Then Return
+            If servidorSMTP Is Nothing OrElse puertoSMTP Is Nothing OrElse esSSL Is Nothing OrElse mailOrigen Is Nothing OrElse passwordMailOrigen Is Nothing OrElse mailDestino Is Nothing OrElse empresa Is Nothing Then
+                Return
+            End If
             ' SSL is used only when the config value is exactly "S". The port text is converted
             ' with CInt, so a non-numeric value throws and lands in the Catch below.
             Dim svcEmail As New cEmailSenderService(servidorSMTP.ZALMETEC_DESCCONFIG, CInt(puertoSMTP.ZALMETEC_DESCCONFIG), esSSL.ZALMETEC_DESCCONFIG.Equals("S"), mailOrigen.ZALMETEC_DESCCONFIG, passwordMailOrigen.ZALMETEC_DESCCONFIG)

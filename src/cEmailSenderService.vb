@@ -9,42 +9,42 @@ Imports System.Text
 ''' </summary>
 Public Class cEmailSenderService
 
-    Private ReadOnly mServer As String
-    Private ReadOnly mPort As Integer
-    Private ReadOnly mUseSsl As Boolean
-    Private ReadOnly mUser As String
-    Private ReadOnly mPassword As String
+    Private ReadOnly m_server As String
+    Private ReadOnly m_port As Integer
+    Private ReadOnly m_usessl As Boolean
+    Private ReadOnly m_user As String
+    Private ReadOnly m_password As String
 
-    Public Sub New(server As String, port As Integer, useSsl As Boolean, user As String, password As String)
-        mServer = server
-        mPort = port
-        mUseSsl = useSsl
-        mUser = user
-        mPassword = password
+    Public Sub New(pserver As String, pport As Integer, pusessl As Boolean, puser As String, ppassword As String)
+        m_server = pserver
+        m_port = pport
+        m_usessl = pusessl
+        m_user = puser
+        m_password = ppassword
     End Sub
 
     ''' <summary>
-    ''' Sends htmlBody as an HTML mail. [to] and cc may hold several addresses separated by commas; cc
-    ''' and attachments (file paths) may be Nothing. highPriority marks the mail urgent. Failures throw.
+    ''' Sends phtmlbody as an HTML mail. pto and pcc may hold several addresses separated by commas; pcc
+    ''' and pattachments (file paths) may be Nothing. phighpriority marks the mail urgent. Failures throw.
     ''' </summary>
-    Public Sub SendEmail(from As String, [to] As String, cc As String, subject As String, htmlBody As String,
-                         attachments As IEnumerable(Of String), highPriority As Boolean)
-        Using message As New MailMessage(from, [to])
-            message.Subject = subject
+    Public Sub SendEmail(pfrom As String, pto As String, pcc As String, psubject As String, phtmlbody As String,
+                         pattachments As IEnumerable(Of String), phighpriority As Boolean)
+        Using message As New MailMessage(pfrom, pto)
+            message.Subject = psubject
             message.SubjectEncoding = Encoding.UTF8
-            message.Body = htmlBody
+            message.Body = phtmlbody
             message.BodyEncoding = New UTF8Encoding(False) ' no byte-order mark: Mono writes one into a multipart body
             message.IsBodyHtml = True
-            If Not String.IsNullOrEmpty(cc) Then message.CC.Add(cc)
-            If attachments IsNot Nothing Then
-                For Each path In attachments
+            If Not String.IsNullOrEmpty(pcc) Then message.CC.Add(pcc)
+            If pattachments IsNot Nothing Then
+                For Each path In pattachments
                     message.Attachments.Add(New Attachment(path))
                 Next
             End If
-            If highPriority Then message.Priority = MailPriority.High
-            Using client As New SmtpClient(mServer, mPort)
-                client.EnableSsl = mUseSsl
-                If Not String.IsNullOrEmpty(mUser) Then client.Credentials = New NetworkCredential(mUser, mPassword)
+            If phighpriority Then message.Priority = MailPriority.High
+            Using client As New SmtpClient(m_server, m_port)
+                client.EnableSsl = m_usessl
+                If Not String.IsNullOrEmpty(m_user) Then client.Credentials = New NetworkCredential(m_user, m_password)
                 client.Send(message)
             End Using
         End Using

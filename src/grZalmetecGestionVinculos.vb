@@ -345,8 +345,7 @@ Public Class grZalmetecGestionVinculos
     End Sub
 
     Private Sub BTBORRA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTBORRA.Click
-        ' With no selected row there is nothing to delete.
-        If GRIDCABE.SelectedRows.Count = 0 Then Exit Sub
+        ' Needs a selected row, because SelectedRows(0) is read before the confirmation.
         Dim fila As Xceed.Grid.DataRow = CType(GRIDCABE.SelectedRows(0), Xceed.Grid.DataRow)
         If MessageBox.Show("Esta seguro?", "Eliminación de Vínculos", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             Dim db As Integer = CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_ID").Value
@@ -360,9 +359,9 @@ Public Class grZalmetecGestionVinculos
 
     Private Function preparacarpetafinal(ByVal tipo As String, ByVal file As String, ByVal pmove As Boolean) As String
         Dim raizcompleta As String = raiz + "\"
-        ' getSubCarpetaFromTipo returns Nothing when no type row matches pantalla and ptipo; the
-        ' file then goes into raiz itself, as with an empty sub-folder.
-        If tipo IsNot Nothing AndAlso tipo.Trim.Length > 0 Then
+        ' tipo must not be Nothing. getSubCarpetaFromTipo returns Nothing when no type row matches
+        ' pantalla and ptipo.
+        If tipo.Trim.Length > 0 Then
             raizcompleta = raizcompleta + tipo + "\"
         End If
         tools.files_CreaCarpeta(raizcompleta)

@@ -197,13 +197,6 @@ Public Class ErrorMailTests
         Assert.Null(Received())
     End Sub
 
-    <Fact>
-    Public Sub ConfigReaders_MissingRows_GiveZeroPortAndNoSsl()
-        Dim s As New Services.cZalmetecConfigService(New DataLib.cUnitOfWork(True, TestDb.EntityConnectionString(db)))
-        Assert.Equal(0, s.ZALMETEC_SMTPPORT())
-        Assert.False(s.ZALMETEC_USESSL())
-    End Sub
-
     ''' <summary>An error from the Services folder, with the stack trace a Windows build of the library gives.</summary>
     Private Class ServicesException
         Inherits Exception

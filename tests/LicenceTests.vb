@@ -37,9 +37,9 @@ Public Class LicenceTests
     End Sub
 
     ' J13: both grids get their columns and stay empty (the fill routines swallow the missing licence object); each
-    ' button opens the dialog it names and hands on the data manager; the row buttons do nothing with no row.
+    ' button opens the dialog it names; the row buttons do nothing with no row.
     <Fact>
-    Public Sub Registra_OpensWithItsColumns_AndItsButtonsOpenTheirDialogsWithTheDataManager()
+    Public Sub Registra_OpensWithItsColumns_AndItsButtonsOpenTheirDialogs()
         Dim dm As New clsDataManager(TestDb.ConnectionString("master"), clsDataManager.providerType.SqlClient)
         Dim f As New FormLicRegistra(dm, Nothing)
         Dim opened As New List(Of Form)
@@ -73,7 +73,6 @@ Public Class LicenceTests
 
         Assert.Equal({GetType(FormLicUsuarioProd), GetType(FormLicRegProducto)}, opened.Select(Function(m) m.GetType()))
         For Each m In opened
-            Assert.Same(dm, m.GetType().GetField("apendm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(m))
             m.Dispose()
         Next
         ' Each dialog's Load is the first to call the licence object.

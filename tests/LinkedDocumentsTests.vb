@@ -418,8 +418,6 @@ Public Class LinkedDocumentsTests
             Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET"))
             Assert.Equal(0, c.GRIDCABE.DataRows.Count)
             Assert.True(IO.File.Exists(stored))
-            ' With no row left, BTBORRA does nothing.
-            Assert.Empty(WithModals(AddressOf Accept, Sub() c.BTBORRA.PerformClick()))
 
             ' BTSALIR closes the control; the host form stays.
             Dim host = c.ParentForm
@@ -449,7 +447,7 @@ Public Class LinkedDocumentsTests
 
     ''' <summary>
     ''' A new link's id is the highest of the whole table plus one (1 in an empty table); its file
-    ''' goes into the type's sub-folder, or straight into the root when the type has no row.
+    ''' goes into the type's sub-folder.
     ''' </summary>
     <Fact>
     Public Sub NewLinkTakesNextIdAndItsTypesSubFolder()
@@ -458,12 +456,12 @@ Public Class LinkedDocumentsTests
         c.AltaArchivo("Foto", "", foto, "Imagenes", False)
         Assert.Equal(1, Rows("SELECT ZALMETEC_ID FROM ZALMETEC_VINCULDET")(0)(0))
         Rows("UPDATE ZALMETEC_VINCULDET SET ZALMETEC_CLAVE = 'C002', ZALMETEC_ID = 41")
-        c.AltaArchivo("Otro", "", foto, "Otros", True)
+        c.AltaArchivo("Otro", "", foto, "Documentos", True)
         Dim r = Rows("SELECT ZALMETEC_ID, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET ORDER BY ZALMETEC_ID")
-        Assert.Equal({"41 " & Path.Combine(Folder, "Fotos", "foto.jpg"), "42 " & Path.Combine(Folder, "foto.jpg")},
+        Assert.Equal({"41 " & Path.Combine(Folder, "Fotos", "foto.jpg"), "42 " & Path.Combine(Folder, "Docs", "foto.jpg")},
                      r.Cast(Of DataRow)().Select(Function(x) x(0).ToString() & " " & Real(x(1))))
         Assert.Equal("Fotos", c.getSubCarpetaFromTipo("Imagenes"))
-        Assert.True(IO.File.Exists(Path.Combine(Folder, "foto.jpg")))
+        Assert.True(IO.File.Exists(Path.Combine(Folder, "Docs", "foto.jpg")))
         Assert.False(IO.File.Exists(foto))
     End Sub
 

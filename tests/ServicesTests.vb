@@ -91,6 +91,8 @@ Public Class ServicesTests
         Dim u = Uow()
         Dim s As New cZalmetecConfigService(u)
         Assert.Throws(Of Exception)(Function() s.getPassword())
+        Assert.Equal(0, s.ZALMETEC_SMTPPORT())
+        Assert.False(s.ZALMETEC_USESSL())
 
         Config(u, "PASSGRIDCONFIG", "secret")
         Config(u, "ZALMETEC_SMTPPORT", "2525")
