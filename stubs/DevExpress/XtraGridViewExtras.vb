@@ -13,28 +13,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
     Partial Public Class GridView
 
 #Region "Menu and filter dialog"
-        ''' <summary>The column header menu: sorting, grouping, hiding, best fit and filters.</summary>
+        ''' <summary>The column header menu: the column's filter list; the project's handlers add their own items.</summary>
         Private Function ColumnMenu(col As GridColumn) As GridViewMenu
             Dim m As New GridViewMenu()
-            Dim canSort = col.OptionsColumn.AllowSort <> DefaultBoolean.False
-            m.Items.Add(New DXMenuItem("Orden ascendente", Sub() SetSort(col, 1)) With {.Enabled = canSort})
-            m.Items.Add(New DXMenuItem("Orden descendente", Sub() SetSort(col, 2)) With {.Enabled = canSort})
-            If col.SortOrder > 0 AndAlso col.GroupIndex < 0 Then m.Items.Add(New DXMenuItem("Quitar orden", Sub() SetSort(col, 0)))
-            If col.OptionsColumn.AllowGroup <> DefaultBoolean.False Then
-                If col.GroupIndex < 0 Then
-                    m.Items.Add(New DXMenuItem("Agrupar por esta columna", Sub() col.Group()) With {.BeginGroup = True})
-                Else
-                    m.Items.Add(New DXMenuItem("Desagrupar", Sub() col.UnGroup()) With {.BeginGroup = True})
-                End If
-            End If
-            m.Items.Add(New DXMenuItem(If(OptionsView.ShowGroupPanel, "Ocultar panel de agrupación", "Mostrar panel de agrupación"),
-                                       Sub() OptionsView.ShowGroupPanel = Not OptionsView.ShowGroupPanel))
-            If col.OptionsColumn.AllowShowHide Then m.Items.Add(New DXMenuItem("Ocultar esta columna", Sub() col.Visible = False) With {.BeginGroup = True})
-            m.Items.Add(New DXMenuItem("Selector de columnas...", Sub() ShowColumnChooser()))
-            m.Items.Add(New DXMenuItem("Ajustar ancho de columnas", Sub() BestFitColumns()))
-            m.Items.Add(New DXMenuItem("Filtro...", Sub() ShowFilterDialog(col, True)) With {.BeginGroup = True})
-            m.Items.Add(New DXMenuItem("Editor de filtros...", Sub() ShowFilterEditor(col)))
-            If Columns.Any(Function(c) c.FilterValues IsNot Nothing) Then m.Items.Add(New DXMenuItem("Quitar filtros", Sub() ClearColumnsFilter()))
+            m.Items.Add(New DXMenuItem("Filtro...", Sub() ShowFilterDialog(col, True)))
             Return m
         End Function
 
@@ -121,21 +103,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
         End Sub
 
-        ''' <summary>Lets the user show or hide the columns that allow it.</summary>
-        Private Sub ShowColumnChooser()
-            Dim cols = Columns.Where(Function(c) c.OptionsColumn.AllowShowHide).ToList()
-            Dim fill = Sub(i As Integer, list As CheckedListBox)
-                           For Each c In cols
-                               list.Items.Add(c.Caption, c.Visible)
-                           Next
-                       End Sub
-            Dim keep = Sub(i As Integer, list As CheckedListBox)
-                           For k = 0 To cols.Count - 1
-                               cols(k).Visible = list.GetItemChecked(k)
-                           Next
-                       End Sub
-            CheckedListDialog("Selector de columnas", New String() {}, fill, keep)
-        End Sub
 #End Region
 
 #Region "Layout"
@@ -180,19 +147,20 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     e.SetAttribute("GroupIndex", c.GroupIndex.ToString())
                 End If
             Next
-            ' Each node that a caller may remove is followed by one it keeps, so a forward removal loop drops them all.
-            Dim filters = AddProperty(root, "ActiveFilterString")
-            For Each c In Columns.Where(Function(x) data AndAlso x.FilterValues IsNot Nothing)
-                Dim e = AddProperty(filters, c.Name)
-                For Each v In c.FilterValues
-                    e.AppendChild(doc.CreateElement("value")).InnerText = v
-                Next
-            Next
             Dim ov = AddProperty(root, "OptionsView")
             ov.SetAttribute("ShowFooter", If(OptionsView.ShowFooter, "true", "false"))
             ov.SetAttribute("ShowGroupPanel", If(OptionsView.ShowGroupPanel, "true", "false"))
-            Dim find = AddProperty(root, "FindFilterText")
-            If data AndAlso findText.Length > 0 Then find.InnerText = findText
+            If data Then
+                Dim filters = AddProperty(root, "ActiveFilterString")
+                For Each c In Columns.Where(Function(x) x.FilterValues IsNot Nothing)
+                    Dim e = AddProperty(filters, c.Name)
+                    For Each v In c.FilterValues
+                        e.AppendChild(doc.CreateElement("value")).InnerText = v
+                    Next
+                Next
+                Dim find = AddProperty(root, "FindFilterText")
+                If findText.Length > 0 Then find.InnerText = findText
+            End If
             Using w = XmlWriter.Create(stream, New XmlWriterSettings With {.Indent = True, .CloseOutput = False, .Encoding = New System.Text.UTF8Encoding(False)})
                 doc.Save(w)
             End Using

@@ -1,7 +1,7 @@
 ' Stand-in for Xceed's GridControl: an unbound grid shown on a DataGridView. Master rows, group headers
 ' (one per GroupBy value), and under an expanded master row its detail grid's title row and rows, all in one
-' list. The first column holds the +/- that expands a master row. Clicking a column title sorts; dragging it
-' onto the GroupByRow strip groups. Boolean columns show check boxes, combo columns drop-downs. Edits on
+' list. The first column holds the +/- that expands a master row. Boolean columns show check boxes, combo
+' columns drop-downs. Edits on
 ' screen go back to the cells; cell and row events (EditLeft, DoubleClick, mouse, drag, EditEnded) are raised
 ' with the cell or row as sender.
 Imports System.Globalization
@@ -34,7 +34,6 @@ Namespace Xceed.Grid
         End Class
 
         Private ReadOnly m_view As New View()
-        Private ReadOnly m_strip As New Label()
         Private ReadOnly m_columns As ColumnList
         Private ReadOnly m_rows As DataRowList
         Private ReadOnly m_fixed As RowList
@@ -48,10 +47,6 @@ Namespace Xceed.Grid
         Private m_editCell As Cell
         Private m_editChanged As Boolean
         Private m_curRow As DataRow
-        Private m_sortCol As Column
-        Private m_sortDesc As Boolean
-        Private m_dragCol As Column
-        Private m_dragFrom As Point
         Private m_selectionMode As System.Windows.Forms.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Private m_scroll As GridScrollBars = GridScrollBars.Both
 
@@ -73,18 +68,7 @@ Namespace Xceed.Grid
                 .EnableHeadersVisualStyles = False
                 .ColumnHeadersVisible = False
             End With
-            m_strip.Dock = DockStyle.Top
-            m_strip.Height = 22
-            m_strip.TextAlign = ContentAlignment.MiddleLeft
-            m_strip.BackColor = SystemColors.ControlDark
-            m_strip.ForeColor = SystemColors.ControlLightLight
-            m_strip.Visible = False
-            m_strip.AllowDrop = True
-            AddHandler m_strip.DragEnter, Sub(s, e) e.Effect = If(e.Data.GetDataPresent(GroupFormat), DragDropEffects.Move, DragDropEffects.None)
-            AddHandler m_strip.DragDrop, AddressOf Strip_DragDrop
-            AddHandler m_strip.MouseClick, AddressOf Strip_MouseClick
             Controls.Add(m_view)
-            Controls.Add(m_strip)
             AddHandler m_view.CellFormatting, AddressOf View_CellFormatting
             AddHandler m_view.CellParsing, AddressOf View_CellParsing
             AddHandler m_view.CellBeginEdit, AddressOf View_CellBeginEdit
@@ -95,15 +79,11 @@ Namespace Xceed.Grid
             AddHandler m_view.CurrentCellChanged, AddressOf View_CurrentCellChanged
             AddHandler m_view.CellClick, AddressOf View_CellClick
             AddHandler m_view.CellDoubleClick, AddressOf View_CellDoubleClick
-            AddHandler m_view.ColumnHeaderMouseClick, AddressOf View_HeaderClick
             AddHandler m_view.RowPostPaint, AddressOf View_RowPostPaint
             AddHandler m_view.DataError, Sub(s, e) e.ThrowException = False
-            AddHandler m_view.MouseDown, AddressOf View_MouseDown
-            AddHandler m_view.MouseUp, Sub(s, e)
-                                           m_dragCol = Nothing
-                                           RaiseMouse(1, e)
-                                       End Sub
-            AddHandler m_view.MouseMove, AddressOf View_MouseMove
+            AddHandler m_view.MouseDown, Sub(s, e) RaiseMouse(0, e)
+            AddHandler m_view.MouseUp, Sub(s, e) RaiseMouse(1, e)
+            AddHandler m_view.MouseMove, Sub(s, e) RaiseMouse(2, e)
             AddHandler m_view.DragEnter, AddressOf View_DragEnter
         End Sub
 
@@ -274,23 +254,14 @@ Namespace Xceed.Grid
                     m_view.Columns.Clear()
                     For j = 0 To n - 1
                         m_view.Columns.Add(New DataGridViewTextBoxColumn() With {.HeaderText = HeaderText(j, master, detail),
-                            .Width = HeaderWidth(j, master, detail), .SortMode = DataGridViewColumnSortMode.Programmatic})
+                            .Width = HeaderWidth(j, master, detail), .SortMode = DataGridViewColumnSortMode.NotSortable})
                     Next
                 End If
-                For j = 0 To n - 1
-                    Dim c = If(j >= m_lead AndAlso j - m_lead < master.Count, master(j - m_lead), Nothing)
-                    m_view.Columns(j).HeaderCell.SortGlyphDirection = If(c IsNot Nothing AndAlso c Is m_sortCol, If(m_sortDesc, SortOrder.Descending, SortOrder.Ascending), SortOrder.None)
-                Next
                 ApplyHeaderRows()
 
                 m_lines = New List(Of Line)
                 m_lineOf.Clear()
                 Dim rows = m_rows.Where(Function(r) r.Visible).ToList()
-                If m_sortCol IsNot Nothing Then
-                    Dim f = m_sortCol.FieldName
-                    rows = rows.OrderBy(Function(r) CellValue(r, f), Comparer(Of Object).Create(AddressOf CompareValues)).ToList()
-                    If m_sortDesc Then rows.Reverse()
-                End If
                 AddLines(rows, 0, master)
                 Dim gv As New List(Of DataGridViewRow)
                 For i = 0 To m_lines.Count - 1
@@ -331,16 +302,11 @@ Namespace Xceed.Grid
             Return Math.Max(c.Width, 5)
         End Function
 
-        ' The fixed rows: the column titles (ColumnManagerRow) and the grouping strip (GroupByRow).
+        ' The fixed row of column titles (ColumnManagerRow).
         Private Sub ApplyHeaderRows()
             Dim titles = m_fixed.OfType(Of ColumnManagerRow)().FirstOrDefault(Function(r) r.Visible)
             m_view.ColumnHeadersVisible = titles IsNot Nothing
             If titles IsNot Nothing AndAlso Not titles.BackColor.IsEmpty Then m_view.ColumnHeadersDefaultCellStyle.BackColor = titles.BackColor
-            Dim strip = m_fixed.OfType(Of GroupByRow)().FirstOrDefault(Function(r) r.Visible)
-            m_strip.Visible = strip IsNot Nothing
-            If strip IsNot Nothing AndAlso Not strip.BackColor.IsEmpty Then m_strip.BackColor = strip.BackColor
-            Dim names = m_groups.Select(Function(g) If(m_columns.Find(g.GroupBy) Is Nothing, g.GroupBy, m_columns.Find(g.GroupBy).Title)).ToList()
-            m_strip.Text = If(names.Count = 0, " Arrastre aquí una columna para agrupar por ella", " Agrupado por: " & String.Join(", ", names) & "   (clic derecho: desagrupar)")
         End Sub
 
         Private Shared Function CellValue(ByVal r As CellRow, ByVal field As String) As Object
@@ -585,16 +551,6 @@ Namespace Xceed.Grid
             If c IsNot Nothing Then c.RaiseDoubleClick()
         End Sub
 
-        Private Sub View_HeaderClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs)
-            Dim master = Shown(m_columns)
-            Dim k = e.ColumnIndex - m_lead
-            If k < 0 OrElse k >= master.Count Then Return
-            m_sortDesc = master(k) Is m_sortCol AndAlso Not m_sortDesc
-            m_sortCol = master(k)
-            m_colSig = ""
-            Touch()
-        End Sub
-
         ' A group header is one band across the row.
         Private Sub View_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs)
             If e.RowIndex >= m_lines.Count OrElse m_lines(e.RowIndex).Kind <> 2 Then Return
@@ -603,42 +559,6 @@ Namespace Xceed.Grid
             b.Width = Math.Min(b.Width, m_view.ClientSize.Width)
             e.Graphics.FillRectangle(SystemBrushes.ControlLight, b.X, b.Y, b.Width, b.Height - 1)
             e.Graphics.DrawString(ln.Text, BoldFont(), SystemBrushes.ControlText, b.X + 4 + 12 * ln.Depth, b.Y + 3)
-        End Sub
-
-        ' Dragging a column title onto the strip groups by that column; a right click on the strip ungroups.
-        Private Const GroupFormat As String = "Xceed.Grid.GroupBy"
-
-        Private Sub View_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
-            Dim hit = m_view.HitTest(e.X, e.Y)
-            Dim master = Shown(m_columns)
-            Dim k = hit.ColumnIndex - m_lead
-            m_dragCol = If(hit.Type = DataGridViewHitTestType.ColumnHeader AndAlso k >= 0 AndAlso k < master.Count, master(k), Nothing)
-            m_dragFrom = e.Location
-            RaiseMouse(0, e)
-        End Sub
-
-        Private Sub View_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
-            If m_dragCol IsNot Nothing AndAlso m_strip.Visible AndAlso e.Button = MouseButtons.Left AndAlso
-               (Math.Abs(e.X - m_dragFrom.X) > SystemInformation.DragSize.Width OrElse Math.Abs(e.Y - m_dragFrom.Y) > SystemInformation.DragSize.Height) Then
-                Dim field = m_dragCol.FieldName
-                m_dragCol = Nothing
-                m_view.DoDragDrop(New DataObject(GroupFormat, field), DragDropEffects.Move)
-                Return
-            End If
-            RaiseMouse(2, e)
-        End Sub
-
-        Private Sub Strip_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
-            Dim field = CStr(e.Data.GetData(GroupFormat))
-            If m_groups.Any(Function(g) g.GroupBy = field) Then Return
-            m_groups.Add(New Group With {.GroupBy = field})
-            Touch()
-        End Sub
-
-        Private Sub Strip_MouseClick(ByVal sender As Object, ByVal e As MouseEventArgs)
-            If e.Button <> MouseButtons.Right OrElse m_groups.Count = 0 Then Return
-            m_groups.Clear()
-            Touch()
         End Sub
 
         Private Sub RaiseMouse(ByVal kind As Integer, ByVal e As MouseEventArgs)
