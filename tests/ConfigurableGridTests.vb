@@ -138,7 +138,10 @@ Public Class ConfigurableGridTests
 
     Private Function Stored(ByVal header As String) As String
         dm.OpenConnection()
-        Dim t = dm.ExecuteQueryDS("SELECT ZALMETEC_CAMPO FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_ESCABECERA = '" & header & "' ORDER BY ZALMETEC_CODGRIDCAMPOS").Tables(0)
+        Dim cmd = dm.GetCommand("SELECT ZALMETEC_CAMPO FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_ESCABECERA = @header ORDER BY ZALMETEC_CODGRIDCAMPOS")
+        cmd.Parameters.Add(New SqlClient.SqlParameter("@header", header))
+        Dim t As New DataTable()
+        t.Load(cmd.ExecuteReader())
         dm.CloseConnection()
         Return String.Join(",", t.Rows.Cast(Of DataRow)().Select(Function(r) r(0)))
     End Function

@@ -37,12 +37,12 @@ Public Class LinkedDocumentsTests
         ' survives Mono's shell-style splitting of the arguments handed to explorer.exe.
         Rows("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, CARPETA varchar(255) NULL);" &
              "INSERT INTO CLIENTES VALUES ('C001', ' C001 ');" &
-             "INSERT INTO ZALMETEC_VINCULCAB (ZALMETEC_MANTENIMIENTO, ZALMETEC_CAMPOCLAVEMANT, ZALMETEC_RUTA) VALUES ('CLIENTES', 'CODCLI', '" & tmp & "/docs/\@@CARPETA@@');" &
+             "INSERT INTO ZALMETEC_VINCULCAB (ZALMETEC_MANTENIMIENTO, ZALMETEC_CAMPOCLAVEMANT, ZALMETEC_RUTA) VALUES ('CLIENTES', 'CODCLI', @p0);" &
              "INSERT INTO ZALMETEC_VINCULTIP VALUES ('CLIENTES', 'Docs', 'Documentos', 'FIC'), ('CLIENTES', 'Fotos', 'Imagenes', 'FIC')," &
              " ('CLIENTES', 'Carpetas', 'Carpeta', 'CAR'), ('CLIENTES', 'Web', 'URL', 'WEB');" &
              "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('S3I_VINCULTIP', 'Imagenes');" &
              "CREATE TABLE VINCULOS (IDENT varchar(20), IDENTHIJO varchar(255), TIPO varchar(20), TIPOHIJO varchar(20), FECHA datetime NULL, ZALMETEC_ONLINE varchar(1) NULL);" &
-             "INSERT INTO VINCULOS VALUES ('C001', '/srv/a3/contrato.pdf', 'CLIENTES', 'FICHERO', NULL, NULL);")
+             "INSERT INTO VINCULOS VALUES ('C001', '/srv/a3/contrato.pdf', 'CLIENTES', 'FICHERO', NULL, NULL);", tmp & "/docs/\@@CARPETA@@")
         Dim bin = Path.Combine(tmp, "bin")
         Directory.CreateDirectory(bin)
         For Each p In {"iexplore.exe", "explorer.exe"}
@@ -64,16 +64,16 @@ Public Class LinkedDocumentsTests
     End Sub
 
 #Region "Helpers"
-    ''' <summary>Runs SQL on the test database; the rows of its first result, if any.</summary>
-    Private Function Rows(sql As String) As DataRowCollection
-        Dim dm As New clsDataManager(conn, clsDataManager.providerType.SqlClient)
-        dm.OpenConnection()
-        Try
-            Dim ds = dm.ExecuteQueryDS(sql, False)
+    ''' <summary>Runs SQL on the test database with values as @p0, @p1, …; the rows of its first result, if any.</summary>
+    Private Function Rows(sql As String, ParamArray values As Object()) As DataRowCollection
+        Using c As New SqlClient.SqlConnection(conn), a As New SqlClient.SqlDataAdapter(sql, c)
+            For i = 0 To values.Length - 1
+                a.SelectCommand.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            Dim ds As New DataSet()
+            a.Fill(ds)
             Return If(ds.Tables.Count > 0, ds.Tables(0).Rows, Nothing)
-        Finally
-            dm.CloseConnection()
-        End Try
+        End Using
     End Function
 
     ''' <summary>Writes an executable shell script.</summary>
@@ -165,7 +165,7 @@ Public Class LinkedDocumentsTests
         Focus(view, descripcion)
         Dim before = view.RowCount
         WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() item.PerformClick())
-        Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET WHERE ZALMETEC_DESCRIPCION = '" & descripcion & "'"))
+        Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET WHERE ZALMETEC_DESCRIPCION = @p0", descripcion))
         Assert.Equal(before - 1, view.RowCount)
         Assert.True(IO.File.Exists(file))
     End Sub
