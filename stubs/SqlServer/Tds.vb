@@ -362,11 +362,19 @@ Public Class TdsWriter
         Next
     End Sub
 
+    ''' <summary>A ROW token. A value that can't be sent leaves nothing of the row behind, so that the error sent
+    ''' instead ends the statement and the connection carries on.</summary>
     Public Sub Row(ByVal cols As IList(Of Column), ByVal values As Object())
-        B(&HD1)
-        For i = 0 To cols.Count - 1
-            cols(i).Type.WriteValue(Me, values(i))
-        Next
+        Dim start = Buf.Length
+        Try
+            B(&HD1)
+            For i = 0 To cols.Count - 1
+                cols(i).Type.WriteValue(Me, values(i))
+            Next
+        Catch
+            Buf.SetLength(start)
+            Throw
+        End Try
     End Sub
 
     Public Function ToArray() As Byte()
