@@ -9,7 +9,7 @@ Public Class SqlServerTests
         dm.ExecuteQuery("CREATE TABLE [dbo].[ITEMS]([ID] [int] NOT NULL, [NAME] [varchar](50) NULL, [SINCE] [datetime] NULL, " &
                         "[PRICE] [decimal](18, 2) NULL, [ACTIVE] [bit] NULL, " &
                         "CONSTRAINT [PK_ITEMS] PRIMARY KEY CLUSTERED ([ID] ASC) WITH (PAD_INDEX = OFF, IGNORE_DUP_KEY = OFF) ON [PRIMARY]) ON [PRIMARY]")
-        dm.ExecuteQuery("insert into ITEMS(ID,NAME,SINCE,PRICE,ACTIVE) values(1,'uno','2024-03-01 10:30:00',12.5,1)")
+        dm.ExecuteQuery("insert into ITEMS(ID,NAME,SINCE,PRICE,ACTIVE) values(1,'uno','2024-03-01T10:30:00',12.5,1)")
         dm.ExecuteQuery("insert into ITEMS(ID,NAME,SINCE,PRICE,ACTIVE) values(2,'dos',getdate(),3,0)")
         Return dm
     End Function

@@ -125,6 +125,12 @@ Public Class Engine
 
     ''' <summary>The declared type of a column of a table (in db, or the current database), or Nothing.</summary>
     Public Function ColumnType(ByVal db As String, ByVal table As String, ByVal col As String) As SqlType
+        Dim ty As SqlType = Nothing
+        Return If(TableColumns(db, table).TryGetValue(col, ty), ty, Nothing)
+    End Function
+
+    ''' <summary>The declared types of a table's columns (in db, or the current database) in their order; none for no table.</summary>
+    Public Function TableColumns(ByVal db As String, ByVal table As String) As Dictionary(Of String, SqlType)
         Dim key = If(db, "") & "." & table, cols As Dictionary(Of String, SqlType) = Nothing
         If Not columns.TryGetValue(key, cols) Then
             cols = New Dictionary(Of String, SqlType)(StringComparer.OrdinalIgnoreCase)
@@ -141,8 +147,7 @@ Public Class Engine
             End Try
             columns(key) = cols
         End If
-        Dim ty As SqlType = Nothing
-        Return If(cols.TryGetValue(col, ty), ty, Nothing)
+        Return cols
     End Function
 
     ' A SQLite declared type as a T-SQL type: ours are "t_<type>" (or INTEGER for identity); others by SQLite's names.
@@ -300,9 +305,48 @@ Public Class Engine
                 Return {&HC1, r.Item2.Count, 1}
             Case "INSERT", "UPDATE", "DELETE"
                 Dim cmd = If(t(0).IsWord("INSERT"), &HC3, If(t(0).IsWord("UPDATE"), &HC5, &HC4))
-                Return {cmd, RunSql(rw.Rewrite(t), t, params, w), If(NoCount, 0, 1)}
+                Return {cmd, RunSql(rw.Rewrite(If(cmd = &HC4, t, DateValues(t, params))), t, params, w), If(NoCount, 0, 1)}
         End Select
         Throw New SqlError(156, "Incorrect syntax near the keyword '" & t(0).Text & "'.", 15)
+    End Function
+
+    ' INSERT ... VALUES and UPDATE ... SET: a character literal, or a parameter sent as text, that goes into a date,
+    ' datetime or smalldatetime column is converted as SQL Server converts it (SqlType.ReadDate) and kept as our date text.
+    Private Function DateValues(ByVal t As List(Of Tok), ByVal params As Dictionary(Of String, Object)) As List(Of Tok)
+        Dim r = t.ToList(), i = If(t(1).IsWord("INTO"), 2, 1)
+        Dim name = New Rewriter(Me).ReadName(t, i, t.Count)
+        Dim cols = TableColumns(If(name.Count >= 3, name(name.Count - 3).Text, Nothing), name.Last().Text)
+        Dim put = Sub(k As Integer, col As String)
+                      Dim ty As SqlType = Nothing, v As Object = If(t(k).IsString, t(k).Text, Nothing)
+                      If Not cols.TryGetValue(col, ty) OrElse Not {"date", "datetime", "smalldatetime"}.Contains(ty.Name) Then Return
+                      If t(k).Kind = TK.Var AndAlso params IsNot Nothing Then params.TryGetValue(t(k).Text, v)
+                      If TypeOf v Is String Then r(k) = New Tok(TK.Str, SqlType.DateText(SqlType.ReadDate(CStr(v), ty.Name)))
+                  End Sub
+        If t(0).IsWord("UPDATE") Then
+            Dim s = t.FindIndex(Function(x) x.IsWord("SET")), e = s + 1, d = 0
+            While e < t.Count AndAlso Not (d = 0 AndAlso t(e).IsWord("WHERE", "FROM", "OPTION"))
+                If t(e).IsOp("(") Then d += 1
+                If t(e).IsOp(")") Then d -= 1
+                e += 1
+            End While
+            For Each p In Parts(t, s + 1, e)
+                If p(1) - p(0) >= 3 AndAlso t(p(1) - 2).IsOp("=") Then put(p(1) - 1, t(p(1) - 3).Text)
+            Next
+            Return r
+        End If
+        Dim names = cols.Keys.ToList()
+        If i < t.Count AndAlso t(i).IsOp("(") Then names = Parts(t, i + 1, Match(t, i)).Select(Function(p) t(p(0)).Text).ToList() : i = Match(t, i) + 1
+        If i >= t.Count OrElse Not t(i).IsWord("VALUES") Then Return r
+        i += 1
+        While i < t.Count AndAlso t(i).IsOp("(")
+            Dim m = Match(t, i), ps = Parts(t, i + 1, m)
+            For j = 0 To Math.Min(ps.Count, names.Count) - 1
+                If ps(j)(1) - ps(j)(0) = 1 Then put(ps(j)(0), names(j))
+            Next
+            i = m + 1
+            If i < t.Count AndAlso t(i).IsOp(",") Then i += 1
+        End While
+        Return r
     End Function
 
     Private Function Command(ByVal sql As String, ByVal params As Dictionary(Of String, Object)) As SqliteCommand

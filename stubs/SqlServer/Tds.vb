@@ -278,6 +278,30 @@ Public Class SqlType
         Throw New SqlError(241, "Conversion failed when converting date and/or time from character string.")
     End Function
 
+    ' ISO 8601 yyyy-mm-ddThh:mi[:ss[.mmm]]; unseparated yyyymmdd; numeric with the year first; numeric day first. Then the time.
+    Private Shared ReadOnly DateForms As New Text.RegularExpressions.Regex("^(?:(?<y>\d{4})-(?<m>\d\d)-(?<d>\d\d)T(?=\d)|(?:(?<y>\d{4})(?<m>\d\d)(?<d>\d\d)|" &
+        "(?<y>\d{4})(?<s>[-/.])(?<b>\d{1,2})\k<s>(?<c>\d{1,2})|(?<d>\d{1,2})(?<s>[-/.])(?<m>\d{1,2})\k<s>(?<y>\d{4}|\d\d))(?:\s+(?=\d)|$))" &
+        "(?:(?<H>\d{1,2}):(?<M>\d\d)(?::(?<S>\d\d)(?:\.(?<f>\d{1,3}))?)?)?$")
+
+    ''' <summary>A character string converted to a date, datetime or smalldatetime as SQL Server converts it under
+    ''' DATEFORMAT dmy (a Spanish login): ISO 8601 and yyyymmdd whatever the setting, numeric dates day first, and with
+    ''' the year first as ydm for datetime and smalldatetime (ymd for date). Blank is 1900-01-01 but for date.</summary>
+    Public Shared Function ReadDate(ByVal text As String, ByVal type As String) As DateTime
+        If text.Trim() = "" AndAlso type <> "date" Then Return New DateTime(1900, 1, 1)
+        Dim g = DateForms.Match(text.Trim()).Groups
+        Dim n = Function(k As String) If(g(k).Success, Integer.Parse(g(k).Value, Inv), 0)
+        Dim y = n("y"), mo = n("m"), d = n("d")
+        If g("b").Success Then
+            If type = "date" Then mo = n("b") : d = n("c") Else mo = n("c") : d = n("b")
+        End If
+        If g("y").Length = 2 Then y += If(y <= 49, 2000, 1900)   ' two digit year cutoff 2049
+        Try
+            If g(0).Success Then Return New DateTime(y, mo, d, n("H"), n("M"), n("S")).AddMilliseconds(If(g("f").Success, n("f") * 10 ^ (3 - g("f").Length), 0))
+        Catch ex As ArgumentOutOfRangeException
+        End Try
+        Throw New SqlError(241, "Conversion failed when converting date and/or time from character string.")
+    End Function
+
     ''' <summary>The text kept in SQLite for a date and time.</summary>
     Public Shared Function DateText(ByVal d As DateTime) As String
         Return d.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv)
