@@ -203,6 +203,9 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub EditedCell_UpdatesConfiguredTableByItsKeys_ForEverySelectedRow()
+        TestDb.Run(dm, "ALTER TABLE PEDCAB ADD FECHA datetime NULL")
+        Updatable(Campo(9, "FECHA", "SI", "datetime"), "IDPED")
+        ctx.SaveChanges()
         Dim grid = ShowGrid()
         TestDb.Run(dm, "UPDATE PEDCAB SET CLIENTE = 'C033' WHERE IDPED = 3")
         Dim v = Screen(grid)
@@ -218,6 +221,16 @@ Public Class ConfigurableGridTests
         ' Keys IDPED;CLIENTE: order 3's client changed meanwhile, so its UPDATE finds no row.
         Assert.Equal({7.5D, 20.25D, 5D}, Column("IMPORTE"))
         Assert.Equal({7.5D, 20.25D, 7.5D}, Values(grid.GCLineas.DataRows.Take(3), "IMPORTE"))
+        ' A date cell sends the date as the host's day-first text, which the server reads as that date.
+        SelectOnly(v, 1, 6)
+        said = WithModals(AddressOf Accept, Sub()
+                                                v.BeginEdit(True)
+                                                v.EditingControl.Text = "31/12/2025"
+                                                v.EndEdit()
+                                                Pump()
+                                            End Sub)
+        Assert.Empty(said)
+        Assert.Equal({DBNull.Value, New DateTime(2025, 12, 31), DBNull.Value}, Column("FECHA"))
     End Sub
 
     <Fact>
