@@ -95,19 +95,28 @@ Public Class ReportsExcelTests
     <Fact>
     Public Sub DatasetToExcel_WritesHeaderAndRowsToXls()
         Dim dm = NewDataManager()
-        dm.ExecuteQuery("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, NOMCLI varchar(100) NULL, SALDO decimal(18,2) NULL)")
-        dm.ExecuteQuery("INSERT INTO CLIENTES VALUES ('C001', 'Ferreteria Lopez', 12.5)")
-        dm.ExecuteQuery("INSERT INTO CLIENTES VALUES ('C002', NULL, 3)")
+        dm.ExecuteQuery("CREATE TABLE CLIENTES (CODCLI varchar(20) NOT NULL PRIMARY KEY, NOMCLI varchar(100) NULL, SALDO decimal(18,2) NULL, ALTA datetime NULL)")
+        dm.ExecuteQuery("INSERT INTO CLIENTES VALUES ('C001', 'Ferreteria Lopez', 12.5, NULL)")
+        dm.ExecuteQuery("INSERT INTO CLIENTES VALUES ('C002', NULL, 3, NULL)")
+        Dim alta = dm.GetCommand("UPDATE CLIENTES SET ALTA = @alta WHERE CODCLI = @cod")
+        alta.Parameters.Add(New SqlClient.SqlParameter("@alta", New DateTime(2025, 2, 28, 17, 45, 0)))
+        alta.Parameters.Add(New SqlClient.SqlParameter("@cod", "C001"))
+        alta.ExecuteNonQuery()
         Dim file = TempFile(".xls")
-        dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, SALDO FROM CLIENTES ORDER BY CODCLI"), file, False)
+        dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, SALDO, ALTA FROM CLIENTES ORDER BY CODCLI"), file, False)
 
         Using fs As New FileStream(file, FileMode.Open, FileAccess.Read)
             Dim sheet = New HSSFWorkbook(fs).GetSheetAt(0)
-            Dim rowText = Function(r As Integer) String.Join("|", sheet.GetRow(r).Cells.Select(Function(c) c.ToString()))
+            Dim rowText = Function(r As Integer) String.Join("|", sheet.GetRow(r).Cells.Take(3).Select(Function(c) c.ToString()))
             Assert.Equal(2, sheet.LastRowNum)
             Assert.Equal("CODCLI|NOMCLI|SALDO", rowText(0))
             Assert.Equal("C001|Ferreteria Lopez|12.5", rowText(1))
             Assert.Equal("C002||3", rowText(2))
+            ' The date goes in as Excel keeps one: a number with a date format.
+            Dim cells = sheet.GetRow(1).Cells
+            Assert.Equal({NPOI.SS.UserModel.CellType.String, NPOI.SS.UserModel.CellType.String, NPOI.SS.UserModel.CellType.Numeric, NPOI.SS.UserModel.CellType.Numeric}, cells.Select(Function(c) c.CellType).ToArray())
+            Assert.True(NPOI.SS.UserModel.DateUtil.IsCellDateFormatted(cells(3)))
+            Assert.Equal(Of Date?)(New Date(2025, 2, 28, 17, 45, 0), cells(3).DateCellValue)
         End Using
         IO.File.Delete(file)
     End Sub

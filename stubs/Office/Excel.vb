@@ -69,6 +69,10 @@ Namespace Microsoft.Office.Interop.Excel
             Dim book As New HSSFWorkbook()
             Dim ws As ISheet = book.CreateSheet("Hoja1")
             Dim maxCol As Integer = 0
+            ' Excel keeps a date as a number in a cell with a date format: its short date, or with the time when there is one.
+            Dim dayStyle As ICellStyle = book.CreateCellStyle(), timeStyle As ICellStyle = book.CreateCellStyle()
+            dayStyle.DataFormat = HSSFDataFormat.GetBuiltinFormat("m/d/yy")
+            timeStyle.DataFormat = HSSFDataFormat.GetBuiltinFormat("m/d/yy h:mm")
             For Each kv In Sheet.Cells
                 Dim r As IRow = If(ws.GetRow(kv.Key.Item1 - 1), ws.CreateRow(kv.Key.Item1 - 1))
                 Dim c As ICell = r.CreateCell(kv.Key.Item2 - 1)
@@ -76,7 +80,8 @@ Namespace Microsoft.Office.Interop.Excel
                 If v Is Nothing OrElse TypeOf v Is DBNull Then
                     c.SetCellValue(String.Empty)
                 ElseIf TypeOf v Is Date Then
-                    c.SetCellValue(CDate(v).ToString())
+                    c.SetCellValue(CDate(v))
+                    c.CellStyle = If(CDate(v).TimeOfDay = TimeSpan.Zero, dayStyle, timeStyle)
                 ElseIf TypeOf v Is Boolean Then
                     c.SetCellValue(CBool(v))
                 ElseIf IsNumeric(v) AndAlso Not TypeOf v Is String Then
