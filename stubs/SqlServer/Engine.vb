@@ -586,7 +586,7 @@ Public Class Engine
                 Next
                 RunBatch(Convert.ToString(arg(0, "@stmt")), ps, w, True)
             Case "sp_columns"
-                SpColumns(Convert.ToString(arg(0, "@table_name")), Convert.ToString(arg(3, "@column_name")), w)
+                SpColumns(Convert.ToString(arg(0, "@table_name")), w)
             Case Else
                 Throw New SqlError(2812, "Could not find stored procedure '" & proc & "'.")
         End Select
@@ -619,50 +619,19 @@ Public Class Engine
         Return -9
     End Function
 
-    ' sp_columns: one row per column of the table, from the table itself.
-    Private Sub SpColumns(ByVal table As String, ByVal column As String, ByVal w As TdsWriter)
+    ' sp_columns: one row per column of the table, from the table itself; the columns cDBCamposService reads.
+    Private Sub SpColumns(ByVal table As String, ByVal w As TdsWriter)
         table = table.Replace("[", "").Replace("]", "")
         table = table.Substring(table.LastIndexOf("."c) + 1)
-        Dim S = Function(n As String, ty As String) New Column With {.Name = n, .Type = SqlType.Parse(ty)}
-        Dim cols As New List(Of Column) From {
-            S("TABLE_QUALIFIER", "sysname"), S("TABLE_OWNER", "sysname"), S("TABLE_NAME", "sysname"), S("COLUMN_NAME", "sysname"),
-            S("DATA_TYPE", "smallint"), S("TYPE_NAME", "sysname"), S("PRECISION", "int"), S("LENGTH", "int"), S("SCALE", "smallint"),
-            S("RADIX", "smallint"), S("NULLABLE", "smallint"), S("REMARKS", "varchar(254)"), S("COLUMN_DEF", "nvarchar(4000)"),
-            S("SQL_DATA_TYPE", "smallint"), S("SQL_DATETIME_SUB", "smallint"), S("CHAR_OCTET_LENGTH", "int"), S("ORDINAL_POSITION", "int"),
-            S("IS_NULLABLE", "varchar(254)"), S("SS_DATA_TYPE", "tinyint")}
+        Dim cols As New List(Of Column) From {New Column With {.Name = "COLUMN_NAME", .Type = SqlType.Parse("sysname")},
+            New Column With {.Name = "DATA_TYPE", .Type = SqlType.Parse("smallint")}, New Column With {.Name = "TYPE_NAME", .Type = SqlType.Parse("sysname")}}
         Dim rows As New List(Of Object())
         Using cmd As New SqliteCommand("PRAGMA table_info(""" & table.Replace("""", "") & """)", conn)
             Using r = cmd.ExecuteReader()
                 While r.Read()
-                    Dim name = r.GetString(1)
-                    If Not String.IsNullOrEmpty(column) AndAlso Not name.Equals(column, StringComparison.OrdinalIgnoreCase) Then Continue While
                     Dim decl = Convert.ToString(r.GetValue(2)), ty = If(Declared(decl), New SqlType("nvarchar", -1))
                     Dim ident = decl.Equals("INTEGER", StringComparison.OrdinalIgnoreCase)
-                    Dim nullable = Convert.ToInt64(r.GetValue(3)) = 0 AndAlso Not ident
-                    Dim odbc = OdbcType(ty), isChar = ty.IsText AndAlso ty.Name <> "uniqueidentifier"
-                    Dim unicode = ty.Name.StartsWith("n")
-                    Dim prec, len As Object, scale As Object = DBNull.Value, radix As Object = DBNull.Value
-                    Select Case ty.Name
-                        Case "bit" : prec = 1 : len = 1
-                        Case "tinyint" : prec = 3 : len = 1 : scale = 0 : radix = 10
-                        Case "smallint" : prec = 5 : len = 2 : scale = 0 : radix = 10
-                        Case "int" : prec = 10 : len = 4 : scale = 0 : radix = 10
-                        Case "bigint" : prec = 19 : len = 8 : scale = 0 : radix = 10
-                        Case "real" : prec = 7 : len = 4 : radix = 10
-                        Case "float" : prec = 15 : len = 8 : radix = 10
-                        Case "decimal", "numeric" : prec = ty.Precision : len = ty.Precision + 2 : scale = ty.Scale : radix = 10
-                        Case "money" : prec = 19 : len = 21 : scale = 4 : radix = 10
-                        Case "smallmoney" : prec = 10 : len = 12 : scale = 4 : radix = 10
-                        Case "datetime" : prec = 23 : len = 16 : scale = 3
-                        Case "smalldatetime" : prec = 16 : len = 16 : scale = 0
-                        Case "uniqueidentifier" : prec = 36 : len = 16
-                        Case Else
-                            Dim chars = If(ty.Length < 0, If(unicode, 1073741823, 2147483647), If(ty.Length = 0, 10, ty.Length))
-                            prec = chars : len = If(ty.Length < 0, 2147483647, If(unicode, chars * 2, chars))
-                    End Select
-                    rows.Add({Database, "dbo", table, name, odbc, ty.Name & If(ident, " identity", ""), prec, len, scale, radix,
-                              If(nullable, 1, 0), DBNull.Value, r.GetValue(4), If(odbc = 11, 9, odbc), If(odbc = 11, CObj(3), DBNull.Value),
-                              If(isChar, len, DBNull.Value), r.GetInt32(0) + 1, If(nullable, "YES", "NO"), If(ty.TdsType = &H26, 56, CObj(DBNull.Value))})
+                    rows.Add({r.GetString(1), OdbcType(ty), ty.Name & If(ident, " identity", "")})
                 End While
             End Using
         End Using

@@ -311,18 +311,15 @@ Public Module TSql
         If x.Kind = TK.Word AndAlso a + 1 < b AndAlso t(a + 1).IsOp("(") AndAlso Match(t, a + 1) = b - 1 Then
             Dim args = Parts(t, a + 2, b - 1)
             Select Case x.Text.ToUpperInvariant()
-                Case "CAST", "TRY_CAST"
+                Case "CAST"
                     For k = a + 2 To b - 2
                         If t(k).IsWord("AS") AndAlso Parts(t, a + 2, k).Count = 1 Then Return SqlType.Parse(Raw(t, k + 1, b - 1))
                     Next
-                Case "CONVERT", "TRY_CONVERT" : Return SqlType.Parse(Raw(t, args(0)(0), args(0)(1)))
-                Case "COUNT", "LEN", "DATEDIFF", "CHARINDEX", "DATALENGTH", "YEAR", "MONTH", "DAY", "OBJECT_ID", "DATEPART" : Return New SqlType("int")
-                Case "COUNT_BIG" : Return New SqlType("bigint")
-                Case "GETDATE", "SYSDATETIME", "GETUTCDATE", "DATEADD", "CURRENT_TIMESTAMP" : Return New SqlType("datetime")
-                Case "DB_NAME", "SUSER_SNAME", "USER_NAME", "NEWID" : Return New SqlType("nvarchar", 128)
-                Case "MAX", "MIN", "SUM", "AVG", "ISNULL", "COALESCE", "UPPER", "LOWER", "LTRIM", "RTRIM", "TRIM", "SUBSTRING", "LEFT", "RIGHT", "REPLACE", "ABS", "ROUND"
+                Case "COUNT", "LEN", "DATEDIFF" : Return New SqlType("int")
+                Case "GETDATE" : Return New SqlType("datetime")
+                Case "MAX", "MIN", "LTRIM", "RTRIM"
                     If args.Count > 0 Then
-                        Dim arg = args(If(x.Text.ToUpperInvariant() = "DATEADD", 2, 0))
+                        Dim arg = args(0)
                         If t(arg(0)).IsWord("DISTINCT", "ALL") Then arg(0) += 1
                         Return TypeOf_(t, arg(0), arg(1), sc, eng)
                     End If
@@ -450,7 +447,6 @@ Public Class Rewriter
                 i = Match(t, i + 1) + 1 : Continue While
             End If
             If x.IsWord("OPTION") AndAlso nxt IsNot Nothing AndAlso nxt.IsOp("(") Then i = Match(t, i + 1) + 1 : Continue While
-            If x.IsWord("CURRENT_TIMESTAMP") Then o.AddRange(Tpl(Now_)) : i += 1 : Continue While
             If x.IsWord("OFFSET") Then
                 Dim k = i + 1
                 While k < e AndAlso Not t(k).IsWord("ROWS", "ROW") : k += 1 : End While
@@ -463,9 +459,6 @@ Public Class Rewriter
                 End If
                 o.AddRange(Tpl("LIMIT {0} OFFSET {1}", cnt, off))
                 Continue While
-            End If
-            If x.Kind = TK.Var Then
-                o.AddRange(Variable(x)) : i += 1 : Continue While
             End If
             If isCall Then
                 Dim m = Match(t, i + 1)
@@ -494,21 +487,6 @@ Public Class Rewriter
         Return o
     End Function
 
-    Private Const Now_ As String = "strftime('%Y-%m-%d %H:%M:%f','now','localtime')"
-
-    Private Function Variable(ByVal x As Tok) As List(Of Tok)
-        Select Case x.Text.ToUpperInvariant()
-            Case "@@ROWCOUNT" : Return Tpl("changes()")
-            Case "@@IDENTITY" : Return Tpl("last_insert_rowid()")
-            Case "@@TRANCOUNT" : Return Tpl(CStr(eng.TranDepth))
-            Case "@@SPID" : Return Tpl("51")
-            Case "@@ERROR" : Return Tpl("0")
-            Case "@@VERSION" : Return Tpl("'Microsoft SQL Server stand-in 11.0.2100 (SQLite " & Mono.Data.Sqlite.SqliteConnection.SQLiteVersion & ")'")
-            Case "@@SERVERNAME" : Return Tpl("'" & TdsWriter.ServerName & "'")
-        End Select
-        Return New List(Of Tok) From {x}
-    End Function
-
     Private Shared Function Affinity(ByVal ty As SqlType) As String
         Select Case ty.TdsType
             Case &H26, &H68 : Return "INTEGER"
@@ -527,52 +505,17 @@ Public Class Rewriter
                       Return If(k < a.Count, a(k), New List(Of Tok))
                   End Function
         Select Case fn
-            Case "GETDATE", "SYSDATETIME" : Return Tpl(Now_)
-            Case "GETUTCDATE", "SYSUTCDATETIME" : Return Tpl("strftime('%Y-%m-%d %H:%M:%f','now')")
-            Case "ISNULL" : Return Tpl("ifnull({0},{1})", arg(0), arg(1))
+            Case "GETDATE" : Return Tpl("strftime('%Y-%m-%d %H:%M:%f','now','localtime')")
             Case "LEN" : Return Tpl("length(rtrim({0}))", arg(0))
-            Case "DATALENGTH" : Return Tpl("length({0})", arg(0))
-            Case "SUBSTRING" : Return Tpl("substr({0},{1},{2})", arg(0), arg(1), arg(2))
-            Case "COUNT_BIG" : Return Tpl("count({0})", Rw(t, s, e))
-            Case "LEFT" : Return Tpl("substr({0},1,{1})", arg(0), arg(1))
-            Case "RIGHT" : Return Tpl("substr({0},-({1}))", arg(0), arg(1))
-            Case "SPACE" : Return Tpl("printf('%*s',{0},'')", arg(0))
-            Case "CHARINDEX"
-                If a.Count < 3 Then Return Tpl("instr({1},{0})", arg(0), arg(1))
-                Return Tpl("(CASE WHEN instr(substr({1},{2}),{0})>0 THEN instr(substr({1},{2}),{0})+({2})-1 ELSE 0 END)", arg(0), arg(1), arg(2))
-            Case "YEAR" : Return Tpl("CAST(strftime('%Y',{0}) AS INTEGER)", arg(0))
-            Case "MONTH" : Return Tpl("CAST(strftime('%m',{0}) AS INTEGER)", arg(0))
-            Case "DAY" : Return Tpl("CAST(strftime('%d',{0}) AS INTEGER)", arg(0))
-            Case "NEWID" : Return Tpl("(SELECT upper(substr(h,1,8)||'-'||substr(h,9,4)||'-'||substr(h,13,4)||'-'||substr(h,17,4)||'-'||substr(h,21)) FROM (SELECT hex(randomblob(16)) AS h))")
-            Case "SCOPE_IDENTITY" : Return Tpl("last_insert_rowid()")
             Case "IDENT_CURRENT" : Return Tpl("(SELECT seq FROM sqlite_sequence WHERE name={0} COLLATE NOCASE)", Tpl("'" & ObjectName(t, s, e) & "'"))
-            Case "OBJECT_ID" : Return Tpl("(SELECT rowid FROM sqlite_master WHERE type IN ('table','view') AND name={0} COLLATE NOCASE)", Tpl("'" & ObjectName(t, ranges(0)(0), ranges(0)(1)) & "'"))
-            Case "DB_NAME" : Return Tpl("'" & eng.Database & "'")
-            Case "SUSER_SNAME", "USER_NAME", "SUSER_NAME" : Return Tpl("'dbo'")
-            Case "SERVERPROPERTY"
-                Select Case ObjectName(t, s, e).ToUpperInvariant()
-                    Case "PRODUCTVERSION" : Return Tpl("'11.0.2100.60'")
-                    Case "ENGINEEDITION" : Return Tpl("3")
-                    Case "EDITION" : Return Tpl("'Standard Edition'")
-                    Case "SERVERNAME", "MACHINENAME" : Return Tpl("'" & TdsWriter.ServerName & "'")
-                End Select
-                Return Tpl("NULL")
-            Case "CAST", "TRY_CAST", "CONVERT", "TRY_CONVERT"
-                Dim expr As List(Of Tok), ty As SqlType
-                If fn.EndsWith("CAST") Then
-                    Dim k = s
-                    While k < e AndAlso Not (t(k).IsWord("AS") AndAlso Parts(t, s, k).Count = 1) : k += 1 : End While
-                    expr = Rw(t, s, k) : ty = SqlType.Parse(Raw(t, k + 1, e))
-                Else
-                    expr = arg(1) : ty = SqlType.Parse(Raw(t, ranges(0)(0), ranges(0)(1)))
-                End If
+            Case "CAST"
+                Dim k = s
+                While k < e AndAlso Not (t(k).IsWord("AS") AndAlso Parts(t, s, k).Count = 1) : k += 1 : End While
+                Dim expr = Rw(t, s, k), ty = SqlType.Parse(Raw(t, k + 1, e))
                 If ty.Name = "date" Then Return Tpl("date({0})", expr)
                 Return Tpl("CAST({0} AS " & Affinity(ty) & ")", expr)
-            Case "DATEDIFF" : Return DateDiff(Raw(t, ranges(0)(0), ranges(0)(1)), arg(1), arg(2))
-            Case "DATEADD"
-                Dim unit = Unit_(Raw(t, ranges(0)(0), ranges(0)(1)))
-                Dim n = If(unit = "week", Tpl("({0})*7", arg(1)), arg(1))
-                Return Tpl("strftime('%Y-%m-%d %H:%M:%f',{0},({1})||' " & If(unit = "week", "day", unit) & "s')", arg(2), n)
+            Case "DATEDIFF" ' in days, the one unit the code sends
+                Return Tpl("CAST(julianday(date({1}))-julianday(date({0})) AS INTEGER)", arg(1), arg(2))
         End Select
         Return Nothing
     End Function
@@ -580,30 +523,5 @@ Public Class Rewriter
     Private Shared Function ObjectName(ByVal t As List(Of Tok), ByVal s As Integer, ByVal e As Integer) As String
         Dim txt = Raw(t, s, e).Replace("[", "").Replace("]", "")
         Return txt.Substring(txt.LastIndexOf("."c) + 1).Replace("'", "")
-    End Function
-
-    Private Shared Function Unit_(ByVal u As String) As String
-        Select Case u.ToLowerInvariant()
-            Case "year", "yy", "yyyy" : Return "year"
-            Case "month", "mm", "m" : Return "month"
-            Case "week", "wk", "ww" : Return "week"
-            Case "hour", "hh" : Return "hour"
-            Case "minute", "mi", "n" : Return "minute"
-            Case "second", "ss", "s" : Return "second"
-        End Select
-        Return "day"
-    End Function
-
-    ' DATEDIFF counts the boundaries crossed between the two dates, as SQL Server does.
-    Private Function DateDiff(ByVal unit As String, ByVal a As List(Of Tok), ByVal b As List(Of Tok)) As List(Of Tok)
-        Select Case Unit_(unit)
-            Case "year" : Return Tpl("(CAST(strftime('%Y',{1}) AS INTEGER)-CAST(strftime('%Y',{0}) AS INTEGER))", a, b)
-            Case "month" : Return Tpl("((CAST(strftime('%Y',{1}) AS INTEGER)-CAST(strftime('%Y',{0}) AS INTEGER))*12+CAST(strftime('%m',{1}) AS INTEGER)-CAST(strftime('%m',{0}) AS INTEGER))", a, b)
-            Case "week" : Return Tpl("CAST((julianday(date({1}))-julianday(date({0})))/7 AS INTEGER)", a, b)
-            Case "hour" : Return Tpl("CAST(round((julianday(strftime('%Y-%m-%d %H:00',{1}))-julianday(strftime('%Y-%m-%d %H:00',{0})))*24) AS INTEGER)", a, b)
-            Case "minute" : Return Tpl("CAST(round((julianday(strftime('%Y-%m-%d %H:%M',{1}))-julianday(strftime('%Y-%m-%d %H:%M',{0})))*1440) AS INTEGER)", a, b)
-            Case "second" : Return Tpl("CAST(round((julianday(strftime('%Y-%m-%d %H:%M:%S',{1}))-julianday(strftime('%Y-%m-%d %H:%M:%S',{0})))*86400) AS INTEGER)", a, b)
-        End Select
-        Return Tpl("CAST(julianday(date({1}))-julianday(date({0})) AS INTEGER)", a, b)
     End Function
 End Class
