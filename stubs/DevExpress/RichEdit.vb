@@ -161,7 +161,7 @@ Namespace DevExpress.XtraRichEdit
         End Sub
 
         ''' <summary>Pastes a clipboard image as an inserted image; False when the clipboard holds none.</summary>
-        Friend Function PasteImage() As Boolean
+        Private Function PasteImage() As Boolean
             If Not Clipboard.ContainsImage() Then Return False
             Using img = Clipboard.GetImage()
                 If img Is Nothing Then Return False
@@ -170,8 +170,21 @@ Namespace DevExpress.XtraRichEdit
             Return True
         End Function
 
+        ''' <summary>Pastes the clipboard: an image as an inserted image, else its text.</summary>
+        Friend Sub PasteClipboard()
+            If Not PasteImage() Then Paste()
+        End Sub
+
+        ''' <summary>
+        ''' Ctrl+V and Shift+Insert paste here, and go no further. Mono's own handling of them looks at
+        ''' the modifier keys held by then, not at the key pressed: asking the clipboard for an image
+        ''' first runs the X events that came meanwhile, the Ctrl release among them, so it typed a "v".
+        ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
-            If (keyData = (Keys.Control Or Keys.V) OrElse keyData = (Keys.Shift Or Keys.Insert)) AndAlso PasteImage() Then Return True
+            If Not [ReadOnly] AndAlso (keyData = (Keys.Control Or Keys.V) OrElse keyData = (Keys.Shift Or Keys.Insert)) Then
+                PasteClipboard()
+                Return True
+            End If
             Return MyBase.ProcessCmdKey(msg, keyData)
         End Function
 

@@ -65,7 +65,7 @@ Namespace DevExpress.XtraRichEdit.UI
             Dim r = owner.Control
             Dim size = If(r.SelectionFont, r.Font).SizeInPoints
             Select Case item.GetType().Name
-                Case "PasteItem" : If Not r.PasteImage() Then r.Paste()
+                Case "PasteItem" : r.PasteClipboard()
                 Case "CutItem" : r.Cut()
                 Case "CopyItem" : r.Copy()
                 Case "ChangeFontNameItem" : r.SelectionFont = New Font(arg, size, If(r.SelectionFont, r.Font).Style)
