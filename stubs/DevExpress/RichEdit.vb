@@ -160,19 +160,37 @@ Namespace DevExpress.XtraRichEdit
             SelectedText = marker
         End Sub
 
-        ''' <summary>Pastes a clipboard image as an inserted image; False when the clipboard holds none.</summary>
+        ''' <summary>
+        ''' Pastes a clipboard image as an inserted image; False when the clipboard holds none. Mono's
+        ''' X11 clipboard hands over no Image for the Bitmap format (Clipboard.SetImage), but it does
+        ''' hand over a "PNG" or "image/png" stream that a Mono program put there.
+        ''' </summary>
         Private Function PasteImage() As Boolean
-            If Not Clipboard.ContainsImage() Then Return False
-            Using img = Clipboard.GetImage()
-                If img Is Nothing Then Return False
-                InsertImage(SelectionStart, DocumentImageSource.FromImage(img))
-            End Using
-            Return True
+            Dim data = Clipboard.GetDataObject()
+            If data Is Nothing Then Return False
+            For Each formatName In {DataFormats.Bitmap, "PNG", "image/png"}
+                Dim o = data.GetData(formatName)
+                Dim src As DocumentImageSource = Nothing
+                If TypeOf o Is Image Then src = DocumentImageSource.FromImage(CType(o, Image))
+                If TypeOf o Is Stream Then src = DocumentImageSource.FromStream(CType(o, Stream))
+                If src IsNot Nothing Then
+                    InsertImage(SelectionStart, src)
+                    Return True
+                End If
+            Next
+            Return False
         End Function
 
-        ''' <summary>Pastes the clipboard: an image as an inserted image, else its text.</summary>
+        ''' <summary>
+        ''' Pastes the clipboard: an image as an inserted image, else its text. Mono can't read every
+        ''' clipboard: an image/png from another X program is also offered as text, and Mono throws
+        ''' converting it ("String conversion error"); then nothing is pasted.
+        ''' </summary>
         Friend Sub PasteClipboard()
-            If Not PasteImage() Then Paste()
+            Try
+                If Not PasteImage() Then Paste()
+            Catch ex As Exception
+            End Try
         End Sub
 
         ''' <summary>
