@@ -116,6 +116,12 @@ Public Class LinkedDocumentsTests
         c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
+    ''' <summary>A key pressed in the control, as the message loop hands it over (ProcessCmdKey).</summary>
+    Private Shared Sub Press(c As Control, keys As Keys)
+        Dim m = Message.Create(c.Handle, &H100, CType(keys And Keys.KeyCode, IntPtr), IntPtr.Zero)
+        c.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {m, keys})
+    End Sub
+
     ''' <summary>Double-clicks the grid's rows.</summary>
     Private Shared Sub DoubleClick(grid As DevExpress.XtraGrid.GridControl)
         Invoke(grid.Controls.OfType(Of DataGridView)().Single(), "OnDoubleClick", EventArgs.Empty)
@@ -251,19 +257,23 @@ Public Class LinkedDocumentsTests
     End Sub
 
     ''' <summary>
-    ''' J8. Mono's clipboard gives no images, so the image goes into the editor through its
-    ''' document, where a paste puts it.
+    ''' J8. Text and image are pasted from the clipboard with Ctrl+V and Shift+Insert. Mono's X11
+    ''' clipboard gives no image set as a Bitmap (Clipboard.SetImage), so the image goes on it as a
+    ''' PNG stream, which it does give.
     ''' </summary>
     <Fact>
     Public Sub PastedImageAndTextAreSavedAsPdfAndLinked()
         Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", "C001", conn, "", "ANA")
         Show(f, Sub()
             Assert.Empty(Fill(Of FormPasteImages)(Sub(p)
-                p.richcontrol.Text = "Averia en la puerta" & vbLf
+                Clipboard.SetText("Averia en la puerta" & vbLf)
+                Press(p.richcontrol, Keys.Control Or Keys.V)
                 Using bmp As New Drawing.Bitmap(40, 30), ms As New MemoryStream()
                     bmp.Save(ms, Drawing.Imaging.ImageFormat.Png)
-                    p.richcontrol.Document.Images.Insert(p.richcontrol.Document.Range.End, DevExpress.XtraRichEdit.API.Native.DocumentImageSource.FromStream(ms))
+                    Clipboard.SetData("PNG", ms)
+                    Press(p.richcontrol, Keys.Shift Or Keys.Insert)
                 End Using
+                Assert.Equal("Averia en la puerta" & vbLf & ChrW(&H2460), p.richcontrol.Text)
                 p.txtDescripcion.Text = "Averia"
                 p.buttguardar.PerformClick()
             End Sub, Sub() f.buttAñadirConImagen.PerformClick()))
