@@ -1,7 +1,6 @@
-' Stand-in for DevExpress: the rich text editor's ribbon (DevExpress.XtraRichEdit.UI). The common
-' commands (clipboard, bold/italic/underline/strike-out, font name, size and colour, text case,
-' bullets, indent, alignment, find) work on the RichEditBarController's editor; the items for
-' commands a RichTextBox lacks are not shown.
+' Stand-in for DevExpress: the rich text editor's ribbon (DevExpress.XtraRichEdit.UI). The clipboard
+' commands work on the RichEditBarController's editor; the other command items are plain items that
+' are not shown.
 
 Imports DevExpress.Data
 Imports DevExpress.XtraBars
@@ -39,70 +38,24 @@ Namespace DevExpress.XtraRichEdit.UI
         End Sub
     End Class
 
-    ''' <summary>What each command item is called and does.</summary>
+    ''' <summary>The clipboard commands: what each item is called and does.</summary>
     Friend Module RichEditCommands
-        Friend ReadOnly Captions As New Dictionary(Of String, String) From {
-            {"PasteItem", "Pegar"}, {"CutItem", "Cortar"}, {"CopyItem", "Copiar"},
-            {"ChangeFontNameItem", "Fuente"}, {"ChangeFontSizeItem", "Tamaño"},
-            {"FontSizeIncreaseItem", "A+"}, {"FontSizeDecreaseItem", "A-"},
-            {"ToggleFontBoldItem", "N"}, {"ToggleFontItalicItem", "K"}, {"ToggleFontUnderlineItem", "S"},
-            {"ToggleFontStrikeoutItem", "abc"}, {"ChangeFontColorItem", "Color"}, {"ChangeTextCaseItem", "Aa"},
-            {"MakeTextUpperCaseItem", "MAYÚSCULAS"}, {"MakeTextLowerCaseItem", "minúsculas"},
-            {"CapitalizeEachWordCaseItem", "Cada Palabra"}, {"ToggleTextCaseItem", "iNVERTIR"},
-            {"ClearFormattingItem", "Borrar formato"}, {"ToggleBulletedListItem", "Viñetas"},
-            {"DecreaseIndentItem", "<<"}, {"IncreaseIndentItem", ">>"},
-            {"ToggleParagraphAlignmentLeftItem", "Izquierda"}, {"ToggleParagraphAlignmentCenterItem", "Centro"},
-            {"ToggleParagraphAlignmentRightItem", "Derecha"}, {"FindItem", "Buscar"}}
+        Friend ReadOnly Captions As New Dictionary(Of String, String) From {{"PasteItem", "Pegar"}, {"CutItem", "Cortar"}, {"CopyItem", "Copiar"}}
 
-        Private Function Restyle(r As RichEditControl, size As Single, toggle As FontStyle) As Font
-            Dim f = If(r.SelectionFont, r.Font)
-            Return New Font(f.FontFamily, Math.Max(1.0F, size), f.Style Xor toggle)
-        End Function
-
-        Friend Sub Run(item As BarItem, Optional arg As String = Nothing)
+        Friend Sub Run(item As BarItem)
             Dim owner As RichEditBarController = Nothing
             If Not RichEditBarController.Owners.TryGetValue(item, owner) OrElse owner.Control Is Nothing Then Return
             Dim r = owner.Control
-            Dim size = If(r.SelectionFont, r.Font).SizeInPoints
             Select Case item.GetType().Name
                 Case "PasteItem" : r.PasteClipboard()
                 Case "CutItem" : r.Cut()
                 Case "CopyItem" : r.Copy()
-                Case "ChangeFontNameItem" : r.SelectionFont = New Font(arg, size, If(r.SelectionFont, r.Font).Style)
-                Case "ChangeFontSizeItem" : r.SelectionFont = Restyle(r, CSng(Val(arg)), FontStyle.Regular)
-                Case "FontSizeIncreaseItem" : r.SelectionFont = Restyle(r, size + 2, FontStyle.Regular)
-                Case "FontSizeDecreaseItem" : r.SelectionFont = Restyle(r, size - 2, FontStyle.Regular)
-                Case "ToggleFontBoldItem" : r.SelectionFont = Restyle(r, size, FontStyle.Bold)
-                Case "ToggleFontItalicItem" : r.SelectionFont = Restyle(r, size, FontStyle.Italic)
-                Case "ToggleFontUnderlineItem" : r.SelectionFont = Restyle(r, size, FontStyle.Underline)
-                Case "ToggleFontStrikeoutItem" : r.SelectionFont = Restyle(r, size, FontStyle.Strikeout)
-                Case "ChangeFontColorItem"
-                    Using dlg As New ColorDialog() With {.Color = r.SelectionColor}
-                        If dlg.ShowDialog() = DialogResult.OK Then r.SelectionColor = dlg.Color
-                    End Using
-                Case "MakeTextUpperCaseItem" : r.SelectedText = r.SelectedText.ToUpper()
-                Case "MakeTextLowerCaseItem" : r.SelectedText = r.SelectedText.ToLower()
-                Case "CapitalizeEachWordCaseItem" : r.SelectedText = Globalization.CultureInfo.CurrentCulture.TextInfo.ToTitleCase(r.SelectedText.ToLower())
-                Case "ToggleTextCaseItem"
-                    r.SelectedText = New String(r.SelectedText.Select(Function(c) If(Char.IsUpper(c), Char.ToLower(c), Char.ToUpper(c))).ToArray())
-                Case "ClearFormattingItem"
-                    r.SelectionFont = r.Font
-                    r.SelectionColor = r.ForeColor
-                Case "ToggleBulletedListItem" : r.SelectionBullet = Not r.SelectionBullet
-                Case "DecreaseIndentItem" : r.SelectionIndent = Math.Max(0, r.SelectionIndent - 20)
-                Case "IncreaseIndentItem" : r.SelectionIndent += 20
-                Case "ToggleParagraphAlignmentLeftItem" : r.SelectionAlignment = HorizontalAlignment.Left
-                Case "ToggleParagraphAlignmentCenterItem" : r.SelectionAlignment = HorizontalAlignment.Center
-                Case "ToggleParagraphAlignmentRightItem" : r.SelectionAlignment = HorizontalAlignment.Right
-                Case "FindItem"
-                    Dim what = InputBox("Buscar:", "Buscar")
-                    If what <> "" AndAlso r.Find(what, r.SelectionStart + r.SelectionLength, RichTextBoxFinds.None) < 0 Then r.Find(what)
             End Select
             r.Focus()
         End Sub
     End Module
 
-    ''' <summary>Base of the command buttons; a command it can't do leaves the item hidden.</summary>
+    ''' <summary>Base of the command buttons; an item that is not a clipboard command is not shown.</summary>
     Public Class RichEditCommandItem
         Inherits BarButtonItem
 
@@ -122,40 +75,8 @@ Namespace DevExpress.XtraRichEdit.UI
         End Sub
     End Class
 
-    ''' <summary>Base of the command menus (the items listed in LinksPersistInfo).</summary>
-    Public Class RichEditSubItem
-        Inherits BarSubItem
-
-        Public Sub New()
-            Dim c As String = Nothing
-            If Captions.TryGetValue(Me.GetType().Name, c) Then Caption = c
-        End Sub
-    End Class
-
-    ''' <summary>Base of the font name and size boxes.</summary>
-    Public Class RichEditFontEditItem
-        Inherits BarEditItem
-
-        Friend Overrides Function CreateStripItems(inMenu As Boolean) As IEnumerable(Of ToolStripItem)
-            If inMenu Then Return {}
-            Dim box As New ToolStripComboBox() With {.DropDownStyle = ComboBoxStyle.DropDown, .ToolTipText = Captions(Me.GetType().Name)}
-            If TypeOf Me Is ChangeFontNameItem Then
-                box.Items.AddRange(FontFamily.Families.Select(Function(f) f.Name).ToArray())
-                box.Width = 140
-            Else
-                box.Items.AddRange({"8", "9", "10", "11", "12", "14", "16", "18", "20", "24", "28", "36", "48", "72"})
-                box.Width = 50
-            End If
-            AddHandler box.SelectedIndexChanged, Sub() Run(Me, box.Text)
-            AddHandler box.KeyDown, Sub(s, e)
-                                        If e.KeyCode = Keys.Enter Then Run(Me, box.Text)
-                                    End Sub
-            Return {Track(box)}
-        End Function
-    End Class
-
-    Public Class ChangeFontNameItem : Inherits RichEditFontEditItem : End Class
-    Public Class ChangeFontSizeItem : Inherits RichEditFontEditItem : End Class
+    Public Class ChangeFontNameItem : Inherits BarEditItem : End Class
+    Public Class ChangeFontSizeItem : Inherits BarEditItem : End Class
 
     Public Class InRibbonGallery
         Public Property ColumnCount As Integer
@@ -228,9 +149,9 @@ Namespace DevExpress.XtraRichEdit.UI
     Public Class ToggleParagraphRightToLeftItem : Inherits RichEditCommandItem : End Class
     Public Class ToggleShowWhitespaceItem : Inherits RichEditCommandItem : End Class
     Public Class ToggleTextCaseItem : Inherits RichEditCommandItem : End Class
-    Public Class ChangeTextCaseItem : Inherits RichEditSubItem : End Class
-    Public Class ChangeParagraphLineSpacingItem : Inherits RichEditSubItem : End Class
-    Public Class ToggleParagraphAlignmentArabicJustifyGroupItem : Inherits RichEditSubItem : End Class
+    Public Class ChangeTextCaseItem : Inherits BarSubItem : End Class
+    Public Class ChangeParagraphLineSpacingItem : Inherits BarSubItem : End Class
+    Public Class ToggleParagraphAlignmentArabicJustifyGroupItem : Inherits BarSubItem : End Class
 
     Public Class HomeRibbonPage
         Inherits RibbonPage
