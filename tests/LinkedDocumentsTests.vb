@@ -111,15 +111,14 @@ Public Class LinkedDocumentsTests
         view.FocusedRowHandle = Enumerable.Range(0, view.RowCount).First(Function(h) CType(view.GetRow(h), v10ZalmetecModel.ZALMETEC_VINCULDET).ZALMETEC_DESCRIPCION = descripcion)
     End Sub
 
-    ''' <summary>Raises a control's own event method (OnDoubleClick, OnDragDrop...), as the mouse does.</summary>
-    Private Shared Sub Invoke(c As Control, method As String, e As EventArgs)
-        c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    ''' <summary>Calls a control's own protected method (OnDoubleClick, OnDragDrop...), as the mouse or the message loop does.</summary>
+    Private Shared Sub Invoke(c As Control, method As String, ParamArray args As Object())
+        c.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, args)
     End Sub
 
     ''' <summary>A key pressed in the control, as the message loop hands it over (ProcessCmdKey).</summary>
     Private Shared Sub Press(c As Control, keys As Keys)
-        Dim m = Message.Create(c.Handle, &H100, CType(keys And Keys.KeyCode, IntPtr), IntPtr.Zero)
-        c.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {m, keys})
+        Invoke(c, "ProcessCmdKey", Message.Create(c.Handle, &H100, CType(keys And Keys.KeyCode, IntPtr), IntPtr.Zero), keys)
     End Sub
 
     ''' <summary>Double-clicks the grid's rows.</summary>
