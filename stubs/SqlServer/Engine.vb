@@ -323,13 +323,8 @@ Public Class Engine
                       If TypeOf v Is String Then r(k) = New Tok(TK.Str, SqlType.DateText(SqlType.ReadDate(CStr(v), ty.Name)))
                   End Sub
         If t(0).IsWord("UPDATE") Then
-            Dim s = t.FindIndex(Function(x) x.IsWord("SET")), e = s + 1, d = 0
-            While e < t.Count AndAlso Not (d = 0 AndAlso t(e).IsWord("WHERE", "FROM", "OPTION"))
-                If t(e).IsOp("(") Then d += 1
-                If t(e).IsOp(")") Then d -= 1
-                e += 1
-            End While
-            For Each p In Parts(t, s + 1, e)
+            Dim s = t.FindIndex(Function(x) x.IsWord("SET"))
+            For Each p In Parts(t, s + 1, WordAt(t, s + 1, t.Count, "WHERE", "FROM", "OPTION"))
                 If p(1) - p(0) >= 3 AndAlso t(p(1) - 2).IsOp("=") Then put(p(1) - 1, t(p(1) - 3).Text)
             Next
             Return r

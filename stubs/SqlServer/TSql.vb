@@ -183,6 +183,17 @@ Public Module TSql
         Return r
     End Function
 
+    ''' <summary>Index of the first of t(s) .. t(e-1) at depth 0 that is one of the words; e if none.</summary>
+    Public Function WordAt(ByVal t As List(Of Tok), ByVal s As Integer, ByVal e As Integer, ByVal ParamArray words As String()) As Integer
+        Dim d = 0
+        For k = s To e - 1
+            If t(k).IsOp("(") Then d += 1
+            If t(k).IsOp(")") Then d -= 1
+            If d = 0 AndAlso t(k).IsWord(words) Then Return k
+        Next
+        Return e
+    End Function
+
     ''' <summary>The tokens joined as written (for type names): "decimal(18,2)".</summary>
     Public Function Raw(ByVal t As List(Of Tok), ByVal s As Integer, ByVal e As Integer) As String
         Return String.Concat(t.Skip(s).Take(e - s).Select(Function(x) x.Text))
@@ -209,12 +220,7 @@ Public Module TSql
             If i < e AndAlso t(i).IsWord("PERCENT") Then i += 1
             If i + 1 < e AndAlso t(i).IsWord("WITH") AndAlso t(i + 1).IsWord("TIES") Then i += 2
         End If
-        Dim d = 0, fromAt = e
-        For k = i To e - 1
-            If t(k).IsOp("(") Then d += 1
-            If t(k).IsOp(")") Then d -= 1
-            If d = 0 AndAlso (t(k).IsWord("FROM", "INTO") OrElse t(k).IsWord(ClauseEnd)) Then fromAt = k : Exit For
-        Next
+        Dim fromAt = WordAt(t, i, e, {"FROM", "INTO"}.Concat(ClauseEnd).ToArray())
         Dim scope = Sources(t, fromAt, e, eng)
         Dim r As New List(Of Hint)
         For Each p In Parts(t, i, fromAt)
