@@ -2,7 +2,7 @@ Imports Zalmetec
 
 ''' <summary>
 ''' The rules of clsDataManager that a host calls and no job test reaches: the DCount, DMax and DLookUp
-''' helpers, and commands joining a transaction.
+''' helpers, commands joining a transaction, and the identity an adapter's save reports.
 ''' </summary>
 Public Class SqlServerTests
 
@@ -12,6 +12,16 @@ Public Class SqlServerTests
         dm.ExecuteQuery("insert into ITEMS(ID,NAME,PRICE,ACTIVE) values(1,'uno',12.5,1)")
         dm.ExecuteQuery("insert into ITEMS(ID,NAME,PRICE,ACTIVE) values(2,'dos',3,0)")
         Return dm
+    End Function
+
+    ''' <summary>An adapter of dm whose insert command takes the named columns as parameters.</summary>
+    Private Shared Function InsertingAdapter(ByVal dm As clsDataManager, ByVal sql As String, ParamArray columns As String()) As Common.DbDataAdapter
+        Dim da = dm.GetDataAdapter()
+        da.InsertCommand = dm.GetCommand(sql)
+        For Each c In columns
+            da.InsertCommand.Parameters.Add(New SqlClient.SqlParameter With {.ParameterName = "@" & c, .SourceColumn = c})
+        Next
+        Return da
     End Function
 
     <Fact>
@@ -38,6 +48,34 @@ Public Class SqlServerTests
         dm.ExecuteQuery("insert into ITEMS(ID,NAME) values(6,'seis')", True)
         dm.CommitTransaction()
         Assert.Equal(1, dm.ExecuteScalarQuery("select count(*) from ITEMS where ID=6"))
+        ' Adapter commands join the transaction the caller hands in, not the finished one above.
+        Dim da = InsertingAdapter(dm, "insert into ITEMS(ID,NAME) values(@ID,@NAME)", "ID", "NAME")
+        Dim dt As New DataTable()
+        dt.Columns.Add("ID", GetType(Integer))
+        dt.Columns.Add("NAME", GetType(String))
+        dt.Rows.Add(7, "siete")
+        Dim tran = dm.GetCommand("").Connection.BeginTransaction()
+        dm.SetCommandsTransactions(tran, da)
+        da.Update(dt)
+        tran.Rollback()
+        Assert.Equal(0, dm.ExecuteScalarQuery("select count(*) from ITEMS where ID=7"))
+    End Sub
+
+    <Fact>
+    Public Sub AdapterSave_ReportsItsOwnIdentity_NotAnotherSessions()
+        Dim dm = NewDataManager()
+        dm.ExecuteQuery("CREATE TABLE NOTES(ID int IDENTITY(1,1) NOT NULL PRIMARY KEY, TXT varchar(20) NULL)")
+        Dim other As New clsDataManager(dm.pConnectionString, clsDataManager.providerType.SqlClient)
+        Dim da = InsertingAdapter(dm, "insert into NOTES(TXT) values(@TXT)", "TXT")
+        Dim dt As New DataTable()
+        dt.Columns.Add("TXT", GetType(String))
+        dt.Rows.Add("mine")
+        ' Another session inserts into the same table right after this one's row went in.
+        AddHandler CType(da, SqlClient.SqlDataAdapter).RowUpdated, Sub() TestDb.Run(other, "insert into NOTES(TXT) values('theirs')")
+        Dim id As Integer
+        dm.ExecuteDataAdapterUpdateCommand(da, dt, "NOTES", id)
+        Assert.Equal(1, id)
+        Assert.Equal("mine", dm.DLookUp("TXT", "NOTES", "ID=1"))
     End Sub
 
 End Class

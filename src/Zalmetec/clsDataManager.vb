@@ -230,10 +230,10 @@ Public Class clsDataManager
 
             'ver maxima columna
             If pDatabaseProvider = providerType.SqlClient Then
-                ' IDENT_CURRENT reports the last identity generated for the table by any session
-                ' or scope. CInt converts its numeric result, and a NULL result cannot be
-                ' converted.
-                intAutoIncrementId = ExecuteScalarQuery("SELECT IDENT_CURRENT('" & srcTableName & "')", blnInTra)
+                ' @@IDENTITY reports the last identity generated on this connection, so another
+                ' session's insert into the same table does not change it. CInt converts its
+                ' numeric result, and a NULL result cannot be converted.
+                intAutoIncrementId = ExecuteScalarQuery("SELECT @@IDENTITY", blnInTra)
             ElseIf pDatabaseProvider = providerType.Oracle Then
                 intAutoIncrementId = ExecuteScalarQuery("SELECT SEQ_" & srcTableName & ".currval FROM DUAL", blnInTra)
             End If
@@ -553,10 +553,9 @@ Public Class clsDataManager
             Next
 
             'ejecuta sql
+            ' The parameters stay on the command: output values are filled in when the caller
+            ' closes the reader.
             Dim dr As DbDataReader = DirectCast(cmd.ExecuteReader(), DbDataReader)
-
-            'remove parameters
-            cmd.Parameters.Clear()
 
             ' VISTA DEL LOS PARAMETROS QUE RECIBE EL SP
             Dim sb As New Text.StringBuilder
@@ -909,15 +908,15 @@ Public Class clsDataManager
             ' whatever transaction it already had.
             For Each sqlAdapter As SqlDataAdapter In adapters
                 If Not (sqlAdapter.UpdateCommand Is Nothing) Then
-                    sqlAdapter.UpdateCommand.Transaction = pTransaction
+                    sqlAdapter.UpdateCommand.Transaction = tran
                 End If
 
                 If Not (sqlAdapter.InsertCommand Is Nothing) Then
-                    sqlAdapter.InsertCommand.Transaction = pTransaction
+                    sqlAdapter.InsertCommand.Transaction = tran
                 End If
 
                 If Not (sqlAdapter.DeleteCommand Is Nothing) Then
-                    sqlAdapter.DeleteCommand.Transaction = pTransaction
+                    sqlAdapter.DeleteCommand.Transaction = tran
                 End If
 
             Next
@@ -925,15 +924,15 @@ Public Class clsDataManager
         ElseIf TypeOf (adapters(0)) Is OleDb.OleDbDataAdapter Then
             For Each oleAdapter As OleDb.OleDbDataAdapter In adapters
                 If Not (oleAdapter.UpdateCommand Is Nothing) Then
-                    oleAdapter.UpdateCommand.Transaction = pTransaction
+                    oleAdapter.UpdateCommand.Transaction = tran
                 End If
 
                 If Not (oleAdapter.InsertCommand Is Nothing) Then
-                    oleAdapter.InsertCommand.Transaction = pTransaction
+                    oleAdapter.InsertCommand.Transaction = tran
                 End If
 
                 If Not (oleAdapter.DeleteCommand Is Nothing) Then
-                    oleAdapter.DeleteCommand.Transaction = pTransaction
+                    oleAdapter.DeleteCommand.Transaction = tran
                 End If
 
             Next
@@ -1024,9 +1023,9 @@ Public Class clsDataManager
 
             'ver maxima columna
             If pDatabaseProvider = providerType.SqlClient Then
-                ' Only one identity is read after the whole save. If three inserted rows received
-                ' 41, 42 and 43, this returns 43.
-                intAutoIncrementId = ExecuteScalarQuery("SELECT IDENT_CURRENT('" & srcTableName & "')", blnInTra)
+                ' Only one identity is read after the whole save, the last one this connection
+                ' generated. If three inserted rows received 41, 42 and 43, this returns 43.
+                intAutoIncrementId = ExecuteScalarQuery("SELECT @@IDENTITY", blnInTra)
             ElseIf pDatabaseProvider = providerType.Oracle Then
                 intAutoIncrementId = ExecuteScalarQuery("SELECT SEQ_" & srcTableName & ".currval FROM DUAL", blnInTra)
             End If

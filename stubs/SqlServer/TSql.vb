@@ -427,6 +427,10 @@ Public Class Rewriter
             Dim x = t(i)
             Dim nxt = If(i + 1 < e, t(i + 1), Nothing)
             Dim isCall = x.Kind = TK.Word AndAlso nxt IsNot Nothing AndAlso nxt.IsOp("(")
+            If x.Kind = TK.Var AndAlso x.Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then
+                ' An identity column is the rowid here: the last one this connection inserted, NULL before any.
+                o.AddRange(Tpl("nullif(last_insert_rowid(),0)")) : i += 1 : Continue While
+            End If
             If x.IsWord("SELECT") Then
                 o.Add(x) : i += 1
                 If i < e AndAlso t(i).IsWord("DISTINCT", "ALL") Then o.Add(t(i)) : i += 1
