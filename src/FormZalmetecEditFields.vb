@@ -18,6 +18,8 @@ Public Class FormZalmetecEditFields
     Private m_apendm As Zalmetec.clsDataManager
     Private m_conentities As String
     Private m_loadinggrids As Boolean = False
+    ' The view whose records the rows hold: True for the header, False for the detail.
+    Private m_cabecera As Boolean = False
 
     Public Sub New()
 
@@ -259,9 +261,11 @@ Public Class FormZalmetecEditFields
                 If afila.Cells("ZALMETEC_CODGRIDCAMPOS") Is Nothing = False AndAlso afila.Cells("ZALMETEC_CODGRIDCAMPOS").Value Is Nothing = False Then
                     afield = afieldsservice.getByCode(CType(afila.Cells("ZALMETEC_CODGRIDCAMPOS").Value, String))
 
-                    ' Exits after deleting, so an unchecked row never reaches Save.
+                    ' Exits after deleting, so an unchecked row never reaches Save. The key goes
+                    ' with the record, so checking the row again stores a new one.
                     If afila.Cells("ZALMETEC_SELECCIONADO").Value = False Then
                         afieldsservice.Delete(afield, True)
+                        afila.Cells("ZALMETEC_CODGRIDCAMPOS").Value = Nothing
                         'saltamos esta fila, no la guardamos
                         Exit Sub
                     End If
@@ -273,9 +277,9 @@ Public Class FormZalmetecEditFields
                 If afila.Cells("ZALMETEC_SELECCIONADO").Value = True Then
                     'El momento no permite ver las previsiones en grid master detaill
                     Dim acabecera As String = cConst.CONST_NO
-                    ' The header or detail flag comes from the radio state at save time, not from
-                    ' the state when the rows were loaded.
-                    If Me.RadioCabecera.Checked = True Then
+                    ' The header or detail flag is the view the rows were loaded for, so an edit
+                    ' ended by switching the view is stored under the view it was made in.
+                    If m_cabecera = True Then
                         acabecera = cConst.CONST_SI
                     End If
 
@@ -352,98 +356,102 @@ Public Class FormZalmetecEditFields
     Public Sub loadElements()
         ' Resetting cells below would otherwise save every row through RowEndPrevision.
         m_loadinggrids = True
+        ' Cleared in Finally, so a failed load does not leave later row edits unsaved.
+        Try
 
-        Dim aunit As New cUnitOfWork(True, m_conentities)
-        Dim afieldsservice As New cGridCamposService(aunit)
-        Dim acabecera As String = cConst.CONST_NO
-        If Me.RadioCabecera.Checked = True Then
-            acabecera = cConst.CONST_SI
-        End If
-        Dim alist As New List(Of String)
-        For Each arow As Xceed.Grid.DataRow In Me.GCFields.DataRows
-            ' The lookup includes the header flag, so one column can have separate header and
-            ' detail records.
-            Dim afield As ZALMETEC_GRIDCAMPOS = afieldsservice.getByCodGridCampoCabecera(m_grid, CType(arow.Cells("ZALMETEC_CAMPO").Value, String), acabecera)
-            arow.BeginEdit()
-            If afield Is Nothing = True Then
-                ' Unmatched rows go back to defaults. Nombre and Orden are not reset and keep
-                ' their current values.
-                arow.Cells("ZALMETEC_SELECCIONADO").Value = False
-                arow.Cells("ZALMETEC_CODGRIDCAMPOS").Value = Nothing
-                arow.Cells("ZALMETEC_VISIBLE").Value = False
-                arow.Cells("ZALMETEC_TOTAL").Value = False
-                arow.Cells("ZALMETEC_ACTUALIZABLE").Value = False
-                arow.Cells("ZALMETEC_ACTUALIZABLEMEMO").Value = False
-                arow.Cells("ZALMETEC_ESCLAVE").Value = False
-                arow.Cells("ZALMETEC_WIDTH").Value = 100
-                arow.Cells("ZALMETEC_FORMATSTRING").Value = ""
-                arow.Cells("ZALMETEC_POSIBLESOPCIONES").Value = ""
-                arow.Cells("ZALMETEC_VALORDEFECTO").Value = ""
-                arow.Cells("ZALMETEC_ACTUALIZARTABLA").Value = ""
-                arow.Cells("ZALMETEC_ACTUALIZARCLAVE").Value = ""
-                arow.Cells("ZALMETEC_ACTUALIZARCAMPO").Value = ""
-                arow.Cells("ZALMETEC_SELECTVISTA").Value = ""
-                arow.Cells("ZALMETEC_POSIBLESCOLORES").Value = ""
-
-            Else
-                alist.Add(afield.ZALMETEC_CAMPO)
-                arow.Cells("ZALMETEC_SELECCIONADO").Value = True
-                arow.Cells("ZALMETEC_CODGRIDCAMPOS").Value = afield.ZALMETEC_CODGRIDCAMPOS
-                arow.Cells("ZALMETEC_NOMBRE").Value = afield.ZALMETEC_NOMBRE
-                arow.Cells("ZALMETEC_VISIBLE").Value = (afield.ZALMETEC_VISIBLE = cConst.CONST_SI)
-                arow.Cells("ZALMETEC_TOTAL").Value = (afield.ZALMETEC_TOTAL = cConst.CONST_SI)
-                arow.Cells("ZALMETEC_ORDEN").Value = afield.ZALMETEC_ORDEN
-                arow.Cells("ZALMETEC_ACTUALIZABLE").Value = (afield.ZALMETEC_ACTUALIZABLE = cConst.CONST_SI)
-                arow.Cells("ZALMETEC_ACTUALIZABLEMEMO").Value = (afield.ZALMETEC_ACTUALIZABLEMEMO = cConst.CONST_SI)
-                arow.Cells("ZALMETEC_ESCLAVE").Value = (afield.ZALMETEC_ESCLAVE = cConst.CONST_SI)
-                arow.Cells("ZALMETEC_WIDTH").Value = afield.ZALMETEC_WIDTH
-                arow.Cells("ZALMETEC_FORMATSTRING").Value = afield.ZALMETEC_FORMATSTRING
-                arow.Cells("ZALMETEC_POSIBLESOPCIONES").Value = afield.ZALMETEC_POSIBLESOPCIONES
-                arow.Cells("ZALMETEC_VALORDEFECTO").Value = afield.ZALMETEC_VALORDEFECTO
-                arow.Cells("ZALMETEC_ACTUALIZARTABLA").Value = afield.ZALMETEC_ACTUALIZARTABLA
-                arow.Cells("ZALMETEC_ACTUALIZARCLAVE").Value = afield.ZALMETEC_ACTUALIZARCLAVE
-                arow.Cells("ZALMETEC_ACTUALIZARCAMPO").Value = afield.ZALMETEC_ACTUALIZARCAMPO
-                arow.Cells("ZALMETEC_SELECTVISTA").Value = afield.ZALMETEC_SELECTVISTA
-                arow.Cells("ZALMETEC_POSIBLESCOLORES").Value = afield.ZALMETEC_POSIBLESCOLORES
+            Dim aunit As New cUnitOfWork(True, m_conentities)
+            Dim afieldsservice As New cGridCamposService(aunit)
+            Dim acabecera As String = cConst.CONST_NO
+            If Me.RadioCabecera.Checked = True Then
+                acabecera = cConst.CONST_SI
             End If
-            arow.EndEdit()
-        Next
+            m_cabecera = Me.RadioCabecera.Checked
+            Dim alist As New List(Of String)
+            For Each arow As Xceed.Grid.DataRow In Me.GCFields.DataRows
+                ' The lookup includes the header flag, so one column can have separate header and
+                ' detail records.
+                Dim afield As ZALMETEC_GRIDCAMPOS = afieldsservice.getByCodGridCampoCabecera(m_grid, CType(arow.Cells("ZALMETEC_CAMPO").Value, String), acabecera)
+                arow.BeginEdit()
+                If afield Is Nothing = True Then
+                    ' Unmatched rows go back to defaults. Nombre and Orden are not reset and keep
+                    ' their current values.
+                    arow.Cells("ZALMETEC_SELECCIONADO").Value = False
+                    arow.Cells("ZALMETEC_CODGRIDCAMPOS").Value = Nothing
+                    arow.Cells("ZALMETEC_VISIBLE").Value = False
+                    arow.Cells("ZALMETEC_TOTAL").Value = False
+                    arow.Cells("ZALMETEC_ACTUALIZABLE").Value = False
+                    arow.Cells("ZALMETEC_ACTUALIZABLEMEMO").Value = False
+                    arow.Cells("ZALMETEC_ESCLAVE").Value = False
+                    arow.Cells("ZALMETEC_WIDTH").Value = 100
+                    arow.Cells("ZALMETEC_FORMATSTRING").Value = ""
+                    arow.Cells("ZALMETEC_POSIBLESOPCIONES").Value = ""
+                    arow.Cells("ZALMETEC_VALORDEFECTO").Value = ""
+                    arow.Cells("ZALMETEC_ACTUALIZARTABLA").Value = ""
+                    arow.Cells("ZALMETEC_ACTUALIZARCLAVE").Value = ""
+                    arow.Cells("ZALMETEC_ACTUALIZARCAMPO").Value = ""
+                    arow.Cells("ZALMETEC_SELECTVISTA").Value = ""
+                    arow.Cells("ZALMETEC_POSIBLESCOLORES").Value = ""
 
-        'elimina de la previsión los que estén en ella y no estén en la lista
-        If alist.Count > 0 Then
-            ' Runs only when at least one row matched, so when nothing matches (or there are no
-            ' rows) no stored record is deleted.
-            Dim alistaeliminar As List(Of ZALMETEC_GRIDCAMPOS) = afieldsservice.getByCodGrid(m_grid, acabecera).ToList
-            For Each afiel As ZALMETEC_GRIDCAMPOS In alistaeliminar
-                For Each adesc As String In alist
-                    If afiel.ZALMETEC_CAMPO = adesc Then
-                        'está en la lista
-                        afiel.Exists = True
-                        Exit For
+                Else
+                    alist.Add(afield.ZALMETEC_CAMPO)
+                    arow.Cells("ZALMETEC_SELECCIONADO").Value = True
+                    arow.Cells("ZALMETEC_CODGRIDCAMPOS").Value = afield.ZALMETEC_CODGRIDCAMPOS
+                    arow.Cells("ZALMETEC_NOMBRE").Value = afield.ZALMETEC_NOMBRE
+                    arow.Cells("ZALMETEC_VISIBLE").Value = (afield.ZALMETEC_VISIBLE = cConst.CONST_SI)
+                    arow.Cells("ZALMETEC_TOTAL").Value = (afield.ZALMETEC_TOTAL = cConst.CONST_SI)
+                    arow.Cells("ZALMETEC_ORDEN").Value = afield.ZALMETEC_ORDEN
+                    arow.Cells("ZALMETEC_ACTUALIZABLE").Value = (afield.ZALMETEC_ACTUALIZABLE = cConst.CONST_SI)
+                    arow.Cells("ZALMETEC_ACTUALIZABLEMEMO").Value = (afield.ZALMETEC_ACTUALIZABLEMEMO = cConst.CONST_SI)
+                    arow.Cells("ZALMETEC_ESCLAVE").Value = (afield.ZALMETEC_ESCLAVE = cConst.CONST_SI)
+                    arow.Cells("ZALMETEC_WIDTH").Value = afield.ZALMETEC_WIDTH
+                    arow.Cells("ZALMETEC_FORMATSTRING").Value = afield.ZALMETEC_FORMATSTRING
+                    arow.Cells("ZALMETEC_POSIBLESOPCIONES").Value = afield.ZALMETEC_POSIBLESOPCIONES
+                    arow.Cells("ZALMETEC_VALORDEFECTO").Value = afield.ZALMETEC_VALORDEFECTO
+                    arow.Cells("ZALMETEC_ACTUALIZARTABLA").Value = afield.ZALMETEC_ACTUALIZARTABLA
+                    arow.Cells("ZALMETEC_ACTUALIZARCLAVE").Value = afield.ZALMETEC_ACTUALIZARCLAVE
+                    arow.Cells("ZALMETEC_ACTUALIZARCAMPO").Value = afield.ZALMETEC_ACTUALIZARCAMPO
+                    arow.Cells("ZALMETEC_SELECTVISTA").Value = afield.ZALMETEC_SELECTVISTA
+                    arow.Cells("ZALMETEC_POSIBLESCOLORES").Value = afield.ZALMETEC_POSIBLESCOLORES
+                End If
+                arow.EndEdit()
+            Next
+
+            'elimina de la previsión los que estén en ella y no estén en la lista
+            If alist.Count > 0 Then
+                ' Runs only when at least one row matched, so when nothing matches (or there are no
+                ' rows) no stored record is deleted.
+                Dim alistaeliminar As List(Of ZALMETEC_GRIDCAMPOS) = afieldsservice.getByCodGrid(m_grid, acabecera).ToList
+                For Each afiel As ZALMETEC_GRIDCAMPOS In alistaeliminar
+                    For Each adesc As String In alist
+                        If afiel.ZALMETEC_CAMPO = adesc Then
+                            'está en la lista
+                            afiel.Exists = True
+                            Exit For
+                        End If
+                    Next
+                Next
+                Dim ahascanges As Boolean = False
+                For Each afiel As ZALMETEC_GRIDCAMPOS In alistaeliminar
+                    If afiel.Exists = False Then
+                        ' False defers the write, so all deletions go out in the single SaveChanges
+                        ' below.
+                        afieldsservice.Delete(afiel, False)
+                        ahascanges = True
                     End If
                 Next
-            Next
-            Dim ahascanges As Boolean = False
-            For Each afiel As ZALMETEC_GRIDCAMPOS In alistaeliminar
-                If afiel.Exists = False Then
-                    ' False defers the write, so all deletions go out in the single SaveChanges
-                    ' below.
-                    afieldsservice.Delete(afiel, False)
-                    ahascanges = True
+                If ahascanges = True Then
+                    aunit.SaveChanges()
                 End If
-            Next
-            If ahascanges = True Then
-                aunit.SaveChanges()
             End If
-        End If
-        m_loadinggrids = False
+        Finally
+            m_loadinggrids = False
+        End Try
 
     End Sub
 
     Private Sub RadioCabecera_CheckedChanged(sender As Object, e As EventArgs) Handles RadioCabecera.CheckedChanged
-        ' Pending edits on selected rows are ended first, so they are saved before loadElements
-        ' overwrites the cells. RowEndPrevision reads RadioCabecera at that moment, so the edit is
-        ' stored under whichever view is checked then.
+        ' Pending edits on selected rows are ended first, so they are saved, under the view they
+        ' were made in, before loadElements overwrites the cells.
         doEndEditLineas()
         loadElements()
     End Sub

@@ -133,7 +133,8 @@ Public Class Zalmetec_GridConfigurable
             col.ReadOnly = False
         End If
 
-        If el.ZALMETEC_TOTAL = cConst.CONST_SI Then
+        ' Totals are shown in the header's totals row, so only header columns take one.
+        If el.ZALMETEC_TOTAL = cConst.CONST_SI AndAlso el.ZALMETEC_ESCABECERA = cConst.CONST_SI Then
             Dim lv As New DataLib.LVALUES
             lv.CODE = el.ZALMETEC_CAMPO
             lv.DATATYPE = el.ZALMETEC_DATATYPE
@@ -655,6 +656,8 @@ Public Class Zalmetec_GridConfigurable
         Dim oserv As New WeltaRex.Services.cGridOpcionesService(unitOfW)
         Dim oopcion As v10ZalmetecModel.ZALMETEC_GRIDOPCIONES = oserv.getByCode(pcod)
         Dim cerrror As String = ""
+        ' The selected rows that fail a check; the error stands while one of them is not excepted.
+        Dim lfilaserror As New List(Of Xceed.Grid.DataRow)
         If Not oopcion Is Nothing Then
             If Not oopcion.ZALMETEC_CAMPOSOBLIGATORIOS Is Nothing AndAlso oopcion.ZALMETEC_CAMPOSOBLIGATORIOS.Trim.Length > 0 Then
                 For Each ors As Xceed.Grid.DataRow In Me.GCLineas.SelectedRows
@@ -662,6 +665,7 @@ Public Class Zalmetec_GridConfigurable
                         If campo.Trim.Length > 0 Then
                             If ors.Cells(campo) Is Nothing OrElse ors.Cells(campo).Value Is Nothing OrElse Convert.ToString(ors.Cells(campo).Value).Trim.Length = 0 Then
                                 cerrror = oopcion.ZALMETEC_CAMPOSOBLIGATORIOSMENSAJE
+                                lfilaserror.Add(ors)
 
                             End If
                         End If
@@ -674,6 +678,7 @@ Public Class Zalmetec_GridConfigurable
                         If campo.Trim.Length > 0 Then
                             If Not ors.Cells(campo) Is Nothing AndAlso Not ors.Cells(campo).Value Is Nothing AndAlso Convert.ToString(ors.Cells(campo).Value).Trim.Length > 0 Then
                                 cerrror = oopcion.ZALMETEC_CAMPOSCONTROLMENSAJE
+                                lfilaserror.Add(ors)
 
                             End If
                         End If
@@ -685,7 +690,7 @@ Public Class Zalmetec_GridConfigurable
                 Dim ocont As New WeltaRex.Services.cGridExcepcionesService(unitOfW)
                 Dim excepciones = ocont.getByCodOpcion(pcod).ToList
                 For Each oexcep In excepciones
-                    For Each ors As Xceed.Grid.DataRow In Me.GCLineas.SelectedRows
+                    For Each ors As Xceed.Grid.DataRow In lfilaserror.ToArray
                         Dim cexceptionfield As String = oexcep.ZALMETEC_CAMPOEXCEPCION
                         If cexceptionfield.Trim.Length > 0 Then
                             If ors.Cells(cexceptionfield) Is Nothing OrElse ors.Cells(cexceptionfield).Value Is Nothing OrElse Convert.ToString(ors.Cells(cexceptionfield).Value).Trim.Length = 0 Then
@@ -703,7 +708,8 @@ Public Class Zalmetec_GridConfigurable
                                         cerrror = oexcep.ZALMETEC_MENSAJEEXCEPCION
                                     End If
                                 Else
-                                    cerrror = ""
+                                    lfilaserror.RemoveAll(Function(f) f Is ors)
+                                    If lfilaserror.Count = 0 Then cerrror = ""
                                 End If
 
                             End If

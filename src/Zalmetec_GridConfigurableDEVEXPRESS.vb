@@ -267,8 +267,11 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
                             Else
                                 If Not gridcampo.ZALMETEC_SELECTVISTA Is Nothing AndAlso gridcampo.ZALMETEC_SELECTVISTA.Trim.Length <> 0 Then
                                     GW.Columns.Item(C.FieldName).OptionsColumn.ReadOnly = True
+                                    ' Removed first, so the view holds one handler whatever the rows and searches.
+                                    RemoveHandler GW.RowCellClick, AddressOf Me.DblClick_select_Cell_Header
                                     AddHandler GW.RowCellClick, AddressOf Me.DblClick_select_Cell_Header
                                 Else
+                                    RemoveHandler GW.CellValueChanged, AddressOf Me.Leave_Cell_Header
                                     AddHandler GW.CellValueChanged, AddressOf Me.Leave_Cell_Header
                                 End If
 
@@ -280,9 +283,14 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
             Next
 
             ' Drag handlers are hooked only if setDragDrop enabled dragging before this search.
+            ' Each is removed first, so the view holds one of each whatever the rows and searches.
             If Me.m_allowdrop Then
 
                 For index As Integer = 0 To Me.GW.RowCount - 1
+                    RemoveHandler GW.MouseDown, AddressOf gc_MouseDown
+                    RemoveHandler GW.MouseUp, AddressOf gc_MouseUp
+                    RemoveHandler GW.DragObjectStart, AddressOf gc_DragEnter
+                    RemoveHandler GW.MouseMove, AddressOf gc_MouseMove
                     AddHandler GW.MouseDown, AddressOf gc_MouseDown
                     AddHandler GW.MouseUp, AddressOf gc_MouseUp
                     AddHandler GW.DragObjectStart, AddressOf gc_DragEnter

@@ -93,10 +93,13 @@ Public Class ConfigurableGridTests
 
     <Fact>
     Public Sub Grid_ShowsHeaderDetailAndTotalsRows()
+        ' A detail column's total has no cell in the header's totals row, and takes no place there.
+        TestDb.Run(dm, "UPDATE ZALMETEC_GRIDCAMPOS SET ZALMETEC_TOTAL = 'SI' WHERE ZALMETEC_CAMPO = 'UNIDADES'")
         Dim grid = ShowGrid()
         Dim rows = grid.GCLineas.DataRows
         Assert.Equal({1, 2, 3, Nothing}, Values(rows, "IDPED"))
         Assert.Equal({100.5D, 20.25D, 5D, 125.75D}, Values(rows, "IMPORTE"))
+        Assert.Equal("IMPORTE", grid.LiTotals.Single().CODE)
         Assert.Equal("estado", grid.GCLineas.Columns.Cast(Of Xceed.Grid.Column)().ElementAt(2).Title)
 
         Dim said = WithModals(AddressOf Accept, Sub() rows(0).DetailGrids(0).Expand())
@@ -151,14 +154,30 @@ Public Class ConfigurableGridTests
         TestDb.Run(dm, "INSERT INTO ZALMETEC_CONFIG (ZALMETEC_IDCONFIG, ZALMETEC_DESCCONFIG) VALUES ('PASSGRIDCONFIG', 'clave')")
         Dim grid = ShowGrid()
         Dim listed As String() = Nothing
+        Dim said As List(Of String) = Nothing
         Assert.Equal("", ShowConfig(grid, "clave", Sub(e)
                                                        listed = Values(e.GCFields.DataRows, "ZALMETEC_CAMPO").Cast(Of String)().ToArray()
                                                        Tick(e, "UNIDADES", True)
                                                        Tick(e, "NOTAS", False)
+                                                       said = WithModals(AddressOf Accept, Sub()
+                                                           ' Unticked and ticked again: stored anew.
+                                                           Tick(e, "ESTADO", False)
+                                                           Tick(e, "ESTADO", True)
+                                                           ' An edit still pending when the view changes is stored under the view it was made in.
+                                                           Dim row = e.GCFields.DataRows.Cast(Of Xceed.Grid.DataRow)().Single(Function(r) CStr(r.Cells("ZALMETEC_CAMPO").Value) = "CLIENTE")
+                                                           row.BeginEdit()
+                                                           row.Cells("ZALMETEC_NOMBRE").Value = "cliente del pedido"
+                                                           Dim v = e.GCFields.Controls.OfType(Of DataGridView)().Single()
+                                                           v.ClearSelection()
+                                                           v.Rows(Array.IndexOf(listed, "CLIENTE")).Selected = True
+                                                           e.RadioDetalle.Checked = True
+                                                       End Sub)
                                                    End Sub))
+        Assert.Empty(said)
         Assert.Equal({"IDLIN", "ARTICULO", "UNIDADES", "IDPED", "CLIENTE", "ESTADO", "IMPORTE", "NOTAS"}, listed)
-        Assert.Equal("IDPED,CLIENTE,ESTADO,IMPORTE,UNIDADES", Stored("SI"))
+        Assert.Equal("IDPED,CLIENTE,IMPORTE,UNIDADES,ESTADO", Stored("SI"))
         Assert.Equal("IDLIN,ARTICULO,UNIDADES", Stored("NO"))
+        Assert.Equal("cliente del pedido", TestDb.Scalar(dm, "SELECT ZALMETEC_NOMBRE FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_CAMPO = 'CLIENTE'"))
         Assert.Equal("int", TestDb.Scalar(dm, "SELECT ZALMETEC_DATATYPE FROM ZALMETEC_GRIDCAMPOS WHERE ZALMETEC_CODGRIDCAMPOS = '              9'"))
     End Sub
 
@@ -279,6 +298,10 @@ Public Class ConfigurableGridTests
         grid.CanExecProc("SERVIR")
         SelectOnly(v, 2, 1)
         grid.CanExecProc("SERVIR")
+        ' Order 3 is excepted, order 1 is not: together they are refused.
+        SelectOnly(v, 0, 1)
+        v.Rows(2).Selected = True
+        Assert.Equal("Falta la nota", Assert.Throws(Of Exception)(Sub() grid.CanExecProc("SERVIR")).Message)
     End Sub
 
     <Fact>
@@ -290,6 +313,7 @@ Public Class ConfigurableGridTests
         Dim fields As String = Nothing
         Dim said = WithModals(AddressOf Accept, Sub()
                                                     grid.Initialize("PEDIDOS", dm, ef)
+                                                    grid.setDragDrop(True, New List(Of String) From {"IDPED"})
                                                     fields = grid.getHeaderFieldsSTR()
                                                     grid.doSearch("SELECT " & fields & " FROM PEDCAB", "")
                                                     grid.doSearch("SELECT " & fields & " FROM PEDCAB WHERE IDPED < 3", "")
@@ -300,6 +324,9 @@ Public Class ConfigurableGridTests
         Assert.Equal({1, 2}, Enumerable.Range(0, grid.GW.RowCount).Select(Function(i) grid.GW.GetRowCellValue(i, "IDPED")).ToArray())
         Assert.Equal(120.75, grid.LiTotals.Single().VALUE)
         Assert.Equal({True, False, True, True, True}, grid.GW.Columns.Cast(Of DevExpress.XtraGrid.Columns.GridColumn)().Select(Function(c) c.OptionsColumn.AllowEdit).ToArray())
+        ' Two searches over several rows leave the view one drag handler, not one per row and search.
+        Dim mouseDown = GetType(DevExpress.XtraGrid.Views.Grid.GridView).GetField("MouseDownEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Single(CType(mouseDown.GetValue(grid.GW), [Delegate]).GetInvocationList())
     End Sub
 
 End Class

@@ -68,12 +68,12 @@ Public Class cGridCamposService
 
     Public Function converttoQuery(pcodgrid As String, pcampo As String, ptext As String) As String
         ' Takes the first column with this grid and field, whatever its header flag. An unknown
-        ' field returns the text unchanged and unquoted.
+        ' field returns the text quoted as a text value, with embedded quotes doubled.
         Dim gc As ZALMETEC_GRIDCAMPOS = uofw.Context.ZALMETEC_GRIDCAMPOS.Where(Function(item) item.ZALMETEC_CODGRID.Equals(pcodgrid) And item.ZALMETEC_CAMPO.Equals(pcampo)).Select(Function(item) item).FirstOrDefault()
         If Not gc Is Nothing Then
             Return converttoQuery(gc, ptext)
         Else
-            Return ptext
+            Return "'" & Replace(ptext, "'", "''") & "'"
         End If
     End Function
 
