@@ -62,6 +62,7 @@ Public Class FormPasteImages
                 Return sqlDt
             End If
         Catch ex As Exception
+            Throw
         Finally
             If state <> ConnectionState.Open Then sqlconn.Close()
         End Try
@@ -149,7 +150,8 @@ Public Class FormPasteImages
 
                 ' The PDF is named after the description. An existing file with that name is
                 ' deleted first so the export replaces it.
-                rutafinal = System.IO.Path.Combine(carpetaAppData, txtDescripcion.Text & ".pdf")
+                ' Characters a file name cannot hold, such as "/" or ":", are left out of it.
+                rutafinal = System.IO.Path.Combine(carpetaAppData, String.Join("", txtDescripcion.Text.Split(System.IO.Path.GetInvalidFileNameChars())) & ".pdf")
                 If System.IO.File.Exists(rutafinal) Then
                     System.IO.File.Delete(rutafinal)
 
@@ -161,8 +163,9 @@ Public Class FormPasteImages
                 If Not rutaSalida Then
 
                     ' This must run before preparacarpetafinal, which builds the destination from
-                    ' raiz.
+                    ' raiz. When the root cannot be found PreparaRaiz says why, and nothing is saved.
                     PreparaRaiz()
+                    If raiz Is Nothing Then Exit Sub
 
                     Dim ficheroIn As New ZALMETEC_VINCULDET
                     Dim maxid = 0
@@ -204,6 +207,8 @@ Public Class FormPasteImages
                     tipo = getDC.ZALMETEC_VINCULTIP.Where(Function(c) c.ZALMETEC_MANTENIMIENTO = pantalla And c.ZALMETEC_TIPOARCHIVO = tipoArchivo).Select(Function(c) c.ZALMETEC_SUBRUTA).First
 
                     ficheroIn.ZALMETEC_NOMBREARCHIVO = preparacarpetafinal(tipo, rutafinal)
+                    ' A failed copy was shown; the PDF stays in AppData and no link is saved.
+                    If ficheroIn.ZALMETEC_NOMBREARCHIVO Is Nothing Then Exit Sub
 
                     getDC.AddToZALMETEC_VINCULDET(ficheroIn)
 
@@ -263,6 +268,8 @@ Public Class FormPasteImages
                 tools.files_CopiaArchivo(file, rutac, False)
 
             End If
+            ' The copy shows its own failure; a file that is not there gives Nothing.
+            If Not tools.files_ExisteArchivo(rutac) Then Exit Function
             preparacarpetafinal = rutac
 
         Catch ex As Exception

@@ -36,6 +36,7 @@ Public Class FormZalmetecGestionVinculosV1DEV
         Me.conect = Conexion
         Me.usuario = Pusuario
         Me.PathCompleto = prutamostrar
+        Me.raiznueva = praiznueva
     End Sub
 
     Private Sub FormZalmetecGestionVinculosV1DEV_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -81,6 +82,7 @@ Public Class FormZalmetecGestionVinculosV1DEV
             inload = False
             GridViewVinculos.ExpandAllGroups()
         Catch ex As Exception
+            inload = False
             XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, ex.Message(), "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -155,8 +157,8 @@ Public Class FormZalmetecGestionVinculosV1DEV
     End Function
 
     ''' <summary>
-    ''' Runs raw SQL on the context's own store connection. Any error is swallowed and Nothing is
-    ''' returned.
+    ''' Runs raw SQL on the context's own store connection. An error goes to the caller, whose
+    ''' message shows it.
     ''' </summary>
     Public Function ExecuteSql(ByVal c As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As Data.DataSet
         Dim ec As System.Data.Entity.Core.EntityClient.EntityConnection
@@ -186,7 +188,7 @@ Public Class FormZalmetecGestionVinculosV1DEV
 
             Return ds
         Catch ex As Exception
-
+            Throw
         Finally
             If state <> ConnectionState.Open Then
                 sc.Close()

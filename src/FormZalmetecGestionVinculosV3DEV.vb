@@ -28,8 +28,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
     End Function
     ''' <summary>
     ''' Runs the query only when the store connection was closed on entry, and closes it again in
-    ''' Finally. It returns Nothing if the connection was already open or on any error. Callers then
-    ''' fail on Tables(0), and that error reaches their own message box.
+    ''' Finally. It returns Nothing if the connection was already open, and callers then fail on
+    ''' Tables(0). An error goes to the caller, whose message box shows it.
     ''' </summary>
     Public Function ExecuteSql(ByVal dc As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As DataSet
         Dim con = CType(dc.Connection, System.Data.Entity.Core.EntityClient.EntityConnection)
@@ -46,6 +46,7 @@ Public Class FormZalmetecGestionVinculosV3DEV
                 Return ds
             End If
         Catch ex As Exception
+            Throw
         Finally
             If initialState <> ConnectionState.Open Then
                 sqlcon.Close()
@@ -55,8 +56,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
     End Function
 
     ''' <summary>
-    ''' Same open and close rule as ExecuteSql. Errors are swallowed and the result is always
-    ''' Nothing, so callers cannot tell whether the statement ran.
+    ''' Same open and close rule as ExecuteSql. The result is always Nothing; an error goes to the
+    ''' caller, whose message box shows it.
     ''' </summary>
     Public Function executeQuery(ByVal dc As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String)
         Dim con = CType(dc.Connection, System.Data.Entity.Core.EntityClient.EntityConnection)
@@ -71,6 +72,7 @@ Public Class FormZalmetecGestionVinculosV3DEV
                 sqlcon.Close()
             End If
         Catch ex As Exception
+            Throw
         Finally
             If initialState <> ConnectionState.Open Then
                 sqlcon.Close()
@@ -149,7 +151,7 @@ Public Class FormZalmetecGestionVinculosV3DEV
             ' ERP links are read with select * and then taken by column position (0, 1, 2, 3 and
             ' 5), so these reads depend on the column order of VINCULOS. These rows get no
             ' ZALMETEC_ID or FECHAALTA.
-            sql = "select * from VINCULOS where (TIPO like 'CLIENTES' or tipo like 'clientes') and IDENT like '" + Replace(valorclave, "'", "''") + "'"
+            sql = "select * from VINCULOS where (TIPO like 'CLIENTES' or tipo like 'clientes') and IDENT = '" + Replace(valorclave, "'", "''") + "'"
             tbl = ExecuteSql(getDC, sql)
             For Each rw As DataRow In tbl.Tables(0).Rows
                 Dim obj As New ZALMETEC_VINCULDET
@@ -374,10 +376,10 @@ Public Class FormZalmetecGestionVinculosV3DEV
             If Not obj Is Nothing Then
                 If obj.ZALMETEC_DESCRIPCION = "Vinculos A3ERP" Then
                     ' For ERP rows the update finds the source row in VINCULOS by the four values
-                    ' read in reload: IDENT, the file name as IDENTHIJO, TIPO and TIPOHIJO. Quotes
-                    ' are doubled so each value stays inside its literal. Any error inside
-                    ' executeQuery is swallowed, so reload simply shows the unchanged flag.
-                    Dim sql As String = "update vinculos set ZALMETEC_ONLINE='T' where IDENT like '" + Replace(obj.IDENTA3ERP, "'", "''") + "' and IDENTHIJO like '" + Replace(obj.ZALMETEC_NOMBREARCHIVO, "'", "''") + "' and TIPO like '" + Replace(obj.TIPO, "'", "''") + "' and TIPOHIJO like '" + Replace(obj.TIPOHIJO, "'", "''") + "' "
+                    ' read in reload: IDENT, the file name as IDENTHIJO, TIPO and TIPOHIJO, each
+                    ' compared whole. Quotes are doubled so each value stays inside its literal. An
+                    ' error inside executeQuery is shown by the Catch below.
+                    Dim sql As String = "update vinculos set ZALMETEC_ONLINE='T' where IDENT = '" + Replace(obj.IDENTA3ERP, "'", "''") + "' and IDENTHIJO = '" + Replace(obj.ZALMETEC_NOMBREARCHIVO, "'", "''") + "' and TIPO = '" + Replace(obj.TIPO, "'", "''") + "' and TIPOHIJO = '" + Replace(obj.TIPOHIJO, "'", "''") + "' "
                     executeQuery(getDC, sql)
                     reload()
                 Else
@@ -403,7 +405,7 @@ Public Class FormZalmetecGestionVinculosV3DEV
             Dim obj As ZALMETEC_VINCULDET = CType(GridViewVinculos.GetRow(GridViewVinculos.GetSelectedRows(0)), ZALMETEC_VINCULDET)
             If Not obj Is Nothing Then
                 If obj.ZALMETEC_DESCRIPCION = "Vinculos A3ERP" Then
-                    Dim sql As String = "update vinculos set ZALMETEC_ONLINE='F' where IDENT like '" + Replace(obj.IDENTA3ERP, "'", "''") + "' and IDENTHIJO like '" + Replace(obj.ZALMETEC_NOMBREARCHIVO, "'", "''") + "' and TIPO like '" + Replace(obj.TIPO, "'", "''") + "' and TIPOHIJO like '" + Replace(obj.TIPOHIJO, "'", "''") + "' "
+                    Dim sql As String = "update vinculos set ZALMETEC_ONLINE='F' where IDENT = '" + Replace(obj.IDENTA3ERP, "'", "''") + "' and IDENTHIJO = '" + Replace(obj.ZALMETEC_NOMBREARCHIVO, "'", "''") + "' and TIPO = '" + Replace(obj.TIPO, "'", "''") + "' and TIPOHIJO = '" + Replace(obj.TIPOHIJO, "'", "''") + "' "
                     executeQuery(getDC, sql)
                     reload()
                 Else

@@ -70,8 +70,12 @@ Public Class frmAddEditVinculosV1DEV
                 cbtipos.EditValue = rs.ZALMETEC_DESCCONFIG
             End If
             inload = False
+            ' The type was set while the handler was held off, so the search button follows it now.
+            cbtipos_EditValueChanged(cbtipos, EventArgs.Empty)
         Catch ex As Exception
             XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, ex.Message, "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            inload = False
         End Try
     End Sub
     Private Sub PreparaRaiz()
@@ -142,6 +146,7 @@ Public Class frmAddEditVinculosV1DEV
                 Return ds
             End If
         Catch ex As Exception
+            Throw
         Finally
             'Dependiendo de si la conexión estaba ya abierta... 
             If vConexionAbierta <> ConnectionState.Open Then
@@ -290,6 +295,8 @@ Public Class frmAddEditVinculosV1DEV
                     ' the message and the dialog stays open.
                     Dim subruta = (From c In getDC.ZALMETEC_VINCULTIP Where c.ZALMETEC_MANTENIMIENTO = Me.pantalla And c.ZALMETEC_TIPOARCHIVO = tipo Select c.ZALMETEC_SUBRUTA).First()
                     ult.ZALMETEC_NOMBREARCHIVO = preparacarpetafinal(subruta, txtArchivo.Text)
+                    ' A failed copy was shown; nothing is saved and the dialog stays open.
+                    If ult.ZALMETEC_NOMBREARCHIVO Is Nothing Then Exit Sub
                     getDC.AddToZALMETEC_VINCULDET(ult)
                     getDC.SaveChanges()
                 Else
@@ -298,6 +305,12 @@ Public Class frmAddEditVinculosV1DEV
                     det.ZALMETEC_DESCRIPCION = txtDescripcion.Text
                     det.ZALMETEC_MANTENIMIENTO = pantalla
                     det.ZALMETEC_TIPOARCHIVO = cbtipos.EditValue
+                    ' Another file picked for the link is copied in and stored, as a new link's is.
+                    If txtArchivo.Text <> det.ZALMETEC_NOMBREARCHIVO Then
+                        Dim tipo As String = cbtipos.EditValue
+                        det.ZALMETEC_NOMBREARCHIVO = preparacarpetafinal((From c In getDC.ZALMETEC_VINCULTIP Where c.ZALMETEC_MANTENIMIENTO = Me.pantalla And c.ZALMETEC_TIPOARCHIVO = tipo Select c.ZALMETEC_SUBRUTA).First(), txtArchivo.Text)
+                        If det.ZALMETEC_NOMBREARCHIVO Is Nothing Then Exit Sub
+                    End If
                     getDC.SaveChanges()
                 End If
             End If
@@ -316,6 +329,8 @@ Public Class frmAddEditVinculosV1DEV
     ''' </summary>
     Private Function preparacarpetafinal(ByVal tipo As String, ByVal file As String) As String
         Try
+            ' Without a root (PreparaRaiz said why when the form loaded) nothing is copied.
+            If raiz Is Nothing Then Exit Function
             Dim nuevoarchivo As String
             Dim rutacarpeta As String = raiz & "\" & tipo & "\"
             tools.files_CreaCarpeta(rutacarpeta)
@@ -330,6 +345,8 @@ Public Class frmAddEditVinculosV1DEV
             Else
                 tools.files_CopiaArchivo(file, nuevoarchivo, False)
             End If
+            ' The copy shows its own failure; a file that is not there gives Nothing.
+            If Not tools.files_ExisteArchivo(nuevoarchivo) Then Exit Function
             Return nuevoarchivo
         Catch ex As Exception
             XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, ex.Message, "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -38,8 +38,8 @@ Public Class frmAddEditVinculosV3DEV
 
         Try
 
-            ' While this flag is set, cbtipos_EditValueChanged skips its work, so setting the type
-            ' during load does not change the search button.
+            ' While this flag is set, cbtipos_EditValueChanged skips its work; the search button
+            ' follows the loaded type once the flag is cleared.
             inload = True
             '******************************************************************************************
             '**************************** INICIO DE LOS CONTROL LOOK UP *******************************
@@ -72,9 +72,12 @@ Public Class frmAddEditVinculosV3DEV
                 txtArchivo.Text = vin.ZALMETEC_NOMBREARCHIVO
             End If
             inload = False
+            cbtipos_EditValueChanged(cbtipos, EventArgs.Empty)
 
         Catch ex As Exception
             XtraMessageBox.Show(Me.LookAndFeel.ActiveLookAndFeel, ex.Message, "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            inload = False
         End Try
 
     End Sub
@@ -245,7 +248,7 @@ Public Class frmAddEditVinculosV3DEV
 
 
         Catch ex As Exception
-
+            XtraMessageBox.Show(Me.LookAndFeel.ActiveLookAndFeel, ex.Message, "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 End Class

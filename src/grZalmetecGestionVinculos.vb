@@ -169,6 +169,8 @@ Public Class grZalmetecGestionVinculos
             Next
             GRIDCABE.EndInit()
         Catch ex As Exception
+            GRIDCABE.EndInit()
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -193,13 +195,13 @@ Public Class grZalmetecGestionVinculos
 
             Return ds
         Catch ex As Exception
+            ' The caller shows it: configuragrid its message, PreparaRaiz its own.
+            Throw
         Finally
             If (previousConnectionState <> System.Data.ConnectionState.Open) Then
                 sqlConnection.Close()
             End If
         End Try
-        ' Reached only when the query fails. Callers then get Nothing: configuragrid's Try absorbs
-        ' it, and PreparaRaiz shows its message.
         Return Nothing
     End Function
 
@@ -289,13 +291,16 @@ Public Class grZalmetecGestionVinculos
             If idactual = 0 Then ' Es nuevo archivo
                 AltaArchivo(TBDESCRIP.TextBoxArea.Text, "", TBFILE.TextBoxArea.Text, CBTIPO.SelectedValue, True)
             Else
-                ' When editing, only key, description and type are saved. The stored file path and
-                ' its folder stay as they are even when the type changes, and TBFILE is ignored.
+                ' When editing, key, description and type are saved. The stored file stays where it
+                ' is even when the type changes; another file picked in TBFILE is moved in and stored.
                 Dim lin As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULDET = (From da In getDC.ZALMETEC_VINCULDET Where da.ZALMETEC_ID = idactual).First
                 lin.ZALMETEC_CLAVE = valorclave
                 lin.ZALMETEC_DESCRIPCION = TBDESCRIP.TextBoxArea.Text
                 lin.ZALMETEC_MANTENIMIENTO = pantalla
                 lin.ZALMETEC_TIPOARCHIVO = CBTIPO.SelectedValue
+                If TBFILE.TextBoxArea.Text <> lin.ZALMETEC_NOMBREARCHIVO Then
+                    lin.ZALMETEC_NOMBREARCHIVO = preparacarpetafinal(getSubCarpetaFromTipo(CBTIPO.SelectedValue), TBFILE.TextBoxArea.Text, True)
+                End If
                 getDC.SaveChanges()
             End If
 
@@ -303,7 +308,8 @@ Public Class grZalmetecGestionVinculos
             Me.Height = 382
             configuragrid()
         Catch ex As Exception
-
+            ' The panel stays open with what was typed.
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -341,11 +347,13 @@ Public Class grZalmetecGestionVinculos
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     Private Sub BTBORRA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTBORRA.Click
         ' Needs a selected row, because SelectedRows(0) is read before the confirmation.
+        If GRIDCABE.SelectedRows.Count = 0 Then Exit Sub
         Dim fila As Xceed.Grid.DataRow = CType(GRIDCABE.SelectedRows(0), Xceed.Grid.DataRow)
         If MessageBox.Show("Esta seguro?", "Eliminación de Vínculos", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
             Dim db As Integer = CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_ID").Value

@@ -224,9 +224,55 @@ Public Class LinkedDocumentsTests
             End Sub, Sub() f.EditarToolStripMenuItem.PerformClick())
             Assert.Equal("Documentos", tipo)
             Assert.Equal("Plano nuevo", Rows("SELECT ZALMETEC_DESCRIPCION FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 1")(0)(0))
+            ' Another file picked for the link is copied in and stored.
+            Focus(f.GridViewVinculos, "Plano nuevo")
+            Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
+                d.txtArchivo.Text = Document("plano2.pdf")
+                d.buttGrabar.PerformClick()
+            End Sub, Sub() f.EditarToolStripMenuItem.PerformClick()))
+            Dim stored2 = Path.Combine(Folder, "Docs", "plano2.pdf")
+            Assert.Equal(stored2, Real(Rows("SELECT ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET WHERE ZALMETEC_ID = 1")(0)(0)))
+            Assert.True(IO.File.Exists(stored2))
 
-            Delete(f.GridViewVinculos, "Plano nuevo", f.EliminarToolStripMenuItem, stored)
+            Delete(f.GridViewVinculos, "Plano nuevo", f.EliminarToolStripMenuItem, stored2)
         End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' No link is saved when its file can't be put in place: the record's folder can't be found
+    ''' (C999 has no CLIENTES row), or the copy fails (a folder stands where the file would go). The
+    ''' dialog stays open, and a pasted document stays in AppData.
+    ''' </summary>
+    <Fact>
+    Public Sub NoLinkIsSavedWhenItsFileCannotBePutInPlace()
+        Directory.CreateDirectory(Path.Combine(Folder, "Fotos", "Rotura.pdf"))
+        Directory.CreateDirectory(Path.Combine(Folder, "Docs", "plano.pdf"))
+        For Each key In {"C999", "C001"}
+            Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", key, conn, "", "ANA")
+            Show(f, Sub()
+                ' The dialogs' own messages come while they are open, so they are answered in there
+                ' (the first window seen then is the dialog itself).
+                Dim said As List(Of String) = Nothing
+                Assert.Empty(Fill(Of FormPasteImages)(Sub(p)
+                    p.txtDescripcion.Text = "Rotura"
+                    said = WithModals(Sub(m) If m IsNot p Then Accept(m), Sub() p.buttguardar.PerformClick()).Skip(1).ToList()
+                    p.Close()
+                End Sub, Sub() f.buttAñadirConImagen.PerformClick()))
+                Assert.Contains(If(key = "C999", "Error en consulta de directorio raiz", "Error en files_MueveArchivo"), said.Single())
+                If key = "C001" Then
+                    Assert.Empty(Fill(Of frmAddEditVinculosV1DEV)(Sub(d)
+                        d.cbtipos.EditValue = "Documentos"
+                        d.txtDescripcion.Text = "Plano"
+                        d.txtArchivo.Text = Document("plano.pdf")
+                        said = WithModals(Sub(m) If m IsNot d Then Accept(m), Sub() d.buttGrabar.PerformClick()).Skip(1).ToList()
+                        d.Close()
+                    End Sub, Sub() f.buttNuevo.PerformClick()))
+                    Assert.Contains("Error en files_MueveArchivo", said.Single())
+                End If
+            End Sub)
+            Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET"))
+            Assert.True(IO.File.Exists(Path.Combine(tmp, "config", "BriletorDocs", "Rotura.pdf")))
+        Next
     End Sub
 
     <Fact>
@@ -412,7 +458,7 @@ Public Class LinkedDocumentsTests
             c.BTRAIZ.PerformClick()
             Assert.Equal({"explorer.exe /n,/e," & Folder, "open " & stored}, Opened(2).OrderBy(Function(x) x))
 
-            ' Another cell loads the link into the panel; BTGRABA saves description and type only.
+            ' Another cell loads the link into the panel; with the same file, BTGRABA saves description and type and the file stays.
             DoubleClickCell(c, "Plano")
             Assert.Equal(r(0)(1), c.TBFILE.TextBoxArea.Text)
             c.TBDESCRIP.TextBoxArea.Text = "Plano firmado"
@@ -420,13 +466,35 @@ Public Class LinkedDocumentsTests
             c.BTGRABA.PerformClick()
             r = Rows("SELECT ZALMETEC_DESCRIPCION, ZALMETEC_TIPOARCHIVO, ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET")
             Assert.Equal({"Plano firmado", "Imagenes", stored}, {r(0)(0), r(0)(1), Real(r(0)(2))})
+            ' Another file picked in TBFILE is moved into the type's sub-folder and stored.
+            DoubleClickCell(c, "Plano firmado")
+            Dim plano2 = Document("plano2.pdf")
+            c.TBFILE.TextBoxArea.Text = plano2
+            c.BTGRABA.PerformClick()
+            Dim stored2 = Path.Combine(Folder, "Fotos", "plano2.pdf")
+            Assert.Equal(stored2, Real(Rows("SELECT ZALMETEC_NOMBREARCHIVO FROM ZALMETEC_VINCULDET")(0)(0)))
+            Assert.True(IO.File.Exists(stored2))
+            Assert.False(IO.File.Exists(plano2))
 
             ' BTBORRA, answered Yes, deletes the row; the file stays.
             ClickCell(c, "Plano firmado")
             WithModals(Sub(m) m.DialogResult = DialogResult.Yes, Sub() c.BTBORRA.PerformClick())
             Assert.Empty(Rows("SELECT * FROM ZALMETEC_VINCULDET"))
             Assert.Equal(0, c.GRIDCABE.DataRows.Count)
-            Assert.True(IO.File.Exists(stored))
+            Assert.True(IO.File.Exists(stored2))
+            ' With no row to delete, BTBORRA asks nothing.
+            Assert.Empty(WithModals(AddressOf Accept, Sub() c.BTBORRA.PerformClick()))
+
+            ' A save that fails, here a link deleted meanwhile, is reported and the panel stays open.
+            c.AltaArchivo("Nota", "", Document("nota.txt"), "Documentos", True)
+            c.BTREFRESH.PerformClick()
+            DoubleClickCell(c, "Nota")
+            Rows("DELETE FROM ZALMETEC_VINCULDET")
+            Assert.Single(WithModals(AddressOf Accept, Sub() c.BTGRABA.PerformClick()))
+            Assert.True(c.PANEL.Visible)
+            ' A listing that fails is reported too.
+            Rows("DROP TABLE ZALMETEC_VINCULDET")
+            Assert.Contains("zalmetec_vinculdet", WithModals(AddressOf Accept, Sub() c.BTREFRESH.PerformClick()).Single(), StringComparison.OrdinalIgnoreCase)
 
             ' BTSALIR closes the control; the host form stays.
             Dim host = c.ParentForm
