@@ -224,6 +224,8 @@ Public Class FormEnviarMail
                 ' The capture is encoded as JPEG in memory and inserted at the current caret
                 ' position in the body.
                 o.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
+                ' Back to the start, where the image source reads from.
+                ms.Position = 0
                 With txtBody
                     .Document.Images.Insert(txtBody.Document.CaretPosition, DocumentImageSource.FromStream(ms))
                 End With

@@ -54,6 +54,12 @@ Public Class FormErrorEstandar
     End Sub
 
     Private Sub FormErrorEstandar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' A form the constructor could not build has already said why in a message box, and is
+        ' disposed here instead of being shown empty.
+        If mensaje_stacktrace Is Nothing Then
+            Me.Dispose()
+            Return
+        End If
         ' When the stack trace contains "\Services", only a plain message box is shown and the
         ' form is disposed during Load.
         If mensaje_stacktrace.Contains("\Services") Then

@@ -44,6 +44,7 @@ Public Class FormScreenShot
         Dim miGrafico As Graphics = Graphics.FromImage(captura)
 
         miGrafico.CopyFromScreen(currentScreen.Bounds.Location.X, currentScreen.Bounds.Location.Y, 0, 0, currentScreen.Bounds.Size)
+        miGrafico.Dispose()
 
         ' The preview is a separate copy stretched to the picture box size; GetCaptura still
         ' returns the full-resolution bitmap.

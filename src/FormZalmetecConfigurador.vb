@@ -97,7 +97,7 @@ Public Class FormZalmetecConfigurador
             Me.GridControlConfig.DataSource = ds.Tables(0)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
 
         Finally
             Me.apendm.CloseConnection()

@@ -218,7 +218,8 @@ Public MustInherit Class FormZalmetecSelecciona
                 End If
                 If dsauxconfig.Tables(0).Rows.Count > 0 Then
                     grdlabel = dsauxconfig.Tables(0).Rows(0)("ZALMETEC_GRIDNOMCOL").ToString
-                    If grdlabel IsNot Nothing Then
+                    ' A NULL caption reads as "", which keeps the column's own caption.
+                    If Not String.IsNullOrEmpty(grdlabel) Then
                         objcol.Caption = grdlabel
                     End If
                     ' Only "F" changes a column. A hidden column also cannot be shown again from
@@ -345,20 +346,21 @@ Public MustInherit Class FormZalmetecSelecciona
         For Each selectedRow As Integer In ogridview.GetSelectedRows()
             ' Check whether a focused row is a data row. If it is a data row, the code below is avoided. Otherwise, it leads to unexpected behaviors.
             If Not ogridview.IsDataRow(selectedRow) Then
-                ' Stops at the first selected group row, so selected rows after it are not framed.
-                Return
+                ' A selected group row is passed over; the selected rows after it are still framed.
+                Continue For
             End If
             Dim rowInfo As GridRowInfo = viewInfo.GetGridRowInfo(selectedRow)
 
             ' If the focused row is in the bound mode, the RowInfo.Bounds property value is an empty rectangle.
             If rowInfo Is Nothing Then
-                ' Nothing is returned for rows scrolled out of view, which also ends the loop.
-                Return
+                ' Nothing is returned for rows scrolled out of view, which are passed over too.
+                Continue For
             End If
             Dim rect As Rectangle = rowInfo.DataBounds
             rect.Inflate(-1, -1)
-            Dim pen As New Pen(Brushes.Black, 2.0F)
-            e.Graphics.DrawRectangle(pen, rect)
+            Using pen As New Pen(Brushes.Black, 2.0F)
+                e.Graphics.DrawRectangle(pen, rect)
+            End Using
         Next selectedRow
     End Sub
 
@@ -453,6 +455,8 @@ Public MustInherit Class FormZalmetecSelecciona
                 For Each rowHandle In foundRows
                     Dim row As System.Data.DataRowView
                     row = CType(GridView1.GetRow(rowHandle), System.Data.DataRowView)
+                    ' A group row has no data row behind it and returns nothing: no choice is made.
+                    If row Is Nothing Then Exit Sub
                     retorno = row(camporet)
                 Next
                 DobleClick(retorno)
@@ -530,6 +534,8 @@ Public MustInherit Class FormZalmetecSelecciona
             For Each rowHandle In foundRows
                 Dim row As System.Data.DataRowView
                 row = CType(GridView1.GetRow(rowHandle), System.Data.DataRowView)
+                ' Checked group rows have no data row behind them.
+                If row Is Nothing Then Continue For
                 retorno.Add(row(camporet))
             Next
             DobleClick(retorno)
@@ -572,6 +578,7 @@ Public MustInherit Class FormZalmetecSelecciona
                 Me.Size = Me.DefaultSize()
                 Me.Close()
             Catch ex As Exception
+                MsgBox(ex.Message)
             Finally
                 apendm.CloseConnection()
             End Try

@@ -222,7 +222,8 @@ Public Class FormZalmetecSeleccionaDEV
 
                 If ds.Tables(0).Rows.Count > 0 Then
                     Dim nombreCol As String = ds.Tables(0).Rows(0)("ZALMETEC_GRIDNOMCOL").ToString()
-                    If nombreCol IsNot Nothing Then
+                    ' A NULL caption reads as "", which keeps the column's own caption.
+                    If Not String.IsNullOrEmpty(nombreCol) Then
                         dc.Caption = nombreCol
                     End If
 
@@ -428,6 +429,8 @@ Public Class FormZalmetecSeleccionaDEV
             Dim arr = Me.GridView1.GetSelectedRows
             For Each idx As Integer In arr
                 dr = Me.GridView1.GetRow(idx)
+                ' A group row has no data row behind it and returns nothing.
+                If dr Is Nothing Then Continue For
 
                 ' The value is read as String. The form closes on the first selected row, so
                 ' single selection returns one value.
@@ -537,6 +540,8 @@ Public Class FormZalmetecSeleccionaDEV
             Dim arr = Me.GridView1.GetSelectedRows
             For Each idx As Integer In arr
                 Dim dr As DataRowView = Me.GridView1.GetRow(idx)
+                ' Checked group rows have no data row behind them.
+                If dr Is Nothing Then Continue For
                 claves.Add(dr(camporet))
             Next
             ' Multi-selection returns a List(Of String) of camporet values, not a single String,

@@ -14,6 +14,8 @@ Public Class FormZalmetecViewReport
 
     Public Sub New()
 
+        ' RPV1 must exist before InitializeComponent, which sets its properties but never creates it.
+        RPV1 = New Microsoft.Reporting.WinForms.ReportViewer
         ' Llamada necesaria para el diseñador.
         InitializeComponent()
 

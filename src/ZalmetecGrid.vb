@@ -352,21 +352,22 @@ Module ZalmetecGrid
         Dim selectedRows() As Integer = grv.GetSelectedRows()
 
         For Each rowHandle As Integer In selectedRows
-            ' A selected handle that is not a data row ends the whole outline pass, so later
-            ' selected rows are not outlined.
-            If Not grv.IsDataRow(rowHandle) Then Return
+            ' A selected handle that is not a data row is passed over, and later selected rows
+            ' are still outlined.
+            If Not grv.IsDataRow(rowHandle) Then Continue For
 
             Dim ri As GridRowInfo = vi.GetGridRowInfo(rowHandle)
-            ' A row scrolled out of view has no row info, and this also ends the pass.
-            If ri Is Nothing Then Return
+            ' A row scrolled out of view has no row info, and is passed over too.
+            If ri Is Nothing Then Continue For
 
             Dim bounds As Rectangle = ri.DataBounds
             ' Shrink by 1 px on each side so the 2-px pen stays inside the row. For example,
             ' 100x20 at (0,0) becomes 98x18 at (1,1).
             bounds.Inflate(-1, -1)
 
-            Dim p As New Pen(Brushes.Black, 2)
-            e.Graphics.DrawRectangle(p, bounds)
+            Using p As New Pen(Brushes.Black, 2)
+                e.Graphics.DrawRectangle(p, bounds)
+            End Using
         Next
     End Sub
 

@@ -103,7 +103,7 @@ Partial Class Zalmetec_FechaDE_Lite
         Me.CBAÑO.Location = New System.Drawing.Point(442, 32)
         Me.CBAÑO.Name = "CBAÑO"
         Me.CBAÑO.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.CBAÑO.Properties.MaxValue = New Decimal(New Integer() {2025, 0, 0, 0})
+        Me.CBAÑO.Properties.MaxValue = New Decimal(New Integer() {2040, 0, 0, 0})
         Me.CBAÑO.Properties.MinValue = New Decimal(New Integer() {2000, 0, 0, 0})
         Me.CBAÑO.Size = New System.Drawing.Size(58, 20)
         Me.CBAÑO.TabIndex = 19

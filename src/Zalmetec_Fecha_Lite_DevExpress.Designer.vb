@@ -86,7 +86,7 @@ Partial Class Zalmetec_Fecha_Lite_DevExpress
         Me.CBAÑO.Location = New System.Drawing.Point(467, 23)
         Me.CBAÑO.Name = "CBAÑO"
         Me.CBAÑO.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
-        Me.CBAÑO.Properties.MaxValue = New Decimal(New Integer() {2025, 0, 0, 0})
+        Me.CBAÑO.Properties.MaxValue = New Decimal(New Integer() {2040, 0, 0, 0})
         Me.CBAÑO.Properties.MinValue = New Decimal(New Integer() {2000, 0, 0, 0})
         Me.CBAÑO.Size = New System.Drawing.Size(58, 20)
         Me.CBAÑO.TabIndex = 7

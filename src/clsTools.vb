@@ -227,13 +227,14 @@ Public Class clsTools
 
             ' Any existing file is overwritten. The file is written as UTF-8 with a byte order
             ' mark.
-            Dim sw As New System.IO.StreamWriter(NombreArchivo, False, System.Text.Encoding.UTF8)
+            ' Using closes the file even when a line fails, so it is not left locked.
+            Using sw As New System.IO.StreamWriter(NombreArchivo, False, System.Text.Encoding.UTF8)
 
 
-            For Each linea As String In texto
-                sw.WriteLine(linea)
-            Next
-            sw.Close()
+                For Each linea As String In texto
+                    sw.WriteLine(linea)
+                Next
+            End Using
 
         Catch myerror As Exception
             MsgBox("Descripción del error : " + myerror.Message, MsgBoxStyle.Critical, "Error en files_CrearArchivo")
@@ -244,13 +245,13 @@ Public Class clsTools
         Try
 
             ' Encoding.Default is the system ANSI code page.
-            Dim sw As New System.IO.StreamWriter(NombreArchivo, False, System.Text.Encoding.Default)
+            Using sw As New System.IO.StreamWriter(NombreArchivo, False, System.Text.Encoding.Default)
 
 
-            For Each linea As String In texto
-                sw.WriteLine(linea)
-            Next
-            sw.Close()
+                For Each linea As String In texto
+                    sw.WriteLine(linea)
+                Next
+            End Using
 
         Catch myerror As Exception
             MsgBox("Descripción del error : " + myerror.Message, MsgBoxStyle.Critical, "Error en files_CrearArchivo")

@@ -151,6 +151,21 @@ Public Class ErrorMailTests
         Dim said = WithModals(AddressOf Accept, Sub() services = ShowError("", New ServicesException()))
         Assert.Equal({"Error: Password incorrecto"}, said)
         Assert.True(services.IsDisposed)
+
+        ' An exception that was never thrown has no stack trace: the form says so, and closes
+        ' instead of showing empty. (Mono hands an error in Load to Application.ThreadException.)
+        Dim unthrown As FormErrorEstandar = Nothing
+        Dim failed As Exception = Nothing
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(o, ev) failed = ev.Exception
+        AddHandler Application.ThreadException, onError
+        Try
+            said = WithModals(AddressOf Accept, Sub() unthrown = ShowError("", New InvalidOperationException("Sin lanzar")))
+        Finally
+            RemoveHandler Application.ThreadException, onError
+        End Try
+        Assert.Null(failed)
+        Assert.Equal({"Error: El Stack Trace está vacío"}, said)
+        Assert.True(unthrown.IsDisposed)
     End Sub
 
     <Fact>

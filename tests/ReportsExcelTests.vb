@@ -51,6 +51,10 @@ Public Class ReportsExcelTests
             Assert.Contains("Anyo = 2024", ViewerText(f))
             Assert.False(f.RPV1.ShowParameterPrompts)
         End Using
+        ' Built as the designer builds it, with no report yet: its viewer is there.
+        Using f As New FormZalmetecViewReport()
+            Assert.NotNull(f.RPV1)
+        End Using
     End Sub
 
     <Fact>

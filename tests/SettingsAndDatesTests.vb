@@ -112,8 +112,8 @@ Public Class SettingsAndDatesTests
     End Sub
 
     ''' <summary>
-    ''' The year pickers start on this year (the Lite ones' designer limit 2025 does not hold it
-    ''' back) and the user spins them within their range; FechaDE's goes from 2000 to 2040.
+    ''' The year pickers start on this year and the user spins them within their range, from 2000
+    ''' to 2040, this year included.
     ''' </summary>
     <Fact>
     Public Sub YearPickers_Range()

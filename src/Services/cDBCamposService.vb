@@ -57,7 +57,7 @@ Namespace Services
                     ljson = lds.Tables(0).Rows(0).Field(Of String)(1)
                 End If
             Catch ex As Exception
-
+                Throw ex
             Finally
                 If ldatamanager IsNot Nothing Then ldatamanager.CloseConnection()
             End Try

@@ -204,7 +204,7 @@ Public Class ZALMETEC_GRID
             ' Because of the Visual Basic string comparison, Nothing and "" count as the same
             ' value. On a new grid, assigning either one leaves the key Nothing and skips the null
             ' check below.
-            If _ZALMETEC_CODGRID <> value Then
+            If Not String.Equals(_ZALMETEC_CODGRID, value) Then
                 ReportPropertyChanging("ZALMETEC_CODGRID")
                 ' False makes SetValidValue reject Nothing, but only when the guard above lets the
                 ' assignment through.

@@ -100,7 +100,7 @@ Public Class ZALMETEC_GRIDCAMPOS
             ' Notifies only on a real change, so reassigning the same key is harmless. A real
             ' change on an entity already attached to a context is rejected by the change tracker,
             ' so set the key before Add or Attach.
-            If (Me._ZALMETEC_CODGRIDCAMPOS <> value) Then
+            If (Not String.Equals(Me._ZALMETEC_CODGRIDCAMPOS, value)) Then
                 Me.ReportPropertyChanging("ZALMETEC_CODGRIDCAMPOS")
                 Me._ZALMETEC_CODGRIDCAMPOS = Global.System.Data.Entity.Core.Objects.DataClasses.StructuralObject.SetValidValue(value, false, "ZALMETEC_CODGRIDCAMPOS")
                 Me.ReportPropertyChanged("ZALMETEC_CODGRIDCAMPOS")

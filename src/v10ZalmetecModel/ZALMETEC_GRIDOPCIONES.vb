@@ -38,7 +38,7 @@ Namespace v10ZalmetecModel
             Set(value As String)
                 ' Only a real change is reported. The object context rejects key changes on
                 ' tracked entities, so assigning the current key again does nothing.
-                If _ZALMETEC_CODOPCION <> value Then
+                If Not String.Equals(_ZALMETEC_CODOPCION, value) Then
                     ReportPropertyChanging("ZALMETEC_CODOPCION")
                     _ZALMETEC_CODOPCION = StructuralObject.SetValidValue(value, False, "ZALMETEC_CODOPCION")
                     ReportPropertyChanged("ZALMETEC_CODOPCION")

@@ -36,7 +36,7 @@ Namespace v10ZalmetecModel
             Set(ByVal value As String)
                 ' An equal value is skipped, so a tracked entity never reports a key change for an
                 ' assignment that changes nothing.
-                If _ZALMETEC_MANTENIMIENTO <> value Then
+                If Not String.Equals(_ZALMETEC_MANTENIMIENTO, value) Then
                     ReportPropertyChanging("ZALMETEC_MANTENIMIENTO")
                     _ZALMETEC_MANTENIMIENTO = StructuralObject.SetValidValue(value, False, "ZALMETEC_MANTENIMIENTO")
                     ReportPropertyChanged("ZALMETEC_MANTENIMIENTO")

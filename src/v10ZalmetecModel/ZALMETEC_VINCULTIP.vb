@@ -22,7 +22,7 @@ Namespace v10ZalmetecModel
             Set(ByVal value As String)
                 ' First key part: only a real change is reported, because the object context
                 ' rejects key edits on tracked entities.
-                If _ZALMETEC_MANTENIMIENTO <> value Then
+                If Not String.Equals(_ZALMETEC_MANTENIMIENTO, value) Then
                     ReportPropertyChanging("ZALMETEC_MANTENIMIENTO")
                     _ZALMETEC_MANTENIMIENTO = StructuralObject.SetValidValue(value, False, "ZALMETEC_MANTENIMIENTO")
                     ReportPropertyChanged("ZALMETEC_MANTENIMIENTO")
@@ -54,7 +54,7 @@ Namespace v10ZalmetecModel
             End Get
             Set(ByVal value As String)
                 ' Second key part, guarded the same way as the first.
-                If _ZALMETEC_TIPOARCHIVO <> value Then
+                If Not String.Equals(_ZALMETEC_TIPOARCHIVO, value) Then
                     ReportPropertyChanging("ZALMETEC_TIPOARCHIVO")
                     _ZALMETEC_TIPOARCHIVO = StructuralObject.SetValidValue(value, False, "ZALMETEC_TIPOARCHIVO")
                     ReportPropertyChanged("ZALMETEC_TIPOARCHIVO")

@@ -307,7 +307,7 @@ Namespace v10ZalmetecModel
                 ' Nothing and "" compare equal with VB's <>, so assigning "" to a key that is
                 ' still Nothing skips the setter and leaves the key as Nothing. Assigning an equal
                 ' value never raises change events.
-                If (Me._ZALMETEC_IDCONFIG <> value) Then
+                If (Not String.Equals(Me._ZALMETEC_IDCONFIG, value)) Then
                     ' On an entity already attached to a context, changing the key throws here,
                     ' because Entity Framework keys are fixed once tracked.
                     Me.ReportPropertyChanging("ZALMETEC_IDCONFIG")

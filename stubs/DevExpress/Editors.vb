@@ -345,7 +345,8 @@ Namespace DevExpress.XtraEditors
 
     ''' <summary>
     ''' A number editor (NumericUpDown). A value set in code outside MinValue..MaxValue is kept,
-    ''' not refused: the range widens to hold it. EditValue also takes text ("2024").
+    ''' not refused: the range widens to hold it. The spin buttons, the user's input, stay within
+    ''' MinValue..MaxValue. EditValue also takes text ("2024").
     ''' </summary>
     Public Class SpinEdit
         Inherits NumericUpDown
@@ -366,6 +367,16 @@ Namespace DevExpress.XtraEditors
             Dim v = MyBase.Value
             MyBase.Maximum = Math.Max(Math.Max(hi, lo), v)
             MyBase.Minimum = Math.Min(lo, v)
+        End Sub
+
+        Public Overrides Sub UpButton()
+            If (Properties.MinValue <> 0D OrElse Properties.MaxValue <> 0D) AndAlso MyBase.Value + Increment > Properties.MaxValue Then Return
+            MyBase.UpButton()
+        End Sub
+
+        Public Overrides Sub DownButton()
+            If (Properties.MinValue <> 0D OrElse Properties.MaxValue <> 0D) AndAlso MyBase.Value - Increment < Properties.MinValue Then Return
+            MyBase.DownButton()
         End Sub
 
         Public Shadows Property Value As Decimal

@@ -44,9 +44,8 @@ Namespace DevExpress.XtraRichEdit.API.Native
             Me.MimeType = mimeType
         End Sub
 
-        ''' <summary>Reads the whole stream, from its start when it can seek.</summary>
+        ''' <summary>Reads the stream from where it stands to its end, as any reader of a stream does.</summary>
         Public Shared Function FromStream(stream As Stream) As DocumentImageSource
-            If stream.CanSeek Then stream.Position = 0
             Dim ms As New MemoryStream()
             stream.CopyTo(ms)
             Dim bytes = ms.ToArray()
@@ -172,7 +171,11 @@ Namespace DevExpress.XtraRichEdit
                 Dim o = data.GetData(formatName)
                 Dim src As DocumentImageSource = Nothing
                 If TypeOf o Is Image Then src = DocumentImageSource.FromImage(CType(o, Image))
-                If TypeOf o Is Stream Then src = DocumentImageSource.FromStream(CType(o, Stream))
+                If TypeOf o Is Stream Then
+                    ' A clipboard's stream is read from its start (Mono hands back the very stream that was put on it).
+                    If CType(o, Stream).CanSeek Then CType(o, Stream).Position = 0
+                    src = DocumentImageSource.FromStream(CType(o, Stream))
+                End If
                 If src IsNot Nothing Then
                     InsertImage(SelectionStart, src)
                     Return True
