@@ -358,9 +358,16 @@ Namespace DevExpress.XtraEditors
             ApplyRange()
         End Sub
 
+        ' MinValue and MaxValue both 0 set no range.
+        Private ReadOnly Property Bounded As Boolean
+            Get
+                Return Properties.MinValue <> 0D OrElse Properties.MaxValue <> 0D
+            End Get
+        End Property
+
         Private Sub ApplyRange()
             Dim lo As Decimal = Properties.MinValue, hi As Decimal = Properties.MaxValue
-            If lo = 0D AndAlso hi = 0D Then
+            If Not Bounded Then
                 lo = -999999999D
                 hi = 999999999D
             End If
@@ -370,12 +377,12 @@ Namespace DevExpress.XtraEditors
         End Sub
 
         Public Overrides Sub UpButton()
-            If (Properties.MinValue <> 0D OrElse Properties.MaxValue <> 0D) AndAlso MyBase.Value + Increment > Properties.MaxValue Then Return
+            If Bounded AndAlso MyBase.Value + Increment > Properties.MaxValue Then Return
             MyBase.UpButton()
         End Sub
 
         Public Overrides Sub DownButton()
-            If (Properties.MinValue <> 0D OrElse Properties.MaxValue <> 0D) AndAlso MyBase.Value - Increment < Properties.MinValue Then Return
+            If Bounded AndAlso MyBase.Value - Increment < Properties.MinValue Then Return
             MyBase.DownButton()
         End Sub
 
