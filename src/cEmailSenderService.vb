@@ -1,4 +1,4 @@
-' The project's own mail sender, which the first commit lacks (FormEnviarMail calls it): sends one
+' The project's own mail sender (FormEnviarMail calls it): sends one
 ' HTML mail through an SMTP server with System.Net.Mail.
 Imports System.Net
 Imports System.Net.Mail

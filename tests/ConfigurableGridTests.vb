@@ -6,7 +6,7 @@ Imports WeltaRex
 Imports WeltaRex.v10ZalmetecModel
 Imports Zalmetec
 
-''' <summary>J3 and J4: the configurable master/detail grid (Xceed and DevExpress versions) and its column
+''' <summary>The configurable master/detail grid (Xceed and DevExpress versions) and its column
 ''' editor, on the SQL Server stand-in with a host order table (PEDCAB) and its lines (PEDLIN).</summary>
 Public Class ConfigurableGridTests
     Implements IDisposable

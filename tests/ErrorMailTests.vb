@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 Imports WeltaRex
 Imports WeltaRex.v10ZalmetecModel
 
-''' <summary>J10 and J11: the error dialog, its mail with a screenshot through the SMTP server of the
+''' <summary>The error dialog, its mail with a screenshot through the SMTP server of the
 ''' tests (aiosmtpd on 127.0.0.1 at WELTAREX_SMTP_PORT, keeping what arrives in the Maildir
 ''' WELTAREX_MAILBOX), and clsTools' Chilkat mail.</summary>
 Public Class ErrorMailTests

@@ -3,7 +3,7 @@ Imports WeltaRex
 Imports Zalmetec
 
 ''' <summary>
-''' J13, J14, J15: licence administration. clsLicencia can't be created under Mono (DESIGN.md decision 3): its
+''' Licence administration. clsLicencia can't be created under Mono: its
 ''' constructor ends at WindowsIdentity.User, and all its reads and writes go through OleDb. So the forms get the
 ''' licence object a host has here, Nothing, as the example gives them. The product-prefix check is the first step
 ''' that reads the object: for it the dialogs get a clsLicencia made without its constructor, carrying only the
@@ -13,7 +13,7 @@ Public Class LicenceTests
 
     Private Const Serial23 As String = "12345000000000099010000"
 
-    ' J15: the constructor runs its first part on the host's connection, which creates ZALMETEC_LIC and its three
+    ' The constructor runs its first part on the host's connection, which creates ZALMETEC_LIC and its three
     ' tables, empty. Then WindowsIdentity.User stops it. It has built no OleDb connection by then.
     <Fact>
     Public Sub NewLicencia_CreatesTheLicenceDatabase_ThenStopsAtTheWindowsSid()
@@ -36,7 +36,7 @@ Public Class LicenceTests
         licDb.CloseConnection()
     End Sub
 
-    ' J13: both grids get their columns and stay empty (the fill routines swallow the missing licence object); each
+    ' Both grids get their columns and stay empty (the fill routines swallow the missing licence object); each
     ' button opens the dialog it names; the row buttons do nothing with no row.
     <Fact>
     Public Sub Registra_OpensWithItsColumns_AndItsButtonsOpenTheirDialogs()
@@ -79,7 +79,7 @@ Public Class LicenceTests
         Assert.Equal(2, errs.OfType(Of NullReferenceException).Count)
     End Sub
 
-    ' J14: the sessions grid gets its columns, grouped by user, and stays empty.
+    ' The sessions grid gets its columns, grouped by user, and stays empty.
     <Fact>
     Public Sub Conexiones_OpensWithItsColumnsGroupedByUser()
         Dim f As New FormLicConexiones(Nothing, Nothing)
@@ -94,7 +94,7 @@ Public Class LicenceTests
         f.Dispose()
     End Sub
 
-    ' J13: a serial that is short, not numeric, or of another product is refused, and the dialog stays open. Any step
+    ' A serial that is short, not numeric, or of another product is refused, and the dialog stays open. Any step
     ' past the check would meet the licence object and throw out of the click, so the refusal comes first.
     <Fact>
     Public Sub RegistrationDialogs_RefuseAWrongSerialBeforeAnythingElseRuns()

@@ -1,4 +1,4 @@
-' J7-J9: documents linked to a record (ZALMETEC_VINCULCAB/VINCULTIP/VINCULDET) through the control,
+' Documents linked to a record (ZALMETEC_VINCULCAB/VINCULTIP/VINCULDET) through the control,
 ' the V1 and V3 forms, their dialogs and the paste dialog, on the SQL Server stand-in and a temporary
 ' folder. Programs the code starts (iexplore.exe, explorer.exe) are scripts first on PATH that log what
 ' they are handed. Mono 6.8 opens a document with Process.Start only when the file itself can run (its
@@ -302,7 +302,7 @@ Public Class LinkedDocumentsTests
     End Sub
 
     ''' <summary>
-    ''' J8. Text and image are pasted from the clipboard with Ctrl+V and Shift+Insert. Mono's X11
+    ''' Text and image are pasted from the clipboard with Ctrl+V and Shift+Insert. Mono's X11
     ''' clipboard gives no image set as a Bitmap (Clipboard.SetImage), so the image goes on it as a
     ''' PNG stream, which it does give.
     ''' </summary>
@@ -379,7 +379,7 @@ Public Class LinkedDocumentsTests
         End Sub)
     End Sub
 
-    ''' <summary>J9: own links keep the flag in ZALMETEC_VINCULDET, the host's in VINCULOS.</summary>
+    ''' <summary>Own links keep the flag in ZALMETEC_VINCULDET, the host's in VINCULOS.</summary>
     <Fact>
     Public Sub V3_MarksAndUnmarksLinksForThePortalInBothTables()
         StoreLink()

@@ -5,7 +5,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports WeltaRex
 Imports Zalmetec
 
-''' <summary>J1, J2, J17: the lookup lists (FormSeleccion, FormSeleccionDE, a maintenance subclass of
+''' <summary>The lookup lists (FormSeleccion, FormSeleccionDE, a maintenance subclass of
 ''' FormZalmetecSelecciona) and the layout helper ZalmetecGrid, on a fresh database holding the schema,
 ''' a CLIENTES table and the DEFAULT screen rows for it.</summary>
 Public Class LookupListsTests
@@ -30,7 +30,7 @@ Public Class LookupListsTests
         Return New FormSeleccionDE(dm, "CLI", user, multi, pars)
     End Function
 
-    ''' <summary>A host's maintenance list (J2): the overrides note what they were given.</summary>
+    ''' <summary>A host's maintenance list: the overrides note what they were given.</summary>
     Private Class Mantenimiento
         Inherits FormZalmetecSelecciona
         Public ReadOnly Calls As New List(Of String)
@@ -137,7 +137,7 @@ Public Class LookupListsTests
 #End Region
 
     <Fact>
-    Public Sub J1_Seleccion_ParameterAndSearchButtonNarrowTheList_DoubleClickReturnsTheRow()
+    Public Sub Seleccion_ParameterAndSearchButtonNarrowTheList_DoubleClickReturnsTheRow()
         Dim f As New FormSeleccion(dm, "CLI", "Zaragoza", "ANA")
         Dim found As Integer
         Dialog(f, Sub()
@@ -152,7 +152,7 @@ Public Class LookupListsTests
     End Sub
 
     <Fact>
-    Public Sub J1_SeleccionDE_MultiSelect_FindAsYouTypeThenOkReturnsEveryCheckedRow()
+    Public Sub SeleccionDE_MultiSelect_FindAsYouTypeThenOkReturnsEveryCheckedRow()
         Dim f = DE("ANA", True, "Teruel")
         Dim found As Integer
         Dialog(f, Sub()
@@ -173,7 +173,7 @@ Public Class LookupListsTests
     End Sub
 
     <Fact>
-    Public Sub J2_Maintenance_ButtonsAndDoubleClickCallTheHostsOverridesWithTheRowsCode()
+    Public Sub Maintenance_ButtonsAndDoubleClickCallTheHostsOverridesWithTheRowsCode()
         Dim f = Shown(New Mantenimiento(dm))
         Assert.True(Ctl(Of Control)(f, "GRUPOBOTON").Visible)
         Click(f, "btnNuevo")
@@ -188,7 +188,7 @@ Public Class LookupListsTests
     End Sub
 
     <Fact>
-    Public Sub J17_FirstLoadStoresTheLayout_SavedLayoutAndSizeComeBack()
+    Public Sub FirstLoadStoresTheLayout_SavedLayoutAndSizeComeBack()
         Dim cs = TestDb.ConnectionString(db)
         Dim table As DataTable
         dm.OpenConnection()

@@ -1,14 +1,14 @@
 Imports NPOI.HSSF.UserModel
 Imports WeltaRex
 
-''' <summary>J16 (stored report viewer), J18 (exports to Excel), J19 (clsTools).</summary>
+''' <summary>The stored report viewer, the exports to Excel and clsTools.</summary>
 Public Class ReportsExcelTests
 
     Private Shared Function TempFile(ByVal ext As String) As String
         Return Path.Combine(Path.GetTempPath(), "wrx-" & Guid.NewGuid().ToString("N") & ext)
     End Function
 
-    ' ---- J16: FormZalmetecViewReport ----
+    ' ---- FormZalmetecViewReport ----
 
     ''' <summary>A database with report 7 (two parameters, read from the entity's CODCLI and ANYO) and report 8 (none counted).</summary>
     Private Shared Function ReportDb() As String
@@ -94,7 +94,7 @@ Public Class ReportsExcelTests
         End Using
     End Sub
 
-    ' ---- J18: clsDataManager.DatasetToExcel ----
+    ' ---- clsDataManager.DatasetToExcel ----
 
     <Fact>
     Public Sub DatasetToExcel_WritesHeaderAndRowsToXls()
@@ -125,7 +125,7 @@ Public Class ReportsExcelTests
         IO.File.Delete(file)
     End Sub
 
-    ' ---- J18: clsExcel.createExcelFromGrid ----
+    ' ---- clsExcel.createExcelFromGrid ----
 
     ''' <summary>Answers Mono's save dialog with the given file (typed as the file name, then Save) and a question with No.</summary>
     Private Shared Function SaveAsThenNo(ByVal file As String) As Action(Of Windows.Forms.Form)
@@ -172,7 +172,7 @@ Public Class ReportsExcelTests
         End Try
     End Sub
 
-    ' ---- J19: clsTools (its file helpers' own test is in ToolsTests) ----
+    ' ---- clsTools (its file helpers' own test is in ToolsTests) ----
 
     <Fact>
     Public Sub FileHelpers_AFailureIsShownAndTheCallerCarriesOn()

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports WeltaRex
 
 ''' <summary>
-''' J12 settings editor, J5 date-range controls, J6 small dialogs. The date literals in these
+''' The settings editor, the date-range controls and the small dialogs. The date literals in these
 ''' files are day-first, so every test runs under the host's culture, es-ES.
 ''' </summary>
 Public Class SettingsAndDatesTests
@@ -22,7 +22,7 @@ Public Class SettingsAndDatesTests
         Threading.Thread.CurrentThread.CurrentUICulture = uiCulture
     End Sub
 
-    ' ---- J5: date-range controls ----
+    ' ---- Date-range controls ----
 
     ''' <summary>Shows control c on a form, as a host does, so that its Load runs.</summary>
     Private Shared Function Hosted(ByVal c As Control) As Form
@@ -171,7 +171,7 @@ Public Class SettingsAndDatesTests
         Next
     End Sub
 
-    ' ---- J12: settings editor ----
+    ' ---- Settings editor ----
 
     ''' <summary>Answers the configurator login with the credentials typed here.</summary>
     Private Shared Sub LogIn(ByVal f As Form, ByVal user As String, ByVal pass As String)
@@ -298,7 +298,7 @@ Public Class SettingsAndDatesTests
         End Try
     End Sub
 
-    ' ---- J6: small dialogs ----
+    ' ---- Small dialogs ----
 
     ''' <summary>Shows dialog d modally, as callers do; the user's part is done by answer.</summary>
     Private Shared Sub Answer(ByVal d As Form, ByVal answer As Action)

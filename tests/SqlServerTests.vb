@@ -1,7 +1,7 @@
 Imports Zalmetec
 
 ''' <summary>
-''' The rules of clsDataManager that a host calls and no job test reaches: the DCount, DMax and DLookUp
+''' The rules of clsDataManager that a host calls and no other test reaches: the DCount, DMax and DLookUp
 ''' helpers, commands joining a transaction, and the identity an adapter's save reports.
 ''' </summary>
 Public Class SqlServerTests

@@ -1,6 +1,6 @@
 Imports WeltaRex
 
-''' <summary>J19: clsTools' code formatting and file helpers.</summary>
+''' <summary>clsTools' code formatting and file helpers.</summary>
 Public Class ToolsTests
 
     <Fact>

@@ -47,11 +47,11 @@ Public Module Program
                 Dim f As New FormErrorEstandar(sqlConn, ex, If(a.Length > 1, a(1), ""))
                 f.ShowDialog()
             Case "errormail"
-                ' J11: the error mail without a window, through Chilkat; its licence check refuses here.
+                ' The error mail without a window, through Chilkat; its licence check refuses here.
                 Dim r As String = New clsTools().EnviaErrorToZalmetec(If(a.Length > 0, a(0), "Sample error"), "Demo S.L.", "127.0.0.1", False, "", "", "errores@demo.test", "soporte@demo.test")
                 Console.WriteLine("EnviaErrorToZalmetec: " & If(r = "", "sent", r))
             Case "grid", "griddev"
-                ' J3/J4: a form hosting the configurable grid (Xceed, or its DevExpress port): Initialize, then doSearch
+                ' A form hosting the configurable grid (Xceed, or its DevExpress port): Initialize, then doSearch
                 ' with the header fields. The Xceed one also lets rows be dragged out, checks option SERVIR and opens the column editor.
                 Dim code = If(a.Length > 0, a(0), "PEDIDOS")
                 Dim dm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
@@ -97,11 +97,11 @@ Public Module Program
                     Console.WriteLine("total " & t.CODE & " = " & t.VALUE)
                 Next
             Case "mantenimiento"
-                ' J2: the maintenance screen a host builds by subclassing FormZalmetecSelecciona (below).
+                ' The maintenance screen a host builds by subclassing FormZalmetecSelecciona (below).
                 Dim f As New MantenimientoForm(If(a.Length > 0, a(0), "CLIENTES"), New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient), usuario)
                 f.ShowDialog()
             Case "seleccion", "seleccionde"
-                ' Lookup lists (J1): seleccion <screen> [par] (FormSeleccion), seleccionde <screen> [multi] (FormSeleccionDE).
+                ' Lookup lists: seleccion <screen> [par] (FormSeleccion), seleccionde <screen> [multi] (FormSeleccionDE).
                 Dim lookupDm As New clsDataManager(sqlConn, clsDataManager.providerType.SqlClient)
                 Dim screen As String = If(a.Length > 0, a(0), "CLIENTES")
                 Dim f As Form
@@ -116,20 +116,20 @@ Public Module Program
                     Console.WriteLine("ObjRetorno: " & v)
                 Next
             Case "report"
-                ' J16: a stored report; the entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
+                ' A stored report; the entity whose properties the report's parameter rows name (CODCLI, ANYO); "print" prints at once.
                 Dim cliente = New With {.CODCLI = "C001", .ANYO = 2024}
                 Dim f As New FormZalmetecViewReport(sqlConn, If(a.Length > 0, CInt(a(0)), 1), cliente, a.Length > 1 AndAlso a(1) = "print")
                 f.ShowDialog()
                 Console.WriteLine("closed: " & f.Text)
             Case "excel"
-                ' J18: a query's rows to an .xls file.
+                ' A query's rows to an .xls file.
                 Dim file As String = If(a.Length > 0, a(0), Path.Combine(Path.GetTempPath(), "clientes.xls"))
                 Dim dm = NewDataManager()
                 dm.DatasetToExcel(dm.ExecuteQueryDS("SELECT CODCLI, NOMCLI, POBLACION, FECHAALTA FROM CLIENTES ORDER BY CODCLI"), file, False)
                 dm.CloseConnection()
                 Console.WriteLine("written: " & file)
             Case "vinculos"
-                ' J7: the linked-documents control on a host form, set to a customer (C001 by default).
+                ' The linked-documents control on a host form, set to a customer (C001 by default).
                 Dim f As New Form With {.Text = "Vinculos", .ClientSize = New Drawing.Size(720, 485)}
                 Dim c As New grZalmetecGestionVinculos With {.Dock = DockStyle.Fill}
                 f.Controls.Add(c)
@@ -137,11 +137,11 @@ Public Module Program
                 f.ShowDialog()
                 Console.WriteLine("folder: " & c.raiz)
             Case "vinculosv1"
-                ' J7, J8: the documents linked to a customer (first argument, C001 by default).
+                ' The documents linked to a customer (first argument, C001 by default).
                 Dim f As New FormZalmetecGestionVinculosV1DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, "", usuario)
                 f.ShowDialog()
             Case "vinculosv3"
-                ' J7, J9: the same with the host's VINCULOS rows and the portal flag.
+                ' The same with the host's VINCULOS rows and the portal flag.
                 Dim f As New FormZalmetecGestionVinculosV3DEV("CLIENTES", If(a.Length > 0, a(0), "C001"), sqlConn, usuario)
                 f.ShowDialog()
             Case "licencias", "conexiones"
@@ -165,7 +165,7 @@ Public Module Program
                 If args(0).ToLowerInvariant() = "licencias" Then f = New FormLicRegistra(dm, lic) Else f = New FormLicConexiones(dm, lic)
                 f.ShowDialog()
                 Console.WriteLine("closed")
-            ' J5, J6, J12: date-range controls, small dialogs, settings editor
+            ' Date-range controls, small dialogs, settings editor
             Case "fechas"
                 Dim de As New Zalmetec_FechaDE(), lite As New Zalmetec_FechaDE_Lite(), ldx As New Zalmetec_Fecha_Lite_DevExpress()
                 Dim f As New Form With {.Text = "Fechas", .AutoSize = True}
