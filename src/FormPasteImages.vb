@@ -97,19 +97,19 @@ Public Class FormPasteImages
                 ' Single quotes in the key are doubled so the value stays one SQL string literal.
                 Dim cadsql As String = "SELECT " & carpeta & " from " & tablasc.ZALMETEC_MANTENIMIENTO & " where " & tablasc.ZALMETEC_CAMPOCLAVEMANT + "='" & Replace(ValorClave, "'", "''") & "'"
 				Dim dtnom As DataSet
-				Dim carpetaftp As String
+				Dim carpetaregistro As String
 				Try
 					dtnom = ExecuteSql(getDC(), cadsql)
 					' Takes the first row of the first table. A missing row throws here, and the
 					' Exit Sub then leaves raiz unchanged.
-					carpetaftp = dtnom.Tables(0).Rows(0).Item(carpeta).ToString.Trim
+					carpetaregistro = dtnom.Tables(0).Rows(0).Item(carpeta).ToString.Trim
 				Catch ex As Exception
                     MsgBox("Error en consulta de directorio raiz, algun elemento de la configuración es erroneo." + vbCrLf + cadsql)
                     Exit Sub
                 End Try
 
 
-                rdlocal = rdlocal + carpetaftp
+                rdlocal = rdlocal + carpetaregistro
 
 			Else
 				If Not raiznueva Then
@@ -168,23 +168,23 @@ Public Class FormPasteImages
                     If raiz Is Nothing Then Exit Sub
 
                     Dim ficheroIn As New ZALMETEC_VINCULDET
-                    Dim maxid = 0
+                    Dim newid = 0
                     ' The next id is the current maximum plus one, or 1 when the table is empty or
                     ' the maximum is 0. For example, a maximum of 41 gives 42.
                     If (getDC.ZALMETEC_VINCULDET.Select(Function(cc) cc).Count > 0) Then
-                        Dim maxi As Integer = getDC.ZALMETEC_VINCULDET.Select(Function(cc) cc.ZALMETEC_ID).Max()
-                        If (maxi = 0) Then
-                            maxid = "1"
+                        Dim maxid As Integer = getDC.ZALMETEC_VINCULDET.Select(Function(cc) cc.ZALMETEC_ID).Max()
+                        If (maxid = 0) Then
+                            newid = 1
                         Else
-                            maxid = (maxi + 1).ToString.Trim
+                            newid = maxid + 1
                         End If
                     Else
-                        maxid = "1"
+                        newid = 1
 
                     End If
 
 
-                    ficheroIn.ZALMETEC_ID = maxid
+                    ficheroIn.ZALMETEC_ID = newid
                     ficheroIn.ZALMETEC_CLAVE = ValorClave
                     ficheroIn.ZALMETEC_DESCRIPCION = txtDescripcion.Text
                     ficheroIn.ZALMETEC_MANTENIMIENTO = pantalla

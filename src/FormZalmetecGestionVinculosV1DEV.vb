@@ -207,8 +207,8 @@ Public Class FormZalmetecGestionVinculosV1DEV
                 If Not String.IsNullOrEmpty(r.ZALMETEC_TIPOARCHIVO) Then
                     ' The link's type name is resolved to its code for this screen only. A code of
                     ' "WEB" means the stored value is an address, not a file path.
-                    Dim archivo As String = (From c In getDC().ZALMETEC_VINCULTIP Where c.ZALMETEC_MANTENIMIENTO = pantalla And c.ZALMETEC_TIPOARCHIVO = r.ZALMETEC_TIPOARCHIVO Select c.ZALMETEC_CODTIPO).FirstOrDefault()
-                    If archivo = "WEB" Then
+                    Dim codtipo As String = (From c In getDC().ZALMETEC_VINCULTIP Where c.ZALMETEC_MANTENIMIENTO = pantalla And c.ZALMETEC_TIPOARCHIVO = r.ZALMETEC_TIPOARCHIVO Select c.ZALMETEC_CODTIPO).FirstOrDefault()
+                    If codtipo = "WEB" Then
                         Try
                             Process.Start("iexplore.exe", r.ZALMETEC_NOMBREARCHIVO)
                         Catch ex As Exception

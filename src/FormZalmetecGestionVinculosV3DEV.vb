@@ -386,8 +386,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
                     Dim tbl = getDC.ZALMETEC_VINCULDET
                     ' The app's own links are changed through the shared context by ID. ERP links
                     ' go through plain SQL instead.
-                    Dim devinc = (From da In tbl Where da.ZALMETEC_ID = obj.ZALMETEC_ID).First
-                    devinc.ZALMETEC_ONLINE = "T"
+                    Dim vinculodet = (From da In tbl Where da.ZALMETEC_ID = obj.ZALMETEC_ID).First
+                    vinculodet.ZALMETEC_ONLINE = "T"
                     getDC.SaveChanges()
                     reload()
                 End If
@@ -410,8 +410,8 @@ Public Class FormZalmetecGestionVinculosV3DEV
                     reload()
                 Else
                     Dim tbl = getDC.ZALMETEC_VINCULDET
-                    Dim devinc = (From da In tbl Where da.ZALMETEC_ID = obj.ZALMETEC_ID).First
-                    devinc.ZALMETEC_ONLINE = "F"
+                    Dim vinculodet = (From da In tbl Where da.ZALMETEC_ID = obj.ZALMETEC_ID).First
+                    vinculodet.ZALMETEC_ONLINE = "F"
                     getDC.SaveChanges()
                     reload()
                 End If

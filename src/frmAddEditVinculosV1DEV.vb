@@ -15,7 +15,7 @@ Public Class frmAddEditVinculosV1DEV
     Dim usuario As String
     Dim inload As Boolean = False
 
-    Private Filenamer As String = Nothing
+    Private Filename As String = Nothing
 
     Public Sub New(ByVal m_pantalla As String, ByVal m_id As Integer?, ByVal M_pathCompleto As String, ByVal m_valorclave As String, ByVal m_usuario As String, ByVal m_conexion As String, Optional ByVal _filename As String = Nothing)
 
@@ -34,7 +34,7 @@ Public Class frmAddEditVinculosV1DEV
         ValorClave = m_valorclave
         usuario = m_usuario
         conect = m_conexion
-        Filenamer = _filename
+        Filename = _filename
 
     End Sub
     Private Sub frmAddEditVinculosV1DEV_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -60,8 +60,8 @@ Public Class frmAddEditVinculosV1DEV
             PreparaRaiz()
             ' A file name passed to the constructor replaces any stored one, and the type comes
             ' from the S3I_VINCULTIP entry.
-            If Not String.IsNullOrEmpty(Filenamer) Then
-                txtArchivo.Text = Filenamer
+            If Not String.IsNullOrEmpty(Filename) Then
+                txtArchivo.Text = Filename
                 Dim rs = (From ti In getDC.ZALMETEC_CONFIG Where ti.ZALMETEC_IDCONFIG = "S3I_VINCULTIP" Select ti).FirstOrDefault
                 If rs Is Nothing Then
                     XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, "No esta configurado el Zalmetec_config 'S3I_VINCULTIP'.", "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -80,14 +80,14 @@ Public Class frmAddEditVinculosV1DEV
     End Sub
     Private Sub PreparaRaiz()
         Try
-            Dim mantenimiento As String = ""
+            Dim carpetaraiz As String = ""
             Dim vinculcab = (From a In getDC.ZALMETEC_VINCULCAB Where a.ZALMETEC_MANTENIMIENTO = Me.pantalla Select a).First
             Dim rutaraiz As String = vinculcab.ZALMETEC_RUTA
             If PathCompleto.Length = 0 Then
                 ' The last path segment names the column that holds the record's folder, e.g.
                 ' "C:\Docs\@@CARPETA" gives base "C:\Docs\" and column "CARPETA".
                 Dim campoctrl As String = rutaraiz.Substring(rutaraiz.LastIndexOf("\") + 1)
-                mantenimiento = rutaraiz.Replace(campoctrl, "").Trim
+                carpetaraiz = rutaraiz.Replace(campoctrl, "").Trim
                 campoctrl = campoctrl.Replace("@@", "").Trim
                 ' Quotes in the key are doubled so the value stays one SQL string literal.
                 Dim consulta As String = "SELECT " & campoctrl & " from " & vinculcab.ZALMETEC_MANTENIMIENTO & " where " & vinculcab.ZALMETEC_CAMPOCLAVEMANT & "='" & If(Me.ValorClave, "").Replace("'", "''") & "'"
@@ -100,24 +100,24 @@ Public Class frmAddEditVinculosV1DEV
                     MsgBox("Error en consulta de directorio raiz, algun elemento de la configuración es erroneo." + vbNewLine + consulta)
                     Exit Sub
                 End Try
-                mantenimiento = mantenimiento & carp
+                carpetaraiz = carpetaraiz & carp
             Else
                 If raiznueva = False Then
                     ' A path that does not contain the root is appended to it, e.g. root "C:\Docs"
                     ' and "\Cli\7" give "C:\Docs\Cli\7".
                     If PathCompleto.Contains(rutaraiz) = False Then
-                        mantenimiento = rutaraiz & PathCompleto
+                        carpetaraiz = rutaraiz & PathCompleto
                     Else
-                        mantenimiento = PathCompleto
+                        carpetaraiz = PathCompleto
                     End If
                 Else
-                    mantenimiento = PathCompleto
+                    carpetaraiz = PathCompleto
                 End If
             End If
             ' raiz is set only after the folder is created; an earlier failure or the Exit Sub
             ' above leaves its previous value.
-            tools.files_CreaCarpeta(mantenimiento)
-            raiz = mantenimiento
+            tools.files_CreaCarpeta(carpetaraiz)
+            raiz = carpetaraiz
         Catch ex As Exception
             XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, ex.Message, "Atencion", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -127,16 +127,16 @@ Public Class frmAddEditVinculosV1DEV
     ''' connection was not already open, and that connection is closed again afterwards.
     ''' </summary>
     Public Function ExecuteSql(ByVal c As System.Data.Entity.Core.Objects.ObjectContext, ByVal sql As String) As DataSet
-        Dim x As EntityConnection = c.Connection
-        Dim y As SqlClient.SqlConnection = x.StoreConnection
+        Dim ec As EntityConnection = c.Connection
+        Dim sc As SqlClient.SqlConnection = ec.StoreConnection
 
-        Dim vConexionAbierta As ConnectionState = y.State
+        Dim vConexionAbierta As ConnectionState = sc.State
         Try
             If vConexionAbierta <> ConnectionState.Open Then
                 'Se abre la conexión
-                y.Open()
+                sc.Open()
                 'Se prepara el comando para SqlServer
-                Dim comm As SqlClient.SqlCommand = y.CreateCommand
+                Dim comm As SqlClient.SqlCommand = sc.CreateCommand
                 'Se prepara el comando a ejecutar
                 comm.CommandText = sql
                 'Se ejecuta el comando
@@ -151,7 +151,7 @@ Public Class frmAddEditVinculosV1DEV
             'Dependiendo de si la conexión estaba ya abierta... 
             If vConexionAbierta <> ConnectionState.Open Then
                 'La conexión se cierra o no
-                y.Close()
+                sc.Close()
             End If
         End Try
         Return Nothing
@@ -239,14 +239,14 @@ Public Class frmAddEditVinculosV1DEV
                     ' A new ID is the highest existing ZALMETEC_ID plus one, e.g. a maximum of 41
                     ' gives 42; an empty table or a maximum of 0 gives 1.
                     If (From cc In getDC.ZALMETEC_VINCULDET).Count > 0 Then
-                        Dim idactual As Integer = (From cc In getDC.ZALMETEC_VINCULDET Select cc.ZALMETEC_ID).Max
-                        If idactual = 0 Then
-                            nuevocod = "1"
+                        Dim maxid As Integer = (From cc In getDC.ZALMETEC_VINCULDET Select cc.ZALMETEC_ID).Max
+                        If maxid = 0 Then
+                            nuevocod = 1
                         Else
-                            nuevocod = (idactual + 1).ToString.Trim
+                            nuevocod = maxid + 1
                         End If
                     Else
-                        nuevocod = "1"
+                        nuevocod = 1
                     End If
                     ult.ZALMETEC_ID = nuevocod
                     ult.ZALMETEC_CLAVE = ValorClave
@@ -274,14 +274,14 @@ Public Class frmAddEditVinculosV1DEV
                     Dim ult As New ZALMETEC_VINCULDET
                     Dim nuevocod As Integer = 0
                     If (From cc In getDC.ZALMETEC_VINCULDET).Count > 0 Then
-                        Dim idactual As Integer = (From cc In getDC.ZALMETEC_VINCULDET Select cc.ZALMETEC_ID).Max
-                        If idactual = 0 Then
-                            nuevocod = "1"
+                        Dim maxid As Integer = (From cc In getDC.ZALMETEC_VINCULDET Select cc.ZALMETEC_ID).Max
+                        If maxid = 0 Then
+                            nuevocod = 1
                         Else
-                            nuevocod = (idactual + 1).ToString.Trim
+                            nuevocod = maxid + 1
                         End If
                     Else
-                        nuevocod = "1"
+                        nuevocod = 1
                     End If
                     ult.ZALMETEC_ID = nuevocod
                     ult.ZALMETEC_CLAVE = ValorClave

@@ -140,14 +140,12 @@ Public Class frmAddEditVinculosV3DEV
                     If (From cc In getDC.ZALMETEC_VINCULDET).Count > 0 Then
                         Dim maxid As Integer = (From cc In getDC.ZALMETEC_VINCULDET).Max(Function(cc) cc.ZALMETEC_ID)
                         If maxid = 0 Then
-                            newid = CInt("1")
+                            newid = 1
                         Else
-                            ' The trimmed string is turned back into an Integer by implicit
-                            ' conversion when it is assigned to newid.
-                            newid = (maxid + 1).ToString.Trim
+                            newid = maxid + 1
                         End If
                     Else
-                        newid = CInt("1")
+                        newid = 1
                     End If
 
                     vi.ZALMETEC_ID = newid

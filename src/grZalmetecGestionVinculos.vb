@@ -51,7 +51,7 @@ Public Class grZalmetecGestionVinculos
         PathCompleto = prutamostrar
         usuario = puser
         ' Columns and grouping must exist before configuragrid fills rows by field name.
-        initializeGridConductores()
+        initializeGridVinculos()
         configuragrid()
         Me.Text = TextoVent
         PANEL.Visible = False
@@ -71,7 +71,7 @@ Public Class grZalmetecGestionVinculos
 
 
 
-    Private Sub initializeGridConductores()
+    Private Sub initializeGridVinculos()
         GRIDCABE.BeginInit()
 
         Dim columna As Xceed.Grid.Column = New Xceed.Grid.Column("ZALMETEC_ID", GetType(Integer))
@@ -141,29 +141,29 @@ Public Class grZalmetecGestionVinculos
             Dim rgdatos As DataSet = ExecuteSql(getDC(), sql)
             For Each dr As DataRow In rgdatos.Tables(0).Rows
                 Dim fila As Xceed.Grid.DataRow = GRIDCABE.DataRows.AddNew()
-                CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_ID").Value = dr(0)
-                CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_NOMBREARCHIVO").Value = dr(1)
-                CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_TIPOARCHIVO").Value = dr(2)
-                CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_DESCRIPCION").Value = dr(3)
+                fila.Cells("ZALMETEC_ID").Value = dr(0)
+                fila.Cells("ZALMETEC_NOMBREARCHIVO").Value = dr(1)
+                fila.Cells("ZALMETEC_TIPOARCHIVO").Value = dr(2)
+                fila.Cells("ZALMETEC_DESCRIPCION").Value = dr(3)
                 Try
-                    CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_USER").Value = dr(4)
+                    fila.Cells("ZALMETEC_USER").Value = dr(4)
                 Catch ex As Exception
-                    CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_USER").Value = ""
+                    fila.Cells("ZALMETEC_USER").Value = ""
                 End Try
                 ' A NULL or non-date value leaves the date cell empty instead of stopping the
                 ' load.
                 Try
-                    CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_FECHAALTA").Value = CDate(dr(5))
+                    fila.Cells("ZALMETEC_FECHAALTA").Value = CDate(dr(5))
                 Catch ex As Exception
-                    CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_FECHAALTA").Value = Nothing
+                    fila.Cells("ZALMETEC_FECHAALTA").Value = Nothing
                 End Try
 
-                CType(fila, Xceed.Grid.CellRow).EndEdit()
+                fila.EndEdit()
             Next
             ' Handlers are attached after all rows exist so that every cell, whichever column,
             ' raises Doble_Click.
             For Each fila As Xceed.Grid.DataRow In GRIDCABE.DataRows
-                For Each celda As Xceed.Grid.Cell In CType(fila, Xceed.Grid.CellRow).Cells
+                For Each celda As Xceed.Grid.Cell In fila.Cells
                     AddHandler celda.DoubleClick, AddressOf Doble_Click
                 Next
             Next
@@ -259,12 +259,12 @@ Public Class grZalmetecGestionVinculos
         If (From cc In getDC.ZALMETEC_VINCULDET).Count > 0 Then
             Dim valormax As Integer = (From cc In getDC.ZALMETEC_VINCULDET Select cc.ZALMETEC_ID).Max
             If valormax = 0 Then
-                newid = "1"
+                newid = 1
             Else
-                newid = CInt((valormax + 1).ToString.Trim)
+                newid = valormax + 1
             End If
         Else
-            newid = "1"
+            newid = 1
         End If
         elem.ZALMETEC_ID = newid
         elem.ZALMETEC_CLAVE = valorclave
@@ -330,7 +330,7 @@ Public Class grZalmetecGestionVinculos
                 End With
                 ' Must be set before the row lookup and before BTGRABA, which uses it to tell edit
                 ' from insert.
-                idactual = CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_ID").Value
+                idactual = fila.Cells("ZALMETEC_ID").Value
                 Dim lin As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULDET = (From da In getDC.ZALMETEC_VINCULDET Where da.ZALMETEC_ID = idactual).First
                 CBTIPO.SelectedValue = lin.ZALMETEC_TIPOARCHIVO
                 TBDESCRIP.TextBoxArea.Text = lin.ZALMETEC_DESCRIPCION
@@ -356,8 +356,8 @@ Public Class grZalmetecGestionVinculos
         If GRIDCABE.SelectedRows.Count = 0 Then Exit Sub
         Dim fila As Xceed.Grid.DataRow = CType(GRIDCABE.SelectedRows(0), Xceed.Grid.DataRow)
         If MessageBox.Show("Esta seguro?", "Eliminación de Vínculos", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-            Dim db As Integer = CType(fila, Xceed.Grid.CellRow).Cells("ZALMETEC_ID").Value
-            Dim f As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULDET = (From apo In getDC.ZALMETEC_VINCULDET Where apo.ZALMETEC_ID = db Select apo).First
+            Dim idborrar As Integer = fila.Cells("ZALMETEC_ID").Value
+            Dim f As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULDET = (From apo In getDC.ZALMETEC_VINCULDET Where apo.ZALMETEC_ID = idborrar Select apo).First
             ' Only the database row is removed; the file stays in the folder.
             getDC.DeleteObject(f)
             getDC.SaveChanges()
@@ -375,20 +375,20 @@ Public Class grZalmetecGestionVinculos
         tools.files_CreaCarpeta(raizcompleta)
         ' The file keeps its name and only the folder changes. For example, "C:\tmp\a.pdf" with
         ' raiz "C:\Docs\7" and subfolder "FACT" gives "C:\Docs\7\FACT\a.pdf".
-        Dim archivoorigen As String = raizcompleta + file.Substring(file.LastIndexOfAny({"\"c, "/"c}) + 1)
+        Dim archivodestino As String = raizcompleta + file.Substring(file.LastIndexOfAny({"\"c, "/"c}) + 1)
         If pmove Then
             ' If the user declines to overwrite, nothing is moved. The returned path still names
             ' the file already in the destination, and that path is what gets stored.
-            If tools.files_ExisteArchivo(archivoorigen) Then
+            If tools.files_ExisteArchivo(archivodestino) Then
                 If MessageBox.Show("Este archivo ya existe en la carpeta destino. Desea sobrescribirlo?", _
                                "Mover Archivo", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
-                    tools.files_MueveArchivo(file, archivoorigen, True)
+                    tools.files_MueveArchivo(file, archivodestino, True)
                 End If
             Else
-                tools.files_MueveArchivo(file, archivoorigen, False)
+                tools.files_MueveArchivo(file, archivodestino, False)
             End If
         End If
-        Return archivoorigen
+        Return archivodestino
     End Function
 
     Public Function getSubCarpetaFromTipo(ByVal ptipo As String) As String
@@ -396,17 +396,17 @@ Public Class grZalmetecGestionVinculos
     End Function
 
     Public Sub PreparaRaiz(ByVal pcreate As Boolean)
-        Dim roo As String = ""
-        Dim datosrai As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULCAB = (From a In getDC.ZALMETEC_VINCULCAB Where a.ZALMETEC_MANTENIMIENTO = pantalla Select a).First()
-        Dim roock As String = datosrai.ZALMETEC_RUTA
+        Dim carpetaraiz As String = ""
+        Dim vinculcab As WeltaRex.v10ZalmetecModel.ZALMETEC_VINCULCAB = (From a In getDC.ZALMETEC_VINCULCAB Where a.ZALMETEC_MANTENIMIENTO = pantalla Select a).First()
+        Dim rutaraiz As String = vinculcab.ZALMETEC_RUTA
         If PathCompleto.Length = 0 Then
             ' The last path segment names a column of the record's table, optionally wrapped in
-            ' "@@". For example, "C:\Docs\@@CARPETA@@" gives roo "C:\Docs\" and column "CARPETA".
-            Dim datos As String = roock.Substring(roock.LastIndexOf("\") + 1)
-            roo = roock.Replace(datos, "").Trim
+            ' "@@". For example, "C:\Docs\@@CARPETA@@" gives carpetaraiz "C:\Docs\" and column "CARPETA".
+            Dim datos As String = rutaraiz.Substring(rutaraiz.LastIndexOf("\") + 1)
+            carpetaraiz = rutaraiz.Replace(datos, "").Trim
             datos = datos.Replace("@@", "").Trim
             ' buscamos el directorio específico en la tabla BBDD
-            Dim sql As String = "SELECT " & datos & " from " & datosrai.ZALMETEC_MANTENIMIENTO & " where " & datosrai.ZALMETEC_CAMPOCLAVEMANT & "='" & Replace(valorclave, "'", "''") & "'"
+            Dim sql As String = "SELECT " & datos & " from " & vinculcab.ZALMETEC_MANTENIMIENTO & " where " & vinculcab.ZALMETEC_CAMPOCLAVEMANT & "='" & Replace(valorclave, "'", "''") & "'"
             Dim resu As String
             Try
                 Dim rgdatos As DataSet = ExecuteSql(getDC(), sql)
@@ -417,19 +417,19 @@ Public Class grZalmetecGestionVinculos
                 ' nothing because Directory.Exists fails.
                 Exit Sub
             End Try
-            roo = roo & resu
+            carpetaraiz = carpetaraiz & resu
         Else
             ' A PathCompleto that already holds the configured root is used as is. Otherwise the
             ' root is prepended with no separator, so "C:\Docs\" plus "Cli\7" gives
             ' "C:\Docs\Cli\7".
-            If Not PathCompleto.Contains(roock) Then
-                roo = roock & PathCompleto
+            If Not PathCompleto.Contains(rutaraiz) Then
+                carpetaraiz = rutaraiz & PathCompleto
             Else
-                roo = PathCompleto
+                carpetaraiz = PathCompleto
             End If
         End If
-        If pcreate Then tools.files_CreaCarpeta(roo)
-        raiz = roo
+        If pcreate Then tools.files_CreaCarpeta(carpetaraiz)
+        raiz = carpetaraiz
     End Sub
 
     Private Sub BTREFRESH_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTREFRESH.Click
