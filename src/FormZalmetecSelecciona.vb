@@ -140,8 +140,8 @@ Public MustInherit Class FormZalmetecSelecciona
         Else
             Me.Text = TextoVent
         End If
-        ' 1 is modos.Mantenimiento, the only mode that shows the add, edit and delete buttons.
-        If modo = 1 Then
+        ' modos.Mantenimiento is the only mode that shows the add, edit and delete buttons.
+        If modo = modos.Mantenimiento Then
             Me.GRUPOBOTON.Visible = True
         Else
             Me.GRUPOBOTON.Visible = False
@@ -167,9 +167,8 @@ Public MustInherit Class FormZalmetecSelecciona
             ' The caption shows the opposite of the footer's current state.
             Dim listas As New DXMenuItem(CType(IIf(GridView1.OptionsView.ShowFooter = False, "Mostrar pie", "Quitar pie"), String), AddressOf ItemClick)
             listas.BeginGroup = True
-            ' If e.Menu is Nothing or not a DXSubMenuItem, the exception is swallowed and no item
-            ' is added.
-            CType(e.Menu, DevExpress.Utils.Menu.DXSubMenuItem).Items.Add(listas)
+            ' If e.Menu is Nothing, the exception is swallowed and no item is added.
+            e.Menu.Items.Add(listas)
         Catch ex As Exception
 
         End Try
@@ -204,7 +203,7 @@ Public MustInherit Class FormZalmetecSelecciona
             'Recuperamos la configuracion de la ventana:
             For Each objcol As DevExpress.XtraGrid.Columns.GridColumn In GridView1.Columns
 
-                nomcam = objcol.Name.ToString()
+                nomcam = objcol.Name
                 ' Grid columns are named "col" plus the field name, so the first three characters
                 ' are dropped, e.g. "colCODIGO" becomes "CODIGO".
                 nomcam = nomcam.Remove(0, 3)
@@ -491,27 +490,27 @@ Public MustInherit Class FormZalmetecSelecciona
             memstream.Position = 0
             Dim sr As StreamReader = New StreamReader(memstream)
 
-            Dim mystr As String
-            mystr = sr.ReadToEnd()
+            Dim configstr As String
+            configstr = sr.ReadToEnd()
             ' Quotes are doubled here for the SQL literal below. The string is not passed through
             ' SqlTexto again.
-            mystr = mystr.Replace("'", "''")
-            If mystr.IndexOf("MRU") > 0 Then
-                posfila = mystr.IndexOf("<property name=""MRUFilters"">")
-                posfila2 = mystr.IndexOf("</property>", posfila)
+            configstr = configstr.Replace("'", "''")
+            If configstr.IndexOf("MRU") > 0 Then
+                posfila = configstr.IndexOf("<property name=""MRUFilters"">")
+                posfila2 = configstr.IndexOf("</property>", posfila)
                 ' 11 is the length of "</property>", so the closing tag goes too. For example,
                 ' with posfila 100 and posfila2 140, 51 characters are removed.
-                mystr = mystr.Remove(posfila, posfila2 - posfila + 11)
+                configstr = configstr.Remove(posfila, posfila2 - posfila + 11)
             End If
             ' Drops a non-empty search text from the stored layout so it is not restored on the
             ' next open. The self-closing empty form is left as is.
-            If mystr.IndexOf("FindFilterText") > 0 And mystr.IndexOf("<property name=""FindFilterText"" />") < 0 Then
-                posfila = mystr.IndexOf("<property name=""FindFilterText"">")
-                posfila2 = mystr.IndexOf("</property>", posfila)
-                mystr = mystr.Remove(posfila, posfila2 - posfila + 11)
+            If configstr.IndexOf("FindFilterText") > 0 And configstr.IndexOf("<property name=""FindFilterText"" />") < 0 Then
+                posfila = configstr.IndexOf("<property name=""FindFilterText"">")
+                posfila2 = configstr.IndexOf("</property>", posfila)
+                configstr = configstr.Remove(posfila, posfila2 - posfila + 11)
             End If
 
-            apendm.ExecuteScalarQuery("update zalmetec_vistasconfig set zalmetec_winalto=" & Me.Height.ToString & ", zalmetec_winancho=" & Me.Width.ToString & ", ZALMETEC_STREAMCONFIG='" & mystr & "' where ZALMETEC_CODPAN='" & SqlTexto(pantalla) & "' and zalmetec_user='" & SqlTexto(user) & "'", False)
+            apendm.ExecuteScalarQuery("update zalmetec_vistasconfig set zalmetec_winalto=" & Me.Height.ToString & ", zalmetec_winancho=" & Me.Width.ToString & ", ZALMETEC_STREAMCONFIG='" & configstr & "' where ZALMETEC_CODPAN='" & SqlTexto(pantalla) & "' and zalmetec_user='" & SqlTexto(user) & "'", False)
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally

@@ -129,7 +129,7 @@ Public Class FormZalmetecSeleccionaDEV
 
         ' configuraGrid sets RowSelect. This later step turns it into checkbox selection with a
         ' header checkbox.
-        If modo = 2 Then
+        If modo = modos.MultiSeleccion Then
             Me.GridView1.OptionsSelection.MultiSelect = True
             Me.GridView1.OptionsSelection.MultiSelectMode = DevExpress.XtraGrid.Views.Grid.GridMultiSelectMode.CheckBoxRowSelect
             Me.GridView1.OptionsSelection.ShowCheckBoxSelectorInColumnHeader = DevExpress.Utils.DefaultBoolean.True
@@ -151,7 +151,7 @@ Public Class FormZalmetecSeleccionaDEV
 
             Dim item As New DevExpress.Utils.Menu.DXMenuItem(IIf(Not GridView1.OptionsView.ShowFooter, "Mostrar pie", "Quitar pie"), New EventHandler(AddressOf ItemClick))
             item.BeginGroup = True
-            DirectCast(e.Menu, DevExpress.Utils.Menu.DXSubMenuItem).Items.Add(item)
+            e.Menu.Items.Add(item)
         Catch ex As Exception
         End Try
 
@@ -207,7 +207,7 @@ Public Class FormZalmetecSeleccionaDEV
             ds.Clear()
 
             For Each dc As DevExpress.XtraGrid.Columns.GridColumn In GridView1.Columns
-                Dim s As String = dc.Name.ToString()
+                Dim s As String = dc.Name
                 ' Auto-created grid columns are named "col" plus the field name, so "colCODIGO"
                 ' becomes "CODIGO". A column name shorter than three characters would throw here.
                 s = s.Remove(0, 3)
@@ -255,17 +255,17 @@ Public Class FormZalmetecSeleccionaDEV
 
             ds = apendm.ExecuteQueryDS("select * from ZALMETEC_VISTASCONFIG where ZALMETEC_CODPAN='" & TextoSql(pantalla) & "' AND ZALMETEC_USER='" & TextoSql(user) & "'", False)
             If ds.Tables(0).Rows.Count > 0 Then
-                Dim bytesstream As String = ds.Tables(0).Rows(0)("ZALMETEC_STREAMCONFIG").ToString()
-                If bytesstream IsNot Nothing Then
+                Dim configstr As String = ds.Tables(0).Rows(0)("ZALMETEC_STREAMCONFIG").ToString()
+                If configstr IsNot Nothing Then
                     ' Window size is restored only when a layout was saved, because both are
                     ' written together by guardar_grid.
-                    If Not Trim(bytesstream).Equals("") Then
+                    If Not Trim(configstr).Equals("") Then
                         Me.Width = ds.Tables(0).Rows(0)("ZALMETEC_WINANCHO").ToString()
                         Me.Height = ds.Tables(0).Rows(0)("ZALMETEC_WINALTO").ToString()
                         Dim mstream As New MemoryStream()
                         Dim writer As New StreamWriter(mstream)
                         writer.AutoFlush = True
-                        writer.Write(bytesstream)
+                        writer.Write(configstr)
                         mstream.Position = 0
                         Try
                             GridView1.RestoreLayoutFromStream(mstream)
@@ -288,7 +288,7 @@ Public Class FormZalmetecSeleccionaDEV
             Me.GridView1.OptionsView.ColumnAutoWidth = False
             Me.GridView1.HorzScrollVisibility = DevExpress.XtraGrid.Views.Base.ScrollVisibility.Always
             ' Load runs after this and switches multi-select to checkbox rows.
-            If modo = 2 Then
+            If modo = modos.MultiSeleccion Then
                 Me.GridView1.OptionsSelection.MultiSelect = True
                 Me.GridView1.OptionsSelection.MultiSelectMode = DevExpress.XtraGrid.Views.Grid.GridMultiSelectMode.RowSelect
             End If
@@ -315,11 +315,11 @@ Public Class FormZalmetecSeleccionaDEV
         If colores Then
             Dim view As DevExpress.XtraGrid.Views.Grid.GridView = sender
             If e.RowHandle >= 0 Then
-                Dim ccstatus As String = view.GetRowCellDisplayText(e.RowHandle, view.Columns(indexColor))
-                ccstatus = ccstatus.Trim()
+                Dim colortxt As String = view.GetRowCellDisplayText(e.RowHandle, view.Columns(indexColor))
+                colortxt = colortxt.Trim()
                 ' The cell must hold an HTML colour such as "#FF0000" or a named colour. Any other
                 ' text makes FromHtml throw.
-                e.Appearance.BackColor = System.Drawing.ColorTranslator.FromHtml(ccstatus)
+                e.Appearance.BackColor = System.Drawing.ColorTranslator.FromHtml(colortxt)
             End If
         End If
     End Sub
@@ -420,7 +420,7 @@ Public Class FormZalmetecSeleccionaDEV
 
         ' In multi-select mode with rows checked, a double click does nothing. Only btnOk returns
         ' the list.
-        If modo = 2 And Me.GridView1.SelectedRowsCount > 0 Then Exit Sub
+        If modo = modos.MultiSeleccion And Me.GridView1.SelectedRowsCount > 0 Then Exit Sub
 
         If Me.GridView1.SelectedRowsCount > 0 Then
             Dim dr As DataRowView
@@ -497,13 +497,13 @@ Public Class FormZalmetecSeleccionaDEV
                         If atributo.Name = "name" Then
                             '   Ignoramos datos innecesarios
                             If atributo.Value = "MRUFilters" OrElse atributo.Value = "FindFilterText" Then
-                                Dim nodonuevo As XmlNode = raiz.RemoveChild(nodo)
+                                raiz.RemoveChild(nodo)
                             ElseIf atributo.Value = "MRUFiltersInfo" Then
-                                Dim nodonuevo As XmlNode = raiz.RemoveChild(nodo)
+                                raiz.RemoveChild(nodo)
                             ElseIf atributo.Value = "ActiveFilterString" Then
-                                Dim nodonuevo As XmlNode = raiz.RemoveChild(nodo)
+                                raiz.RemoveChild(nodo)
                             ElseIf atributo.Value = "ActiveFilterEnabled" Then
-                                Dim nodonuevo As XmlNode = raiz.RemoveChild(nodo)
+                                raiz.RemoveChild(nodo)
                             End If
                         End If
                     Next
@@ -534,7 +534,7 @@ Public Class FormZalmetecSeleccionaDEV
     End Sub
 
     Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
-        If modo = 2 And Me.GridView1.SelectedRowsCount > 0 Then
+        If modo = modos.MultiSeleccion And Me.GridView1.SelectedRowsCount > 0 Then
             'Si selección multiple
             Dim claves As New List(Of String)
             Dim arr = Me.GridView1.GetSelectedRows

@@ -29,7 +29,7 @@ Module ZalmetecGrid
             grid.OptionsLayout.StoreDataSettings = True
 
             Dim stream As New System.IO.MemoryStream()
-            TryCast(grid, BaseView).SaveLayoutToStream(stream)
+            grid.SaveLayoutToStream(stream)
             ' Rewind so ReadToEnd starts at the first byte. Without it the reader returns an empty
             ' string.
             stream.Position = 0
@@ -58,32 +58,29 @@ Module ZalmetecGrid
                                 ' text, active filter string and active filter flag. The rest of
                                 ' the layout is kept.
                                 If x.Value = "MRUFilters" OrElse x.Value = "FindFilterText" Then
-                                    Dim y As XmlNode = root.RemoveChild(node)
+                                    root.RemoveChild(node)
                                 ElseIf x.Value = "MRUFiltersInfo" Then
-                                    Dim y As XmlNode = root.RemoveChild(node)
+                                    root.RemoveChild(node)
                                 ElseIf x.Value = "ActiveFilterString" Then
-                                    Dim y As XmlNode = root.RemoveChild(node)
+                                    root.RemoveChild(node)
                                 ElseIf x.Value = "ActiveFilterEnabled" Then
-                                    Dim y As XmlNode = root.RemoveChild(node)
+                                    root.RemoveChild(node)
                                 End If
                             End If
                         Next
                     End If
                 Next
 
-                Dim micro As New System.IO.MemoryStream
-                micro.Position = 0
-                d.Save(micro)
+                Dim filteredStream As New System.IO.MemoryStream
+                filteredStream.Position = 0
+                d.Save(filteredStream)
 
-                Dim sr2 As New System.IO.StreamReader(micro)
-                Dim retorno As String
+                Dim sr2 As New System.IO.StreamReader(filteredStream)
                 ' Save leaves the position at the end, so rewind before reading the filtered XML
                 ' back.
-                micro.Position = 0
+                filteredStream.Position = 0
 
-                retorno = sr2.ReadToEnd
-
-                stringStream = retorno
+                stringStream = sr2.ReadToEnd
 
             End If
 
@@ -156,7 +153,7 @@ Module ZalmetecGrid
                 Try
                     ' A stored layout that fails to restore is ignored, and the grid keeps its
                     ' current layout.
-                    TryCast(grid, BaseView).RestoreLayoutFromStream(stream)
+                    grid.RestoreLayoutFromStream(stream)
                     grid.LayoutChanged()
                 Catch ex2 As Exception
                 End Try
