@@ -544,7 +544,7 @@ Public MustInherit Class FormZalmetecSelecciona
 
     End Sub
 
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles btExcel.Click
+    Private Sub btExcel_Click(sender As Object, e As EventArgs) Handles btExcel.Click
         Try
 
             Dim llocaldir As String
@@ -568,7 +568,7 @@ Public MustInherit Class FormZalmetecSelecciona
     ''' Deletes the stored layout and closes. The FormClosing save that follows then updates no row,
     ''' so the layout stays reset until the next open inserts a fresh empty row.
     ''' </summary>
-    Private Sub SimpleButton1_Click_1(sender As Object, e As EventArgs) Handles btnReset.Click
+    Private Sub btnReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
         Dim dialogResult As DialogResult = MessageBox.Show("Se va a reiniciar la configuración visual de esta ventana", "Reiniciar Configuración", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
         If dialogResult = System.Windows.Forms.DialogResult.Yes Then
             apendm.OpenConnection()

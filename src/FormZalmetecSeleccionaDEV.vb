@@ -553,7 +553,7 @@ Public Class FormZalmetecSeleccionaDEV
         End If
     End Sub
 
-    Private Sub SimpleButton1_Click(sender As Object, e As EventArgs) Handles btExcel.Click
+    Private Sub btExcel_Click(sender As Object, e As EventArgs) Handles btExcel.Click
         Try
             Dim folderPath As String = ""
 
@@ -576,7 +576,7 @@ Public Class FormZalmetecSeleccionaDEV
 
     End Sub
 
-    Private Sub SimpleButton1_Click_1(sender As Object, e As EventArgs) Handles btnReset.Click
+    Private Sub btnReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
         Dim result = MessageBox.Show("Se va a reiniciar la configuración visual de esta ventana", "Reiniciar Configuración", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         If (result = DialogResult.Yes) Then
             Try
