@@ -72,11 +72,11 @@ Public Class FormZalmetecEditFields
 
         ' Hidden column holding the stored record key. Empty means the row has no record yet;
         ' RowEndPrevision inserts on the next selected save.
-        Dim ColtCodGrid As Xceed.Grid.Column = New Xceed.Grid.Column("ZALMETEC_CODGRIDCAMPOS")
-        ColtCodGrid.ReadOnly = False
-        ColtCodGrid.Visible = False
-        ColtCodGrid.Title = "Codigo"
-        Me.GCFields.Columns.Add(ColtCodGrid)
+        Dim ColCodGrid As Xceed.Grid.Column = New Xceed.Grid.Column("ZALMETEC_CODGRIDCAMPOS")
+        ColCodGrid.ReadOnly = False
+        ColCodGrid.Visible = False
+        ColCodGrid.Title = "Codigo"
+        Me.GCFields.Columns.Add(ColCodGrid)
 
         Dim ColNombre As Xceed.Grid.Column = New Xceed.Grid.Column("ZALMETEC_NOMBRE")
         ColNombre.ReadOnly = False
@@ -430,16 +430,16 @@ Public Class FormZalmetecEditFields
                         End If
                     Next
                 Next
-                Dim ahascanges As Boolean = False
+                Dim ahaschanges As Boolean = False
                 For Each afiel As ZALMETEC_GRIDCAMPOS In alistaeliminar
                     If afiel.Exists = False Then
                         ' False defers the write, so all deletions go out in the single SaveChanges
                         ' below.
                         afieldsservice.Delete(afiel, False)
-                        ahascanges = True
+                        ahaschanges = True
                     End If
                 Next
-                If ahascanges = True Then
+                If ahaschanges = True Then
                     aunit.SaveChanges()
                 End If
             End If

@@ -181,7 +181,7 @@ Public Class Zalmetec_GridConfigurable
         Dim oRow As Xceed.Grid.DataRow = e.Grid.DataRows.AddNew
         oRow.BeginEdit()
         oRow.EndEdit()
-        CType(e.Grid.ParentDataRow.DetailGrids(0), Xceed.Grid.DetailGrid).Collapse()
+        e.Grid.ParentDataRow.DetailGrids(0).Collapse()
 
     End Sub
     ''' <summary>
@@ -416,9 +416,9 @@ Public Class Zalmetec_GridConfigurable
                 m_apendm.CloseConnection()
             End Try
             If Not m_islast Then
-                CType(pgrid.ParentDataRow.DetailGrids(0), Xceed.Grid.DetailGrid).Expand()
+                pgrid.ParentDataRow.DetailGrids(0).Expand()
             Else
-                CType(pgrid.ParentDataRow.DetailGrids(0), Xceed.Grid.DetailGrid).Collapse()
+                pgrid.ParentDataRow.DetailGrids(0).Collapse()
             End If
 
         Catch ex As Exception
@@ -457,7 +457,7 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_Cell_Header(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickCell(cell, cConst.CONST_SI)
+            dblClickCell(cell, cConst.CONST_SI)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
@@ -466,12 +466,12 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_Cell_Detail(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickCell(cell, cConst.CONST_NO)
+            dblClickCell(cell, cConst.CONST_NO)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
     End Sub
-    Private Sub dlbClickCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
+    Private Sub dblClickCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
         If Not cell Is Nothing Then
             Dim lori As String = ""
             If Not cell.Value Is Nothing Then
@@ -492,7 +492,7 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_select_Cell_Header(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickSelectCell(cell, cConst.CONST_SI)
+            dblClickSelectCell(cell, cConst.CONST_SI)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
@@ -501,12 +501,12 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_select_Cell_Detail(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickSelectCell(cell, cConst.CONST_NO)
+            dblClickSelectCell(cell, cConst.CONST_NO)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
     End Sub
-    Private Sub dlbClickSelectCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
+    Private Sub dblClickSelectCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
         If Not cell Is Nothing Then
             Dim unitOfW As New DataLib.cUnitOfWork(True, m_conentities)
             Dim ocamposservice As New WeltaRex.Services.cGridCamposService(unitOfW)
@@ -530,7 +530,7 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_Date_Cell_Header(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickDateCell(cell, cConst.CONST_SI)
+            dblClickDateCell(cell, cConst.CONST_SI)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
@@ -538,12 +538,12 @@ Public Class Zalmetec_GridConfigurable
     Private Sub DblClick_Date_Cell_Detail(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim cell As Xceed.Grid.DataCell = sender
-            dlbClickDateCell(cell, cConst.CONST_NO)
+            dblClickDateCell(cell, cConst.CONST_NO)
         Catch ex As Exception
             Krypton.Toolkit.KryptonMessageBox.Show(ex.Message)
         End Try
     End Sub
-    Private Sub dlbClickDateCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
+    Private Sub dblClickDateCell(ByRef cell As Xceed.Grid.DataCell, ByVal escabecera As String)
         If Not cell Is Nothing Then
             Dim ofecha As New FormEditFecha
             ofecha.Fecha = Convert.ToDateTime(cell.Value)
@@ -619,7 +619,7 @@ Public Class Zalmetec_GridConfigurable
     Public Sub ExpandAll()
         For Each orow As Xceed.Grid.DataRow In GCLineas.DataRows
             If orow.DetailGrids(0).DataRows.Count > 0 Then
-                CType(orow.DetailGrids(0), Xceed.Grid.DetailGrid).Expand()
+                orow.DetailGrids(0).Expand()
             End If
         Next
     End Sub
@@ -627,7 +627,7 @@ Public Class Zalmetec_GridConfigurable
 
         For Each orow As Xceed.Grid.DataRow In GCLineas.DataRows
             If orow.DetailGrids(0).DataRows.Count > 0 Then
-                CType(orow.DetailGrids(0), Xceed.Grid.DetailGrid).Collapse()
+                orow.DetailGrids(0).Collapse()
             End If
         Next
     End Sub
@@ -655,7 +655,7 @@ Public Class Zalmetec_GridConfigurable
         Dim unitOfW As New DataLib.cUnitOfWork(True, m_conentities)
         Dim oserv As New WeltaRex.Services.cGridOpcionesService(unitOfW)
         Dim oopcion As v10ZalmetecModel.ZALMETEC_GRIDOPCIONES = oserv.getByCode(pcod)
-        Dim cerrror As String = ""
+        Dim cerror As String = ""
         ' The selected rows that fail a check; the error stands while one of them is not excepted.
         Dim lfilaserror As New List(Of Xceed.Grid.DataRow)
         If Not oopcion Is Nothing Then
@@ -664,7 +664,7 @@ Public Class Zalmetec_GridConfigurable
                     For Each campo As String In oopcion.ZALMETEC_CAMPOSOBLIGATORIOS.Split(";")
                         If campo.Trim.Length > 0 Then
                             If ors.Cells(campo) Is Nothing OrElse ors.Cells(campo).Value Is Nothing OrElse Convert.ToString(ors.Cells(campo).Value).Trim.Length = 0 Then
-                                cerrror = oopcion.ZALMETEC_CAMPOSOBLIGATORIOSMENSAJE
+                                cerror = oopcion.ZALMETEC_CAMPOSOBLIGATORIOSMENSAJE
                                 lfilaserror.Add(ors)
 
                             End If
@@ -677,7 +677,7 @@ Public Class Zalmetec_GridConfigurable
                     For Each campo As String In oopcion.ZALMETEC_CAMPOSCONTROL.Split(";")
                         If campo.Trim.Length > 0 Then
                             If Not ors.Cells(campo) Is Nothing AndAlso Not ors.Cells(campo).Value Is Nothing AndAlso Convert.ToString(ors.Cells(campo).Value).Trim.Length > 0 Then
-                                cerrror = oopcion.ZALMETEC_CAMPOSCONTROLMENSAJE
+                                cerror = oopcion.ZALMETEC_CAMPOSCONTROLMENSAJE
                                 lfilaserror.Add(ors)
 
                             End If
@@ -685,7 +685,7 @@ Public Class Zalmetec_GridConfigurable
                     Next
                 Next
             End If
-            If Not String.IsNullOrEmpty(cerrror) Then
+            If Not String.IsNullOrEmpty(cerror) Then
                 'deberia verificar excepcion
                 Dim ocont As New WeltaRex.Services.cGridExcepcionesService(unitOfW)
                 Dim excepciones = ocont.getByCodOpcion(pcod).ToList
@@ -696,20 +696,20 @@ Public Class Zalmetec_GridConfigurable
                             If ors.Cells(cexceptionfield) Is Nothing OrElse ors.Cells(cexceptionfield).Value Is Nothing OrElse Convert.ToString(ors.Cells(cexceptionfield).Value).Trim.Length = 0 Then
                             Else
                                 Dim cexceptionValue As String = ors.Cells(cexceptionfield).Value.ToString.Trim
-                                Dim lvaloreexception As String() = oexcep.ZALMETEC_VALORESEXCEPCION.Split(";")
+                                Dim lvaloresexcepcion As String() = oexcep.ZALMETEC_VALORESEXCEPCION.Split(";")
                                 Dim bexception As Boolean = False
-                                For Each ex As String In lvaloreexception
+                                For Each ex As String In lvaloresexcepcion
                                     If ex.Trim = cexceptionValue.Trim Then
                                         bexception = True
                                     End If
                                 Next
                                 If Not bexception Then
                                     If Not String.IsNullOrEmpty(oexcep.ZALMETEC_MENSAJEEXCEPCION) AndAlso Not String.IsNullOrEmpty(oexcep.ZALMETEC_MENSAJEEXCEPCION.Trim) Then
-                                        cerrror = oexcep.ZALMETEC_MENSAJEEXCEPCION
+                                        cerror = oexcep.ZALMETEC_MENSAJEEXCEPCION
                                     End If
                                 Else
                                     lfilaserror.RemoveAll(Function(f) f Is ors)
-                                    If lfilaserror.Count = 0 Then cerrror = ""
+                                    If lfilaserror.Count = 0 Then cerror = ""
                                 End If
 
                             End If
@@ -719,8 +719,8 @@ Public Class Zalmetec_GridConfigurable
 
             End If
         End If
-        If Not String.IsNullOrEmpty(cerrror) Then
-            Throw New Exception(cerrror)
+        If Not String.IsNullOrEmpty(cerror) Then
+            Throw New Exception(cerror)
         End If
     End Sub
 

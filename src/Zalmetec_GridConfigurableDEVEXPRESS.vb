@@ -313,7 +313,7 @@ Public Class Zalmetec_GridConfigurableDEVEXPRESS
     End Sub
 
     Private Sub DblClick_select_Cell_Header(sender As Object, e As DevExpress.XtraGrid.Views.Grid.RowCellClickEventArgs)
-        If (CType(e, System.Windows.Forms.MouseEventArgs).Clicks = 2) Then
+        If (e.Clicks = 2) Then
         End If
     End Sub
 

@@ -75,7 +75,7 @@ Public Class clsTools
         Do
             texto = sw.ReadLine()
             If Not texto Is Nothing Then
-                langArray.Add(texto.ToString)
+                langArray.Add(texto)
             End If
         Loop Until texto Is Nothing
         sw.Close()
@@ -92,7 +92,7 @@ Public Class clsTools
         Do
             texto = sw.ReadLine()
             If Not texto Is Nothing Then
-                langArray.Add(texto.ToString)
+                langArray.Add(texto)
             End If
         Loop Until texto Is Nothing
         sw.Close()
@@ -109,7 +109,7 @@ Public Class clsTools
             Dim Files As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
             Files = My.Computer.FileSystem.GetFiles(path)
 
-            numFiles = CInt(CStr(Files.Count))
+            numFiles = Files.Count
 
             Return numFiles
 

@@ -561,8 +561,7 @@ Public Class clsDataManager
             Dim sb As New Text.StringBuilder
             sb.Append("ParamValues:")
             For Each p As DbParameter In inputParams
-                Dim valor As Object = p.Value
-                sb.Append(valor)
+                sb.Append(p.Value)
                 sb.Append(Space(2))
             Next
 
@@ -624,8 +623,7 @@ Public Class clsDataManager
             Dim sb As New Text.StringBuilder
             sb.Append("ParamValues:")
             For Each p As DbParameter In inputParams
-                Dim valor As Object = p.Value
-                sb.Append(valor)
+                sb.Append(p.Value)
                 sb.Append(Space(2))
             Next
 
@@ -958,21 +956,21 @@ Public Class clsDataManager
             ' insert in the same save without a unique-key conflict.
             If Not dtChanges Is Nothing Then
                 strAction = "d"
-                da.Update(DirectCast(dtChanges, DataTable))
+                da.Update(dtChanges)
                 dtChanges.Dispose()
             End If
 
             'Update
             If Not dtChangesUpdate Is Nothing Then
                 strAction = "u"
-                da.Update(DirectCast(dtChangesUpdate, DataTable))
+                da.Update(dtChangesUpdate)
                 dtChangesUpdate.Dispose()
             End If
 
             'Insert
             If Not dtChangesInsert Is Nothing Then
                 strAction = "i"
-                da.Update(DirectCast(dtChangesInsert, DataTable))
+                da.Update(dtChangesInsert)
                 dtChangesInsert.Dispose()
             End If
 
@@ -1001,21 +999,21 @@ Public Class clsDataManager
             ' This overload sends inserts before updates, the reverse of the overload above.
             If Not dtChanges Is Nothing Then
                 strAction = "d"
-                da.Update(DirectCast(dtChanges, DataTable))
+                da.Update(dtChanges)
                 dtChanges.Dispose()
             End If
 
             'Insert
             If Not dtChangesInsert Is Nothing Then
                 strAction = "i"
-                da.Update(DirectCast(dtChangesInsert, DataTable))
+                da.Update(dtChangesInsert)
                 dtChangesInsert.Dispose()
             End If
 
             'Update
             If Not dtChangesUpdate Is Nothing Then
                 strAction = "u"
-                da.Update(DirectCast(dtChangesUpdate, DataTable))
+                da.Update(dtChangesUpdate)
                 dtChangesUpdate.Dispose()
             End If
 
@@ -1111,8 +1109,7 @@ Public Class clsDataManager
         End If
 
         ' xlExcel8 saves in the Excel 97-2003 .xls format.
-        Dim a As Object = Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8
-        newWorkBook.SaveAs(path, a, Type.Missing, Type.Missing, Type.Missing, Type.Missing, 1, Type.Missing, Type.Missing, Type.Missing, Type.Missing, Type.Missing)
+        newWorkBook.SaveAs(path, Microsoft.Office.Interop.Excel.XlFileFormat.xlExcel8, Type.Missing, Type.Missing, Type.Missing, Type.Missing, 1, Type.Missing, Type.Missing, Type.Missing, Type.Missing, Type.Missing)
         newWorkBook.Close()
 
         'mostrar archivo 
