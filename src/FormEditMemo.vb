@@ -37,7 +37,7 @@ Public Class FormEditMemo
         End If
     End Sub
 
-    Private Sub SimpleButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttAceptar.Click
+    Private Sub buttAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttAceptar.Click
         objRetorno = txtEdit.Text
         Me.Close()
     End Sub

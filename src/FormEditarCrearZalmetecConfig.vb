@@ -54,11 +54,11 @@ Public Class FormEditarCrearZalmetecConfig
                     ' The parameter is stored in ZALMETEC_DESCCONFIG and the description in
                     ' ZALMETEC_EXPLICACIONLINEA.
                     apendm.ExecuteQuery("insert into ZALMETEC_CONFIG (ZALMETEC_IDCONFIG,ZALMETEC_DESCCONFIG,ZALMETEC_EXPLICACIONLINEA) " &
-                                    "values('" & EscaparSql(txtId.Text.ToString) & "','" & EscaparSql(txtParametro.Text.ToString) & "','" & EscaparSql(txtDescripcion.Text.ToString) & "')", False)
+                                    "values('" & EscaparSql(txtId.Text) & "','" & EscaparSql(txtParametro.Text) & "','" & EscaparSql(txtDescripcion.Text) & "')", False)
                 Else
                     ' The WHERE uses the ID passed to the constructor, not txtId, so an edited ID
                     ' renames the row instead of missing it.
-                    apendm.ExecuteQuery("update ZALMETEC_CONFIG set ZALMETEC_IDCONFIG='" & EscaparSql(txtId.Text.ToString) & "',ZALMETEC_DESCCONFIG='" & EscaparSql(txtParametro.Text.ToString) & "',ZALMETEC_EXPLICACIONLINEA='" & EscaparSql(txtDescripcion.Text.ToString) & "' where ZALMETEC_IDCONFIG='" & EscaparSql(id) & "'", False)
+                    apendm.ExecuteQuery("update ZALMETEC_CONFIG set ZALMETEC_IDCONFIG='" & EscaparSql(txtId.Text) & "',ZALMETEC_DESCCONFIG='" & EscaparSql(txtParametro.Text) & "',ZALMETEC_EXPLICACIONLINEA='" & EscaparSql(txtDescripcion.Text) & "' where ZALMETEC_IDCONFIG='" & EscaparSql(id) & "'", False)
                 End If
                 MsgBox("Guardado correctamente", MsgBoxStyle.Information)
                 Me.Close()

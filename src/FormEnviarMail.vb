@@ -41,16 +41,16 @@ Public Class FormEnviarMail
             ' A subject passed by the caller is used as is. Otherwise it is built from the
             ' S3_EMAIL_EMPRESA config value.
             If Not String.IsNullOrEmpty(subject) Then
-                txtSubject.Text = CType(subject, String)
+                txtSubject.Text = subject
             Else
                 getDC()
-                Dim Mail As v10ZalmetecModel.ZALMETEC_CONFIG = APTO.ZALMETEC_CONFIG.Where(Function(item) item.ZALMETEC_IDCONFIG = "S3_EMAIL_EMPRESA").FirstOrDefault
+                Dim empresa As v10ZalmetecModel.ZALMETEC_CONFIG = APTO.ZALMETEC_CONFIG.Where(Function(item) item.ZALMETEC_IDCONFIG = "S3_EMAIL_EMPRESA").FirstOrDefault
 
-                If Mail Is Nothing Then
+                If empresa Is Nothing Then
                     XtraMessageBox.Show(LookAndFeel.ActiveLookAndFeel, "Falta el nombre de la empresa", "Advertencia", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Return
                 End If
-                txtSubject.Text = String.Format("Error en la empresa {0}", Mail.ZALMETEC_DESCCONFIG)
+                txtSubject.Text = String.Format("Error en la empresa {0}", empresa.ZALMETEC_DESCCONFIG)
             End If
 
         Catch ex As Exception

@@ -170,9 +170,9 @@ Public Class FormZalmetecConfigurador
     Private Sub BTALTA_Click(sender As Object, e As EventArgs) Handles BTALTA.Click
         Try
 
-            Dim formCreardAperConfigurador As New FormEditarCrearZalmetecConfig(apendm)
+            Dim formCrearZalmetecConfig As New FormEditarCrearZalmetecConfig(apendm)
 
-            formCreardAperConfigurador.ShowDialog()
+            formCrearZalmetecConfig.ShowDialog()
 
             reload()
 

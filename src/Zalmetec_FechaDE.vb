@@ -43,7 +43,7 @@ Public Class Zalmetec_FechaDE
     Try
       ' Integer division maps the month to a quarter index, so May gives (5-1)\3 = 1, which is
       ' "2T".
-      CBTRI.SelectedIndex = Convert.ToInt32((Today.Month - 1) \ 3)
+      CBTRI.SelectedIndex = (Today.Month - 1) \ 3
     Catch ex As Exception
 
     End Try
@@ -124,8 +124,8 @@ Public Class Zalmetec_FechaDE
   Public Sub setTrimestre()
     ' Quarter index 2 gives month 7, so the range is 1 Jul to 30 Sep. A quarter must be selected,
     ' because index -1 gives month -2.
-    Dim vinii As New Date(CInt(CBAÑO.Value), CBTRI.SelectedIndex * 3 + 1, 1)
-    FECHAD.EditValue = (vinii).Date
+    Dim vinicio As New Date(CInt(CBAÑO.Value), CBTRI.SelectedIndex * 3 + 1, 1)
+    FECHAD.EditValue = (vinicio).Date
     Dim v As New Date(CInt(CBAÑO.Value), CBTRI.SelectedIndex * 3 + 1, 1)
     FECHAH.EditValue = (v.AddMonths(3).AddDays(-1)).Date
   End Sub

@@ -138,7 +138,7 @@ Public Class Zalmetec_Fecha_Lite_DevExpress
 
             Case 4 'Último Mes
                 ' AddMonths clamps to the last valid day, so 31/03 gives 28/02 or 29/02.
-                FECHAD.DateTime = CDate(Today).AddMonths(-1)
+                FECHAD.DateTime = Today.AddMonths(-1)
                 FECHAH.DateTime = Today
                 CBMES.Enabled = False
                 CBAÑO.Enabled = False
@@ -158,7 +158,7 @@ Public Class Zalmetec_Fecha_Lite_DevExpress
                 CBAÑO.Enabled = False
                 CBTRI.Enabled = False
             Case 7 'Último Año
-                FECHAD.DateTime = CDate(Today).AddYears(-1)
+                FECHAD.DateTime = Today.AddYears(-1)
                 FECHAH.DateTime = Today
                 CBMES.Enabled = False
                 CBAÑO.Enabled = False

@@ -19,8 +19,8 @@ Public Class formZalmetecLogin
 
     Private Sub butAccept_Click(sender As Object, e As EventArgs) Handles butAccept.Click
         Try
-            Dim iuoficw As New WeltaRex.DataLib.cUnitOfWork(True, m_constrentities)
-            Dim serv As New WeltaRex.Services.cZalmetecConfigService(iuoficw)
+            Dim unitOfW As New WeltaRex.DataLib.cUnitOfWork(True, m_constrentities)
+            Dim serv As New WeltaRex.Services.cZalmetecConfigService(unitOfW)
             Dim psswrd As String = serv.getPassword
             If psswrd <> txtPassword.Text Then
                 Throw New Exception("Password incorrecto")
