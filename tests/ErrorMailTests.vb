@@ -88,7 +88,7 @@ Public Class ErrorMailTests
             Dim raw = System.IO.File.ReadAllText(file).Replace(vbCrLf, vbLf)
             Dim cut = raw.IndexOf(vbLf & vbLf)
             Dim h As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
-            For Each line In Regex.Replace(raw.Substring(0, cut), "\n[ \t]+", " ").Split(ChrW(10))
+            For Each line In Regex.Replace(raw.Substring(0, cut), "\n[ \t]+", " ").Split(ControlChars.Lf)
                 Dim colon = line.IndexOf(":"c)
                 If colon > 0 Then h(line.Substring(0, colon)) = line.Substring(colon + 1).Trim()
             Next

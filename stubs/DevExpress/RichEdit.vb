@@ -273,7 +273,7 @@ Namespace DevExpress.XtraRichEdit
                         End Using
                         Continue For
                     End If
-                    Dim lines = CStr(p).Split(ChrW(10))
+                    Dim lines = CStr(p).Split(ControlChars.Lf)
                     For i = 0 To lines.Length - 1
                         If i > 0 Then y += lineHeight
                         Dim line = ""

@@ -43,7 +43,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                                                        End Sub
                 fill(0, list)
                 If onCheck IsNot Nothing Then AddHandler list.ItemCheck, onCheck
-                Dim result = f.ShowDialog(If(GridControl, Nothing)?.FindForm())
+                Dim result = f.ShowDialog(Me.GridControl?.FindForm())
                 If result = DialogResult.OK Then keep(current, list)
                 Return result
             End Using

@@ -144,8 +144,7 @@ Public Class Connection
             If Engine.Verbose Then Console.WriteLine("rpc " & proc)
             eng.CallProc(proc, args, w)
             w.B(&H79) : w.I32(0)                                      ' RETURNSTATUS
-            Dim last = r.AtEnd
-            w.Done(&HFE, If(last, 0, 1), 0, 0)
+            w.Done(&HFE, If(r.AtEnd, 0, 1), 0, 0)
             If Not r.AtEnd Then r.B()                                 ' batch separator
         End While
     End Sub

@@ -289,8 +289,8 @@ Public Module TSql
                 Case TK.Num
                     If x.Text.Contains(".") Then
                         Dim digits = x.Text.Replace(".", "").TrimStart("0"c).Length
-                        Dim sc_ = x.Text.Length - x.Text.IndexOf("."c) - 1
-                        Return New SqlType("numeric", 0, Math.Max(digits, sc_), sc_)
+                        Dim scale = x.Text.Length - x.Text.IndexOf("."c) - 1
+                        Return New SqlType("numeric", 0, Math.Max(digits, scale), scale)
                     End If
                     Return New SqlType(If(x.Text.Length > 9, "bigint", "int"))
                 Case TK.Word, TK.QIdent : Return ColumnType(Nothing, x.Text, sc, eng)

@@ -465,7 +465,7 @@ Public Class TdsReader
         Dim maxLen = 0, prec = 0, scale = 0, unicode = False, isChar = False
         Select Case t
             Case &H30, &H32, &H34, &H38, &H3A, &H3B, &H3C, &H3D, &H3E, &H7A, &H7F, &H1F   ' fixed length
-                Dim n = Select1(t)
+                Dim n = FixedLength(t)
                 If n = 0 Then Return DBNull.Value
                 Return Fixed(t, Take(n))
             Case &H24, &H26, &H68, &H6D, &H6E, &H6F : maxLen = B()
@@ -533,7 +533,7 @@ Public Class TdsReader
         Return v(at) Or (CInt(v(at + 1)) << 8) Or (CInt(v(at + 2)) << 16)
     End Function
 
-    Private Shared Function Select1(ByVal t As Byte) As Integer
+    Private Shared Function FixedLength(ByVal t As Byte) As Integer
         Select Case t
             Case &H1F : Return 0
             Case &H30, &H32 : Return 1
