@@ -37,9 +37,9 @@ Public Class cGridExcepcionesService
         Throw New Exception("No se puede guardar")
     End Function
 
-    Public Function getByCodOpcion(pcodgrid As String) As IEnumerable(Of ZALMETEC_GRIDEXCEPCIONES)
+    Public Function getByCodOpcion(pcodopcion As String) As IEnumerable(Of ZALMETEC_GRIDEXCEPCIONES)
 
-        Return uofw.Context.ZALMETEC_GRIDEXCEPCIONES.Where(Function(item) item.ZALMETEC_CODOPCION = pcodgrid)
+        Return uofw.Context.ZALMETEC_GRIDEXCEPCIONES.Where(Function(item) item.ZALMETEC_CODOPCION = pcodopcion)
     End Function
 
 End Class
