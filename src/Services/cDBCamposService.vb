@@ -43,9 +43,8 @@ Namespace Services
 
 
         Public Function getNameFromSelect(pselect As String, ByRef pvalue As String) As String
-            Dim lret As New List(Of TableInfo)
             Dim ldatamanager As New Zalmetec.clsDataManager(m_constring, Zalmetec.clsDataManager.providerType.SqlClient)
-            Dim ljson As String = ""
+            Dim lname As String = ""
             Try
                 Dim sqlstr As String = pselect.Replace("@PARM1@", If(pvalue, "").Replace("'", "''"))
                 ldatamanager.OpenConnection()
@@ -54,14 +53,14 @@ Namespace Services
                     ' The first column of the first row overwrites pvalue and the second is
                     ' returned, so the query needs two string columns.
                     pvalue = lds.Tables(0).Rows(0).Field(Of String)(0)
-                    ljson = lds.Tables(0).Rows(0).Field(Of String)(1)
+                    lname = lds.Tables(0).Rows(0).Field(Of String)(1)
                 End If
             Catch ex As Exception
                 Throw ex
             Finally
                 If ldatamanager IsNot Nothing Then ldatamanager.CloseConnection()
             End Try
-            Return ljson
+            Return lname
         End Function
 
 
