@@ -171,10 +171,11 @@ Namespace DevExpress.XtraRichEdit
                 Dim o = data.GetData(formatName)
                 Dim src As DocumentImageSource = Nothing
                 If TypeOf o Is Image Then src = DocumentImageSource.FromImage(CType(o, Image))
-                If TypeOf o Is Stream Then
+                Dim clipStream = TryCast(o, Stream)
+                If clipStream IsNot Nothing Then
                     ' A clipboard's stream is read from its start (Mono hands back the very stream that was put on it).
-                    If CType(o, Stream).CanSeek Then CType(o, Stream).Position = 0
-                    src = DocumentImageSource.FromStream(CType(o, Stream))
+                    If clipStream.CanSeek Then clipStream.Position = 0
+                    src = DocumentImageSource.FromStream(clipStream)
                 End If
                 If src IsNot Nothing Then
                     InsertImage(SelectionStart, src)
